@@ -164,7 +164,7 @@ Public Class ClsMonedasVentas
             " FROM venParidades "
             strSelect = strSelect & " WHERE codmon = " & codmon
             strSelect = strSelect & " AND año = " & Year(fecpar)
-            strSelect = strSelect & " AND dia = " & Day(fecpar)
+            strSelect = strSelect & " AND dia = " & fecpar.Day
             dr = _bd.obtenerDatos(strSelect)
 
             If dr.Read Then

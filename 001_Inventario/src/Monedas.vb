@@ -133,7 +133,7 @@ Public Class Monedas
         ' codmon and the date parts are numbers here and go in unquoted.
         sql = sql & " WHERE codmon = " & codmon
         sql = sql & " AND año = " & Year(fecpar)
-        sql = sql & " AND dia = " & Day(fecpar)
+        sql = sql & " AND dia = " & fecpar.Day
 
         linea = _bd.obtenerDatos(sql)
         If linea.Read Then

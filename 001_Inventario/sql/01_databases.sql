@@ -1,0 +1,11 @@
+-- Catalogs of the inventory system. Master already exists on the server.
+-- Batches end with a line GO.
+
+CREATE DATABASE PELDAREX_76123456
+GO
+CREATE DATABASE PELDAREX_76123456_ARCHIVOS
+GO
+CREATE DATABASE PELDAREX
+GO
+CREATE DATABASE PRIXUS
+GO

@@ -1,0 +1,1577 @@
+-- Company database PELDAREX_76123456 (config.ini bdempresa): inventory, sales, accounting and shared tables.
+-- InvArticulos has one stock column s<n> and one cost column c<n> per warehouse code n (1..20).
+-- Batches end with a line GO.
+
+USE PELDAREX_76123456
+GO
+
+CREATE TABLE InvFamilia (
+    codfam VARCHAR(50) NOT NULL,
+    nomfam VARCHAR(100) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    ctacontable VARCHAR(30) NULL DEFAULT '',
+    ctaexistencias VARCHAR(30) NULL DEFAULT '',
+    ctaproductoterminado VARCHAR(30) NULL DEFAULT '',
+    facturable INT NULL DEFAULT 0,
+    controlstock INT NULL DEFAULT 0,
+    validastock INT NULL DEFAULT 0,
+    validastockNP INT NULL DEFAULT 0,
+    exento INT NULL DEFAULT 0,
+    materiaprima INT NULL DEFAULT 0,
+    productoterminado INT NULL DEFAULT 0,
+    Merma INT NULL DEFAULT 0,
+    Stocknegativo INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvFamilia PRIMARY KEY (codfam)
+)
+GO
+
+CREATE TABLE InvSubFamilia (
+    ID BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    codfam VARCHAR(50) NULL DEFAULT '',
+    codsub VARCHAR(50) NULL DEFAULT '',
+    nomsub VARCHAR(100) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    ctacontable VARCHAR(30) NULL,
+    ctaproductoterminado VARCHAR(30) NULL DEFAULT '',
+    ctaexistencias VARCHAR(30) NULL DEFAULT '',
+    ctamateriaprima VARCHAR(30) NULL DEFAULT '',
+    codgrupo INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT UQ_InvSubFamilia UNIQUE (codfam, codsub)
+)
+GO
+
+CREATE TABLE InvArticulos (
+    codfam VARCHAR(50) NULL DEFAULT '',
+    codsub VARCHAR(50) NULL DEFAULT '',
+    codart VARCHAR(50) NULL DEFAULT '',
+    codbar VARCHAR(50) NULL DEFAULT '',
+    codalt VARCHAR(50) NULL DEFAULT '',
+    codbus VARCHAR(30) NOT NULL,
+    nomart VARCHAR(100) NULL DEFAULT '',
+    nomart2 VARCHAR(100) NULL DEFAULT '',
+    marca VARCHAR(100) NULL DEFAULT '',
+    sistema VARCHAR(100) NULL DEFAULT '',
+    talla VARCHAR(100) NULL DEFAULT '',
+    color VARCHAR(100) NULL DEFAULT '',
+    caracteristica VARCHAR(100) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    ubiinv1 VARCHAR(50) NULL DEFAULT '',
+    ubiinv2 VARCHAR(50) NULL DEFAULT '',
+    ubiinv3 VARCHAR(50) NULL DEFAULT '',
+    ubiinv4 VARCHAR(50) NULL DEFAULT '',
+    ubiinv5 VARCHAR(50) NULL DEFAULT '',
+    ubiinv6 VARCHAR(50) NULL DEFAULT '',
+    fechaing VARCHAR(30) NULL DEFAULT '',
+    monori INT NULL DEFAULT 0,
+    coduni INT NULL DEFAULT 0,
+    codunipro INT NULL DEFAULT 0,
+    medalt INT NULL DEFAULT 0,
+    proced INT NULL DEFAULT 0,
+    codbarType INT NULL DEFAULT 0,
+    precio DECIMAL(18,4) NULL DEFAULT 0,
+    comision DECIMAL(18,4) NULL DEFAULT 0,
+    margenEstatico DECIMAL(18,4) NULL DEFAULT 0,
+    faccon DECIMAL(18,4) NULL DEFAULT 0,
+    stomin DECIMAL(18,4) NULL DEFAULT 0,
+    stomax DECIMAL(18,4) NULL DEFAULT 0,
+    stogen DECIMAL(18,4) NULL DEFAULT 0,
+    costo DECIMAL(18,4) NULL DEFAULT 0,
+    salini DECIMAL(18,4) NULL DEFAULT 0,
+    saldo DECIMAL(18,4) NULL DEFAULT 0,
+    imp_adi DECIMAL(18,4) NULL DEFAULT 0,
+    impvariable DECIMAL(18,4) NULL DEFAULT 0,
+    impbase DECIMAL(18,4) NULL DEFAULT 0,
+    factorUniAlt DECIMAL(18,4) NULL DEFAULT 0,
+    ultimoPrecioCompra DECIMAL(18,4) NULL DEFAULT 0,
+    ultimoprecio DECIMAL(18,4) NULL DEFAULT 0,
+    preciovar INT NULL DEFAULT 0,
+    balanza INT NULL DEFAULT 0,
+    compuesto INT NULL DEFAULT 0,
+    editadesc INT NULL DEFAULT 0,
+    procesarcosto INT NULL DEFAULT 0,
+    exento INT NULL DEFAULT 0,
+    restringido INT NULL DEFAULT 0,
+    preferente INT NULL DEFAULT 0,
+    estadorestringido INT NULL DEFAULT 0,
+    fechacosto DATETIME NULL,
+    stock_01 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_02 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_03 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_04 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_05 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_06 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_07 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_08 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_09 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_10 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_11 DECIMAL(18,4) NULL DEFAULT 0,
+    stock_12 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_01 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_02 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_03 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_04 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_05 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_06 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_07 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_08 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_09 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_10 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_11 DECIMAL(18,4) NULL DEFAULT 0,
+    saldo_12 DECIMAL(18,4) NULL DEFAULT 0,
+    s1 DECIMAL(18,4) NULL DEFAULT 0,
+    s2 DECIMAL(18,4) NULL DEFAULT 0,
+    s3 DECIMAL(18,4) NULL DEFAULT 0,
+    s4 DECIMAL(18,4) NULL DEFAULT 0,
+    s5 DECIMAL(18,4) NULL DEFAULT 0,
+    s6 DECIMAL(18,4) NULL DEFAULT 0,
+    s7 DECIMAL(18,4) NULL DEFAULT 0,
+    s8 DECIMAL(18,4) NULL DEFAULT 0,
+    s9 DECIMAL(18,4) NULL DEFAULT 0,
+    s10 DECIMAL(18,4) NULL DEFAULT 0,
+    s11 DECIMAL(18,4) NULL DEFAULT 0,
+    s12 DECIMAL(18,4) NULL DEFAULT 0,
+    s13 DECIMAL(18,4) NULL DEFAULT 0,
+    s14 DECIMAL(18,4) NULL DEFAULT 0,
+    s15 DECIMAL(18,4) NULL DEFAULT 0,
+    s16 DECIMAL(18,4) NULL DEFAULT 0,
+    s17 DECIMAL(18,4) NULL DEFAULT 0,
+    s18 DECIMAL(18,4) NULL DEFAULT 0,
+    s19 DECIMAL(18,4) NULL DEFAULT 0,
+    s20 DECIMAL(18,4) NULL DEFAULT 0,
+    c1 DECIMAL(18,4) NULL DEFAULT 0,
+    c2 DECIMAL(18,4) NULL DEFAULT 0,
+    c3 DECIMAL(18,4) NULL DEFAULT 0,
+    c4 DECIMAL(18,4) NULL DEFAULT 0,
+    c5 DECIMAL(18,4) NULL DEFAULT 0,
+    c6 DECIMAL(18,4) NULL DEFAULT 0,
+    c7 DECIMAL(18,4) NULL DEFAULT 0,
+    c8 DECIMAL(18,4) NULL DEFAULT 0,
+    c9 DECIMAL(18,4) NULL DEFAULT 0,
+    c10 DECIMAL(18,4) NULL DEFAULT 0,
+    c11 DECIMAL(18,4) NULL DEFAULT 0,
+    c12 DECIMAL(18,4) NULL DEFAULT 0,
+    c13 DECIMAL(18,4) NULL DEFAULT 0,
+    c14 DECIMAL(18,4) NULL DEFAULT 0,
+    c15 DECIMAL(18,4) NULL DEFAULT 0,
+    c16 DECIMAL(18,4) NULL DEFAULT 0,
+    c17 DECIMAL(18,4) NULL DEFAULT 0,
+    c18 DECIMAL(18,4) NULL DEFAULT 0,
+    c19 DECIMAL(18,4) NULL DEFAULT 0,
+    c20 DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    activo INT NULL DEFAULT 1,
+    CONSTRAINT PK_InvArticulos PRIMARY KEY (codbus)
+)
+GO
+
+CREATE TABLE invArticulosAlt (
+    codbus VARCHAR(30) NOT NULL,
+    codalt VARCHAR(30) NOT NULL,
+    CONSTRAINT PK_invArticulosAlt PRIMARY KEY (codbus, codalt)
+)
+GO
+
+CREATE TABLE InvBodega (
+    codbod INT NOT NULL,
+    nombod VARCHAR(100) NULL DEFAULT '',
+    codsuc INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvBodega PRIMARY KEY (codbod)
+)
+GO
+
+CREATE TABLE InvStock (
+    codbus VARCHAR(30) NOT NULL,
+    codbod INT NOT NULL,
+    salini DECIMAL(18,4) NULL DEFAULT 0,
+    saltot DECIMAL(18,4) NULL DEFAULT 0,
+    stofis DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_InvStock PRIMARY KEY (codbus, codbod)
+)
+GO
+
+CREATE TABLE invCritico (
+    codbus VARCHAR(30) NOT NULL,
+    codbod INT NOT NULL,
+    minimo DECIMAL(18,4) NULL DEFAULT 0,
+    maximo DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_invCritico PRIMARY KEY (codbus, codbod)
+)
+GO
+
+CREATE TABLE InvUnidadMedida (
+    coduni INT NOT NULL,
+    nomuni VARCHAR(100) NULL DEFAULT '',
+    abruni VARCHAR(50) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvUnidadMedida PRIMARY KEY (coduni)
+)
+GO
+
+CREATE TABLE invColores (
+    codigo INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_invColores PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE invTallas (
+    codigo INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_invTallas PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE invCaracteristicas (
+    codigo INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_invCaracteristicas PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE invEncabezado (
+    coddoc INT NOT NULL,
+    numinv BIGINT NOT NULL,
+    fecdoc DATETIME NULL,
+    fecven DATETIME NULL,
+    rutcte INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    codbod INT NULL DEFAULT 0,
+    boddes INT NULL DEFAULT 0,
+    codcen INT NULL DEFAULT 0,
+    item INT NULL DEFAULT 0,
+    [tipo] INT NULL DEFAULT 0,
+    motivo INT NULL DEFAULT 0,
+    codmon INT NULL DEFAULT 0,
+    aprobacion INT NULL DEFAULT 0,
+    cerrado INT NULL DEFAULT 0,
+    estado INT NULL DEFAULT 0,
+    codpag INT NULL DEFAULT 0,
+    sucorigen INT NULL DEFAULT 0,
+    sucdestino INT NULL DEFAULT 0,
+    monpar DECIMAL(18,4) NULL DEFAULT 0,
+    neto DECIMAL(18,4) NULL DEFAULT 0,
+    iva DECIMAL(18,4) NULL DEFAULT 0,
+    total DECIMAL(18,4) NULL DEFAULT 0,
+    tipref1 INT NULL DEFAULT 0,
+    tipref2 INT NULL DEFAULT 0,
+    docref1 BIGINT NULL DEFAULT 0,
+    docref2 BIGINT NULL DEFAULT 0,
+    fecref1 DATETIME NULL,
+    fecref2 DATETIME NULL,
+    glosa VARCHAR(255) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invEncabezado PRIMARY KEY (coddoc, numinv)
+)
+GO
+
+CREATE TABLE invDetalle (
+    coddoc INT NOT NULL,
+    numinv BIGINT NOT NULL,
+    numlin INT NOT NULL,
+    fecdoc DATETIME NULL,
+    fecent DATETIME NULL,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    nomart VARCHAR(100) NULL DEFAULT '',
+    coduni INT NULL DEFAULT 0,
+    codbod INT NULL DEFAULT 0,
+    codcen INT NULL DEFAULT 0,
+    item INT NULL DEFAULT 0,
+    motivo INT NULL DEFAULT 0,
+    tipref1 INT NULL DEFAULT 0,
+    numlinorden INT NULL DEFAULT 0,
+    docref1 BIGINT NULL DEFAULT 0,
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    salcan DECIMAL(18,4) NULL DEFAULT 0,
+    preuni DECIMAL(18,4) NULL DEFAULT 0,
+    pretot DECIMAL(18,4) NULL DEFAULT 0,
+    costo DECIMAL(18,4) NULL DEFAULT 0,
+    cantidadalt DECIMAL(18,4) NULL DEFAULT 0,
+    glosa VARCHAR(255) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invDetalle PRIMARY KEY (coddoc, numinv, numlin)
+)
+GO
+
+CREATE TABLE invLotesSeries (
+    idlinea BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    coddoc INT NULL DEFAULT 0,
+    numinv BIGINT NULL DEFAULT 0,
+    numlinDoc INT NULL DEFAULT 0,
+    codbod INT NULL DEFAULT 0,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    saldo DECIMAL(18,4) NULL DEFAULT 0,
+    serie VARCHAR(50) NULL DEFAULT '',
+    lote VARCHAR(50) NULL DEFAULT '',
+    fechaVencimiento DATETIME NULL
+)
+GO
+
+CREATE TABLE InvToma (
+    id BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    fecha_toma DATETIME NULL,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    stock_logico DECIMAL(18,4) NULL DEFAULT 0,
+    stock_fisico DECIMAL(18,4) NULL DEFAULT 0,
+    bodega INT NULL DEFAULT 0,
+    documento INT NULL DEFAULT 0
+)
+GO
+
+CREATE TABLE InvCierreToma (
+    codtoma INT NOT NULL,
+    tipodoc INT NULL DEFAULT 0,
+    documento INT NULL DEFAULT 0,
+    bodega INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    fecha_toma DATETIME NULL,
+    CONSTRAINT PK_InvCierreToma PRIMARY KEY (codtoma, codbus, bodega)
+)
+GO
+
+CREATE TABLE invTomaEncabezado (
+    codtoma INT NOT NULL,
+    fecha DATETIME NULL,
+    codbod INT NULL DEFAULT 0,
+    glosa VARCHAR(255) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invTomaEncabezado PRIMARY KEY (codtoma)
+)
+GO
+
+CREATE TABLE invPreToma (
+    id BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    idPreToma INT NULL DEFAULT 0,
+    fecha DATETIME NULL,
+    usuario VARCHAR(20) NULL DEFAULT '',
+    codbod INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    stockfisico DECIMAL(18,4) NULL DEFAULT 0,
+    stockAlt DECIMAL(18,4) NULL DEFAULT 0,
+    cierre INT NULL DEFAULT 0,
+    idlinea INT NULL DEFAULT 0,
+    numlin INT NULL DEFAULT 0,
+    tipoToma INT NULL DEFAULT 0
+)
+GO
+
+CREATE TABLE invImpEncabezado (
+    id INT NULL DEFAULT 0,
+    nimport INT NOT NULL,
+    din INT NULL DEFAULT 0,
+    rut INT NULL DEFAULT 0,
+    estado INT NULL DEFAULT 0,
+    fechaemision DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invImpEncabezado PRIMARY KEY (nimport)
+)
+GO
+
+CREATE TABLE invImpDetalle (
+    id INT NULL DEFAULT 0,
+    nimport INT NOT NULL,
+    numOC INT NULL DEFAULT 0,
+    idlineaOC INT NULL DEFAULT 0,
+    numlinea INT NOT NULL,
+    unimed INT NULL DEFAULT 0,
+    codigo VARCHAR(30) NULL DEFAULT '',
+    codbus VARCHAR(30) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    ValorUni DECIMAL(18,4) NULL DEFAULT 0,
+    valorUniPesos DECIMAL(18,4) NULL DEFAULT 0,
+    TotalLinea DECIMAL(18,4) NULL DEFAULT 0,
+    totalLineaPesos DECIMAL(18,4) NULL DEFAULT 0,
+    valoruniimp DECIMAL(18,4) NULL DEFAULT 0,
+    totallineaimp DECIMAL(18,4) NULL DEFAULT 0,
+    costoimp DECIMAL(18,4) NULL DEFAULT 0,
+    porcimp DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invImpDetalle PRIMARY KEY (nimport, numlinea)
+)
+GO
+
+CREATE TABLE invImportEnc (
+    id INT NULL DEFAULT 0,
+    nimport INT NOT NULL,
+    din INT NULL DEFAULT 0,
+    rut INT NULL DEFAULT 0,
+    moneda INT NULL DEFAULT 0,
+    cpago INT NULL DEFAULT 0,
+    estado INT NULL DEFAULT 0,
+    numrecepcion INT NULL DEFAULT 0,
+    pagado INT NULL DEFAULT 0,
+    nombrearchivo VARCHAR(255) NULL DEFAULT '',
+    transporte VARCHAR(255) NULL DEFAULT '',
+    ptoembarque VARCHAR(255) NULL DEFAULT '',
+    ptodestino VARCHAR(255) NULL DEFAULT '',
+    glosa VARCHAR(255) NULL DEFAULT '',
+    comentariopago VARCHAR(255) NULL DEFAULT '',
+    paridad DECIMAL(18,4) NULL DEFAULT 0,
+    fechaemision DATETIME NULL,
+    fechaentrega DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invImportEnc PRIMARY KEY (nimport)
+)
+GO
+
+CREATE TABLE InvImportAnexos (
+    id INT NULL DEFAULT 0,
+    nimport INT NOT NULL,
+    numlinea INT NOT NULL,
+    [tipo] INT NULL DEFAULT 0,
+    numero INT NULL DEFAULT 0,
+    rut INT NULL DEFAULT 0,
+    valorneto DECIMAL(18,4) NULL DEFAULT 0,
+    femision DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvImportAnexos PRIMARY KEY (nimport, numlinea)
+)
+GO
+
+CREATE TABLE invImportDet (
+    id INT NULL DEFAULT 0,
+    nimport INT NOT NULL,
+    numlinea INT NOT NULL,
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    unimed INT NULL DEFAULT 0,
+    codigo VARCHAR(30) NULL DEFAULT '',
+    ValorUni DECIMAL(18,4) NULL DEFAULT 0,
+    valorUniPesos DECIMAL(18,4) NULL DEFAULT 0,
+    TotalLinea DECIMAL(18,4) NULL DEFAULT 0,
+    totalLineaPesos DECIMAL(18,4) NULL DEFAULT 0,
+    asigGastoAnex DECIMAL(18,4) NULL DEFAULT 0,
+    costoUniFin DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invImportDet PRIMARY KEY (nimport, numlinea)
+)
+GO
+
+CREATE TABLE InvOfertas (
+    coddoc INT NOT NULL,
+    numinv BIGINT NOT NULL,
+    numlin INT NOT NULL,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    nomart VARCHAR(100) NULL DEFAULT '',
+    idLinea VARCHAR(50) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    preuni1 DECIMAL(18,4) NULL DEFAULT 0,
+    preuni2 DECIMAL(18,4) NULL DEFAULT 0,
+    preuni3 DECIMAL(18,4) NULL DEFAULT 0,
+    pretot1 DECIMAL(18,4) NULL DEFAULT 0,
+    pretot2 DECIMAL(18,4) NULL DEFAULT 0,
+    pretot3 DECIMAL(18,4) NULL DEFAULT 0,
+    rutProveedor1 INT NULL DEFAULT 0,
+    rutProveedor2 INT NULL DEFAULT 0,
+    rutProveedor3 INT NULL DEFAULT 0,
+    rutaArchivo1 VARCHAR(255) NULL DEFAULT '',
+    rutaArchivo2 VARCHAR(255) NULL DEFAULT '',
+    rutaArchivo3 VARCHAR(255) NULL DEFAULT '',
+    CONSTRAINT PK_InvOfertas PRIMARY KEY (coddoc, numinv, numlin)
+)
+GO
+
+CREATE TABLE InvListaEncabezado (
+    codlis INT NOT NULL,
+    nomlis VARCHAR(100) NULL DEFAULT '',
+    fecini DATETIME NULL,
+    fecfin DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvListaEncabezado PRIMARY KEY (codlis)
+)
+GO
+
+CREATE TABLE InvListaEncabezadoRango (
+    codlis INT NOT NULL,
+    nomlis VARCHAR(100) NULL DEFAULT '',
+    fecini DATETIME NULL,
+    fecfin DATETIME NULL,
+    [tipo] INT NULL DEFAULT 0,
+    rf INT NULL DEFAULT 0,
+    valor INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvListaEncabezadoRango PRIMARY KEY (codlis)
+)
+GO
+
+CREATE TABLE invListaDetalleRango (
+    codlis INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    Rf1 INT NULL DEFAULT 0,
+    Rf2 INT NULL DEFAULT 0,
+    Rf3 INT NULL DEFAULT 0,
+    Rf4 INT NULL DEFAULT 0,
+    Rf5 INT NULL DEFAULT 0,
+    Rf6 INT NULL DEFAULT 0,
+    Rf7 INT NULL DEFAULT 0,
+    Valor1 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor2 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor3 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor4 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor5 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor6 DECIMAL(18,4) NULL DEFAULT 0,
+    Valor7 DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_invListaDetalleRango PRIMARY KEY (codlis, codbus)
+)
+GO
+
+CREATE TABLE InvParametros (
+    id INT NOT NULL,
+    larfam VARCHAR(50) NULL DEFAULT '',
+    larsub VARCHAR(50) NULL DEFAULT '',
+    larart VARCHAR(50) NULL DEFAULT '',
+    manejaitem VARCHAR(5) NULL DEFAULT '',
+    conventa VARCHAR(5) NULL DEFAULT '',
+    cenxdetalle VARCHAR(5) NULL DEFAULT '',
+    modfecha VARCHAR(5) NULL DEFAULT '',
+    validaoc VARCHAR(5) NULL DEFAULT '',
+    devolvercomponentes VARCHAR(5) NULL DEFAULT '',
+    costoauto VARCHAR(5) NULL DEFAULT '',
+    [año] VARCHAR(50) NULL DEFAULT '',
+    fecha VARCHAR(50) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    version VARCHAR(50) NULL DEFAULT '',
+    firma1nombre VARCHAR(100) NULL DEFAULT '',
+    firma1cargo VARCHAR(100) NULL DEFAULT '',
+    firma1email VARCHAR(100) NULL DEFAULT '',
+    firma2nombre VARCHAR(100) NULL DEFAULT '',
+    firma2cargo VARCHAR(100) NULL DEFAULT '',
+    firma2email VARCHAR(100) NULL DEFAULT '',
+    cuerpomailOC VARCHAR(MAX) NULL DEFAULT '',
+    ctaexistencia VARCHAR(30) NULL DEFAULT '',
+    max_desc_global DECIMAL(18,4) NULL DEFAULT 0,
+    max_desc_lineal DECIMAL(18,4) NULL DEFAULT 0,
+    moniva INT NULL DEFAULT 0,
+    tipoctaexistencia INT NULL DEFAULT 0,
+    aprobaciones INT NULL DEFAULT 0,
+    permitirDecimales INT NULL DEFAULT 0,
+    manejaSerie INT NULL DEFAULT 0,
+    ultimaCompra INT NULL DEFAULT 0,
+    manejaOfertas INT NULL DEFAULT 0,
+    unidadAlternativa INT NULL DEFAULT 0,
+    eliminarLineasConsumoSol INT NULL DEFAULT 0,
+    marcaCodigoAuxiliar INT NULL DEFAULT 0,
+    codigoAuxiliar INT NULL DEFAULT 0,
+    procesoCalculoApi INT NULL DEFAULT 0,
+    agregaLineaEntradaRef INT NULL DEFAULT 0,
+    busquedaExacta INT NULL DEFAULT 0,
+    multiBodegasKit INT NULL DEFAULT 0,
+    CONSTRAINT PK_InvParametros PRIMARY KEY (id)
+)
+GO
+
+CREATE TABLE InvPeriodos (
+    [año] VARCHAR(50) NOT NULL,
+    mes01 VARCHAR(5) NULL DEFAULT '',
+    mes02 VARCHAR(5) NULL DEFAULT '',
+    mes03 VARCHAR(5) NULL DEFAULT '',
+    mes04 VARCHAR(5) NULL DEFAULT '',
+    mes05 VARCHAR(5) NULL DEFAULT '',
+    mes06 VARCHAR(5) NULL DEFAULT '',
+    mes07 VARCHAR(5) NULL DEFAULT '',
+    mes08 VARCHAR(5) NULL DEFAULT '',
+    mes09 VARCHAR(5) NULL DEFAULT '',
+    mes10 VARCHAR(5) NULL DEFAULT '',
+    mes11 VARCHAR(5) NULL DEFAULT '',
+    mes12 VARCHAR(5) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_InvPeriodos PRIMARY KEY ([año])
+)
+GO
+
+CREATE TABLE InvPerfiles (
+    codigo VARCHAR(50) NOT NULL,
+    nombre VARCHAR(100) NULL DEFAULT '',
+    nodo001 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo002 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo003 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo004 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo005 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo006 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo007 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo008 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo009 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo010 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo011 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo012 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo013 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo014 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo015 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo016 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo017 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo018 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo019 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo020 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo021 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo022 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo023 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo024 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo025 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo026 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo027 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo028 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo029 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo030 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo031 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo032 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo033 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo034 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo035 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo036 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo037 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo038 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo039 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo040 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo041 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo042 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo043 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo044 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo045 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo046 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo047 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo048 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo049 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo050 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo051 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo052 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo053 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo054 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo055 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo056 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo057 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo058 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo059 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo060 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo061 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo062 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo063 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo064 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo065 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo066 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo067 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo068 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo069 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo070 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo071 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo072 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo073 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo074 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo075 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo076 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo077 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo078 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo079 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo080 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo081 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo082 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo083 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo084 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo085 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo086 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo087 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo088 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo089 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo090 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo091 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo092 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo093 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo094 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo095 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo096 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo097 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo098 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo099 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo100 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo101 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo102 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo103 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo104 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo105 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo106 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo107 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo108 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo109 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo40 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo41 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo42 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo43 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo44 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo45 VARCHAR(5) NOT NULL DEFAULT '0',
+    CONSTRAINT PK_InvPerfiles PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE VenPerfiles (
+    codigo VARCHAR(50) NOT NULL,
+    nombre VARCHAR(100) NULL DEFAULT '',
+    nodo001 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo002 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo003 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo004 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo005 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo006 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo007 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo008 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo009 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo010 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo011 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo012 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo013 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo014 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo015 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo016 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo017 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo018 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo019 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo020 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo021 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo022 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo023 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo024 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo025 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo026 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo027 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo028 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo029 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo030 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo031 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo032 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo033 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo034 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo035 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo036 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo037 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo038 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo039 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo040 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo041 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo042 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo043 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo044 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo045 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo046 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo047 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo048 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo049 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo050 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo051 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo052 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo053 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo054 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo055 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo056 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo057 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo058 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo059 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo060 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo061 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo062 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo063 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo064 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo065 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo066 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo067 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo068 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo069 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo070 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo071 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo072 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo073 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo074 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo075 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo076 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo077 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo078 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo079 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo080 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo081 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo082 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo083 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo084 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo085 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo086 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo087 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo088 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo089 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo090 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo091 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo092 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo093 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo094 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo095 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo096 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo097 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo098 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo099 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo100 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo101 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo102 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo103 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo104 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo105 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo106 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo107 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo108 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo109 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo110 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo111 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo112 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo113 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo114 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo115 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo116 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo117 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo118 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo119 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo120 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo121 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo122 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo123 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo124 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo125 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo126 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo127 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo128 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo129 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo130 VARCHAR(5) NOT NULL DEFAULT '0',
+    nodo131 VARCHAR(5) NOT NULL DEFAULT '0',
+    CONSTRAINT PK_VenPerfiles PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE Usuarios (
+    login VARCHAR(20) NOT NULL,
+    nomusu VARCHAR(100) NULL DEFAULT '',
+    cargo VARCHAR(100) NULL DEFAULT '',
+    codcen VARCHAR(50) NULL DEFAULT '',
+    perfil VARCHAR(50) NULL DEFAULT '',
+    perfilven VARCHAR(50) NULL DEFAULT '',
+    clave VARCHAR(50) NULL DEFAULT '',
+    CONSTRAINT PK_Usuarios PRIMARY KEY (login)
+)
+GO
+
+CREATE TABLE priParametrosUsuario (
+    login VARCHAR(20) NOT NULL,
+    sucursal INT NULL DEFAULT 0,
+    vendedor INT NULL DEFAULT 0,
+    bodega INT NULL DEFAULT 0,
+    CONSTRAINT PK_priParametrosUsuario PRIMARY KEY (login)
+)
+GO
+
+CREATE TABLE invPasoStockGeneral (
+    periodo INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    codbod INT NOT NULL,
+    stock DECIMAL(18,4) NULL DEFAULT 0,
+    costo DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_invPasoStockGeneral PRIMARY KEY (periodo, codbus, codbod)
+)
+GO
+
+CREATE TABLE invCalculoStockInicial (
+    periodo INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    codbod INT NOT NULL,
+    stock DECIMAL(18,4) NULL DEFAULT 0,
+    costo DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_invCalculoStockInicial PRIMARY KEY (periodo, codbus, codbod)
+)
+GO
+
+CREATE TABLE invCorreccion (
+    periodo INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    tipomov INT NULL DEFAULT 0,
+    factoranual DECIMAL(18,4) NULL DEFAULT 0,
+    factorsemestral DECIMAL(18,4) NULL DEFAULT 0,
+    factor DECIMAL(18,4) NULL DEFAULT 0,
+    costo DECIMAL(18,4) NULL DEFAULT 0,
+    ncosto DECIMAL(18,4) NULL DEFAULT 0,
+    ultmov DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_invCorreccion PRIMARY KEY (periodo, codbus)
+)
+GO
+
+CREATE TABLE invArticulosIMG (
+    id BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    ruta_aws VARCHAR(255) NULL DEFAULT '',
+    url VARCHAR(MAX) NULL DEFAULT '',
+    idorden INT NULL DEFAULT 0,
+    fecexpiracion_url DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL
+)
+GO
+
+CREATE TABLE proOP (
+    idOP INT NOT NULL,
+    fecha_ingreso DATETIME NULL,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    CONSTRAINT PK_proOP PRIMARY KEY (idOP)
+)
+GO
+
+CREATE TABLE Registro (
+    rutemp BIGINT NOT NULL,
+    digemp VARCHAR(50) NULL DEFAULT '',
+    empresa VARCHAR(100) NULL DEFAULT '',
+    nombre_fantasia VARCHAR(100) NULL DEFAULT '',
+    giremp VARCHAR(100) NULL DEFAULT '',
+    giro VARCHAR(100) NULL DEFAULT '',
+    diremp VARCHAR(100) NULL DEFAULT '',
+    ciudad VARCHAR(100) NULL DEFAULT '',
+    idcomuna INT NULL DEFAULT 0,
+    regemp INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    fonemp1 VARCHAR(50) NULL DEFAULT '',
+    faxemp1 VARCHAR(50) NULL DEFAULT '',
+    emaemp VARCHAR(100) NULL DEFAULT '',
+    codigo_postal VARCHAR(50) NULL DEFAULT '',
+    codigo_actividad INT NULL DEFAULT 0,
+    codigosii INT NULL DEFAULT 0,
+    oficina_sii VARCHAR(100) NULL DEFAULT '',
+    nombre_rep VARCHAR(100) NULL DEFAULT '',
+    rut_rep INT NULL DEFAULT 0,
+    dv_rep VARCHAR(50) NULL DEFAULT '',
+    rut_firmante VARCHAR(30) NULL DEFAULT '',
+    fecha_resol DATETIME NULL,
+    fecha_resol_bol DATETIME NULL,
+    numero_resol INT NULL DEFAULT 0,
+    numero_resol_bol INT NULL DEFAULT 0,
+    observaciones VARCHAR(255) NULL DEFAULT '',
+    nombre_Acepta VARCHAR(100) NULL DEFAULT '',
+    imagen1 VARBINARY(MAX) NULL,
+    CONSTRAINT PK_Registro PRIMARY KEY (rutemp)
+)
+GO
+
+CREATE TABLE VenCondicionPago (
+    codpag INT NOT NULL,
+    nompag VARCHAR(100) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    candia INT NULL DEFAULT 0,
+    tippag INT NULL DEFAULT 0,
+    cuentacontable VARCHAR(30) NULL DEFAULT '',
+    cuentacontable2 VARCHAR(30) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_VenCondicionPago PRIMARY KEY (codpag)
+)
+GO
+
+CREATE TABLE VenParametros (
+    id INT NOT NULL,
+    larfam VARCHAR(50) NULL DEFAULT '',
+    larsub VARCHAR(50) NULL DEFAULT '',
+    larart VARCHAR(50) NULL DEFAULT '',
+    [año] INT NULL DEFAULT 0,
+    moniva INT NULL DEFAULT 0,
+    conconta INT NULL DEFAULT 0,
+    coninven INT NULL DEFAULT 0,
+    conventa INT NULL DEFAULT 0,
+    modfecha INT NULL DEFAULT 0,
+    validaoc INT NULL DEFAULT 0,
+    cenxdetalle INT NULL DEFAULT 0,
+    doctoelectronico INT NULL DEFAULT 0,
+    default_docto INT NULL DEFAULT 0,
+    periodo INT NULL DEFAULT 0,
+    fechafija INT NULL DEFAULT 0,
+    folio_suc INT NULL DEFAULT 0,
+    a_puerto INT NULL DEFAULT 0,
+    a_tiempo INT NULL DEFAULT 0,
+    a_uso INT NULL DEFAULT 0,
+    a_formato INT NULL DEFAULT 0,
+    preciocosto INT NULL DEFAULT 0,
+    articulorestringido INT NULL DEFAULT 0,
+    margenSobreGanancia INT NULL DEFAULT 0,
+    actualizaPrecioAuto INT NULL DEFAULT 0,
+    dtePro INT NULL DEFAULT 0,
+    ctaclientes VARCHAR(30) NULL DEFAULT '',
+    ctaiva VARCHAR(30) NULL DEFAULT '',
+    ctadescuentos VARCHAR(30) NULL DEFAULT '',
+    ctaimpadic VARCHAR(30) NULL DEFAULT '',
+    ctaexento VARCHAR(30) NULL DEFAULT '',
+    ctaafecto VARCHAR(30) NULL DEFAULT '',
+    fecha VARCHAR(50) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    conpedido VARCHAR(50) NULL DEFAULT '',
+    directorio1 VARCHAR(255) NULL DEFAULT '',
+    directorio2 VARCHAR(255) NULL DEFAULT '',
+    directorio3 VARCHAR(255) NULL DEFAULT '',
+    etiq_ref1 VARCHAR(100) NULL DEFAULT '',
+    etiq_ref2 VARCHAR(100) NULL DEFAULT '',
+    etiq_ref3 VARCHAR(100) NULL DEFAULT '',
+    referencia1 VARCHAR(100) NULL DEFAULT '',
+    referencia2 VARCHAR(100) NULL DEFAULT '',
+    referencia3 VARCHAR(100) NULL DEFAULT '',
+    default_sucursal VARCHAR(50) NULL DEFAULT '',
+    a_servidor VARCHAR(100) NULL DEFAULT '',
+    version VARCHAR(50) NULL DEFAULT '',
+    cotizacion_bloqueado VARCHAR(50) NULL DEFAULT '',
+    documento_bloqueado VARCHAR(50) NULL DEFAULT '',
+    NP_bloqueado VARCHAR(50) NULL DEFAULT '',
+    tolerancia DECIMAL(18,4) NULL DEFAULT 0,
+    max_desc_global DECIMAL(18,4) NULL DEFAULT 0,
+    max_desc_lineal DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_VenParametros PRIMARY KEY (id)
+)
+GO
+
+CREATE TABLE VenPeriodos (
+    [año] INT NOT NULL,
+    mes01 INT NULL DEFAULT 0,
+    mes02 INT NULL DEFAULT 0,
+    mes03 INT NULL DEFAULT 0,
+    mes04 INT NULL DEFAULT 0,
+    mes05 INT NULL DEFAULT 0,
+    mes06 INT NULL DEFAULT 0,
+    mes07 INT NULL DEFAULT 0,
+    mes08 INT NULL DEFAULT 0,
+    mes09 INT NULL DEFAULT 0,
+    mes10 INT NULL DEFAULT 0,
+    mes11 INT NULL DEFAULT 0,
+    mes12 INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_VenPeriodos PRIMARY KEY ([año])
+)
+GO
+
+CREATE TABLE venParidades (
+    codmon INT NOT NULL,
+    [año] INT NOT NULL,
+    dia INT NOT NULL,
+    mes01 DECIMAL(18,4) NULL DEFAULT 0,
+    mes02 DECIMAL(18,4) NULL DEFAULT 0,
+    mes03 DECIMAL(18,4) NULL DEFAULT 0,
+    mes04 DECIMAL(18,4) NULL DEFAULT 0,
+    mes05 DECIMAL(18,4) NULL DEFAULT 0,
+    mes06 DECIMAL(18,4) NULL DEFAULT 0,
+    mes07 DECIMAL(18,4) NULL DEFAULT 0,
+    mes08 DECIMAL(18,4) NULL DEFAULT 0,
+    mes09 DECIMAL(18,4) NULL DEFAULT 0,
+    mes10 DECIMAL(18,4) NULL DEFAULT 0,
+    mes11 DECIMAL(18,4) NULL DEFAULT 0,
+    mes12 DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_venParidades PRIMARY KEY (codmon, [año], dia)
+)
+GO
+
+CREATE TABLE VenFormatos (
+    nombre_archivo VARCHAR(100) NOT NULL,
+    archivo VARBINARY(MAX) NULL,
+    CONSTRAINT PK_VenFormatos PRIMARY KEY (nombre_archivo)
+)
+GO
+
+CREATE TABLE VenImpuestos (
+    codigo INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    valor DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_VenImpuestos PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE VenListaEncabezado (
+    codlis INT NOT NULL,
+    nomlis VARCHAR(100) NULL DEFAULT '',
+    fecini DATETIME NULL,
+    fecfin DATETIME NULL,
+    [tipo] INT NULL DEFAULT 0,
+    CONSTRAINT PK_VenListaEncabezado PRIMARY KEY (codlis)
+)
+GO
+
+CREATE TABLE VenListaEncabezadoRango (
+    codlis INT NOT NULL,
+    nomlis VARCHAR(100) NULL DEFAULT '',
+    fecini DATETIME NULL,
+    fecfin DATETIME NULL,
+    [tipo] INT NULL DEFAULT 0,
+    rf INT NULL DEFAULT 0,
+    valor INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_VenListaEncabezadoRango PRIMARY KEY (codlis)
+)
+GO
+
+CREATE TABLE VenListaDetalle (
+    codlis INT NOT NULL,
+    codbus VARCHAR(30) NOT NULL,
+    prelis DECIMAL(18,4) NULL DEFAULT 0,
+    glosa VARCHAR(100) NULL DEFAULT '',
+    [tipo] INT NULL DEFAULT 0,
+    CONSTRAINT PK_VenListaDetalle PRIMARY KEY (codlis, codbus)
+)
+GO
+
+CREATE TABLE VenLocales (
+    codloc VARCHAR(50) NOT NULL,
+    nomloc VARCHAR(100) NULL DEFAULT '',
+    encargado VARCHAR(100) NULL DEFAULT '',
+    emaloc VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_VenLocales PRIMARY KEY (codloc)
+)
+GO
+
+CREATE TABLE VenVendedores (
+    codven INT NOT NULL,
+    nomven VARCHAR(100) NULL DEFAULT '',
+    comision DECIMAL(18,4) NULL DEFAULT 0,
+    codloc VARCHAR(50) NULL DEFAULT '',
+    cargo VARCHAR(100) NULL DEFAULT '',
+    fono1 VARCHAR(50) NULL DEFAULT '',
+    fono2 VARCHAR(50) NULL DEFAULT '',
+    celu VARCHAR(50) NULL DEFAULT '',
+    fax VARCHAR(50) NULL DEFAULT '',
+    email VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_VenVendedores PRIMARY KEY (codven)
+)
+GO
+
+CREATE TABLE venEncabezado (
+    grudoc INT NOT NULL,
+    coddoc INT NOT NULL,
+    numinv BIGINT NOT NULL,
+    codsii INT NULL DEFAULT 0,
+    rutcte INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    flgimp INT NULL DEFAULT 0,
+    fecdoc DATETIME NULL,
+    fecven DATETIME NULL,
+    neto DECIMAL(18,4) NULL DEFAULT 0,
+    iva DECIMAL(18,4) NULL DEFAULT 0,
+    total DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_venEncabezado PRIMARY KEY (grudoc, coddoc, numinv)
+)
+GO
+
+CREATE TABLE venDetalle (
+    grudoc INT NOT NULL,
+    coddoc INT NOT NULL,
+    numinv BIGINT NOT NULL,
+    numlin INT NOT NULL,
+    codbus VARCHAR(30) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    preuni DECIMAL(18,4) NULL DEFAULT 0,
+    pretot DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_venDetalle PRIMARY KEY (grudoc, coddoc, numinv, numlin)
+)
+GO
+
+CREATE TABLE cotReferencias (
+    Num_Np BIGINT NOT NULL,
+    Num_Ref BIGINT NOT NULL,
+    Tip_ref INT NOT NULL,
+    CONSTRAINT PK_cotReferencias PRIMARY KEY (Num_Np, Num_Ref, Tip_ref)
+)
+GO
+
+CREATE TABLE cotNotaPedido (
+    numdoc BIGINT NOT NULL,
+    fecdoc DATETIME NULL,
+    cliente INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    codven INT NULL DEFAULT 0,
+    total DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_cotNotaPedido PRIMARY KEY (numdoc)
+)
+GO
+
+CREATE TABLE cotNotaPedidoDetalle (
+    coddoc INT NOT NULL,
+    numdoc BIGINT NOT NULL,
+    numlin INT NOT NULL,
+    cod_articulo VARCHAR(30) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    preuni DECIMAL(18,4) NULL DEFAULT 0,
+    pretot DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_cotNotaPedidoDetalle PRIMARY KEY (coddoc, numdoc, numlin)
+)
+GO
+
+CREATE TABLE cotCotizacion (
+    numdoc BIGINT NOT NULL,
+    fecdoc DATETIME NULL,
+    cliente INT NULL DEFAULT 0,
+    CONSTRAINT PK_cotCotizacion PRIMARY KEY (numdoc)
+)
+GO
+
+CREATE TABLE cotCotizacionDetalle (
+    numdoc BIGINT NOT NULL,
+    numlin INT NOT NULL,
+    cod_articulo VARCHAR(30) NULL DEFAULT '',
+    cantidad DECIMAL(18,4) NULL DEFAULT 0,
+    preuni DECIMAL(18,4) NULL DEFAULT 0,
+    CONSTRAINT PK_cotCotizacionDetalle PRIMARY KEY (numdoc, numlin)
+)
+GO
+
+CREATE TABLE conCtacte (
+    rutcte INT NOT NULL,
+    digcte VARCHAR(50) NULL DEFAULT '',
+    codcte VARCHAR(50) NULL DEFAULT '',
+    nomcte VARCHAR(100) NULL DEFAULT '',
+    gircte VARCHAR(100) NULL DEFAULT '',
+    dircte VARCHAR(100) NULL DEFAULT '',
+    ciudad VARCHAR(100) NULL DEFAULT '',
+    [tipo] INT NULL DEFAULT 0,
+    status INT NULL DEFAULT 0,
+    comcte INT NULL DEFAULT 0,
+    ciucte INT NULL DEFAULT 0,
+    regcte INT NULL DEFAULT 0,
+    codsuc INT NULL DEFAULT 0,
+    codven INT NULL DEFAULT 0,
+    codcob INT NULL DEFAULT 0,
+    codlis INT NULL DEFAULT 0,
+    codlisp INT NULL DEFAULT 0,
+    codcen INT NULL DEFAULT 0,
+    medpag INT NULL DEFAULT 0,
+    foncte1 VARCHAR(50) NULL DEFAULT '',
+    foncte2 VARCHAR(50) NULL DEFAULT '',
+    faxcte1 VARCHAR(50) NULL DEFAULT '',
+    emacte VARCHAR(100) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    motivo VARCHAR(255) NULL DEFAULT '',
+    codpag VARCHAR(50) NULL DEFAULT '',
+    plapag DECIMAL(18,4) NULL DEFAULT 0,
+    maxcred DECIMAL(18,4) NULL DEFAULT 0,
+    uticred DECIMAL(18,4) NULL DEFAULT 0,
+    bancopago VARCHAR(100) NULL DEFAULT '',
+    cuentapago VARCHAR(100) NULL DEFAULT '',
+    ingcte DATETIME NULL,
+    fecsta DATETIME NULL,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_conCtacte PRIMARY KEY (rutcte)
+)
+GO
+
+CREATE TABLE ConSucursales (
+    rutcte INT NOT NULL,
+    codsuc INT NOT NULL,
+    nomsuc VARCHAR(100) NULL DEFAULT '',
+    dirdes VARCHAR(100) NULL DEFAULT '',
+    dirsuc VARCHAR(100) NULL DEFAULT '',
+    ciudad VARCHAR(100) NULL DEFAULT '',
+    comsuc INT NULL DEFAULT 0,
+    ciusuc INT NULL DEFAULT 0,
+    regsuc INT NULL DEFAULT 0,
+    fonsuc VARCHAR(50) NULL DEFAULT '',
+    faxsuc VARCHAR(50) NULL DEFAULT '',
+    CONSTRAINT PK_ConSucursales PRIMARY KEY (rutcte, codsuc)
+)
+GO
+
+CREATE TABLE conContactos (
+    rutcte INT NOT NULL,
+    codsuc INT NOT NULL,
+    codcon INT NOT NULL,
+    nomcon VARCHAR(100) NULL DEFAULT '',
+    carcon VARCHAR(100) NULL DEFAULT '',
+    dircon VARCHAR(100) NULL DEFAULT '',
+    emacon VARCHAR(100) NULL DEFAULT '',
+    foncon1 VARCHAR(50) NULL DEFAULT '',
+    foncon2 VARCHAR(50) NULL DEFAULT '',
+    faxcon1 VARCHAR(50) NULL DEFAULT '',
+    coment VARCHAR(255) NULL DEFAULT '',
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_conContactos PRIMARY KEY (rutcte, codsuc, codcon)
+)
+GO
+
+CREATE TABLE conDespachos (
+    rutcte INT NOT NULL,
+    coddes INT NOT NULL,
+    dirdes VARCHAR(100) NULL DEFAULT '',
+    comdes INT NULL DEFAULT 0,
+    ciudes INT NULL DEFAULT 0,
+    regdes INT NULL DEFAULT 0,
+    CONSTRAINT PK_conDespachos PRIMARY KEY (rutcte, coddes)
+)
+GO
+
+CREATE TABLE conDirecciones (
+    id BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    rutcte INT NULL DEFAULT 0,
+    dirdes VARCHAR(100) NULL DEFAULT '',
+    comdes INT NULL DEFAULT 0,
+    ciudes INT NULL DEFAULT 0,
+    regdes INT NULL DEFAULT 0
+)
+GO
+
+CREATE TABLE ConMonedas (
+    codmon INT NOT NULL,
+    nommon VARCHAR(100) NULL DEFAULT '',
+    sigmon VARCHAR(50) NULL DEFAULT '',
+    mandec INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_ConMonedas PRIMARY KEY (codmon)
+)
+GO
+
+CREATE TABLE conParidades (
+    codmon INT NOT NULL,
+    fecpar DATETIME NOT NULL,
+    monpar DECIMAL(18,4) NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    CONSTRAINT PK_conParidades PRIMARY KEY (codmon, fecpar)
+)
+GO
+
+CREATE TABLE conBancos (
+    codban VARCHAR(50) NOT NULL,
+    nomban VARCHAR(100) NULL DEFAULT '',
+    codsbif VARCHAR(50) NULL DEFAULT '',
+    CONSTRAINT PK_conBancos PRIMARY KEY (codban)
+)
+GO
+
+CREATE TABLE Bancos (
+    codban VARCHAR(50) NOT NULL,
+    nomban VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Bancos PRIMARY KEY (codban)
+)
+GO
+
+CREATE TABLE ConItem (
+    codigo INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    cuenta VARCHAR(30) NULL DEFAULT '',
+    unineg INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    activo INT NULL DEFAULT 1,
+    CONSTRAINT PK_ConItem PRIMARY KEY (codigo)
+)
+GO
+
+CREATE TABLE conComprobantes (
+    id BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    periodo INT NULL DEFAULT 0,
+    numero BIGINT NULL DEFAULT 0,
+    linea INT NULL DEFAULT 0,
+    item INT NULL DEFAULT 0,
+    unineg INT NULL DEFAULT 0,
+    cuenta VARCHAR(30) NULL DEFAULT '',
+    debe DECIMAL(18,4) NULL DEFAULT 0,
+    haber DECIMAL(18,4) NULL DEFAULT 0
+)
+GO
+
+CREATE TABLE conUnidadNegocio (
+    idunineg INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    comentario VARCHAR(255) NULL DEFAULT '',
+    ctacontable VARCHAR(30) NULL DEFAULT '',
+    tipoAnalisis INT NULL DEFAULT 0,
+    Analisis INT NULL DEFAULT 0,
+    loging VARCHAR(20) NULL DEFAULT '',
+    logmod VARCHAR(20) NULL DEFAULT '',
+    fecing DATETIME NULL,
+    fecmod DATETIME NULL,
+    activo INT NULL DEFAULT 1,
+    CONSTRAINT PK_conUnidadNegocio PRIMARY KEY (idunineg)
+)
+GO
+
+CREATE TABLE conPlanCuentas (
+    Cuenta VARCHAR(30) NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    Naturaleza INT NULL DEFAULT 0,
+    Clase INT NULL DEFAULT 0,
+    Subclase INT NULL DEFAULT 0,
+    imputacion INT NULL DEFAULT 0,
+    Periodo INT NOT NULL,
+    marcaItem INT NULL DEFAULT 0,
+    CONSTRAINT PK_conPlanCuentas PRIMARY KEY (Periodo, Cuenta)
+)
+GO
+
+CREATE TABLE conAnalisis (
+    codigoAnalisis INT NOT NULL,
+    tipoanalisis INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_conAnalisis PRIMARY KEY (tipoanalisis, codigoAnalisis)
+)
+GO
+
+CREATE TABLE CentroCosto (
+    codcen INT NOT NULL,
+    nomcen VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_CentroCosto PRIMARY KEY (codcen)
+)
+GO
+
+CREATE TABLE Grupo1 (
+    codgru1 INT NOT NULL,
+    nomgru1 VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Grupo1 PRIMARY KEY (codgru1)
+)
+GO
+
+CREATE TABLE CobCobradores (
+    codcob INT NOT NULL,
+    nomcob VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_CobCobradores PRIMARY KEY (codcob)
+)
+GO
+
+CREATE TABLE priRegion (
+    idRegion INT NOT NULL,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_priRegion PRIMARY KEY (idRegion)
+)
+GO
+
+CREATE TABLE PriComuna (
+    IdComuna INT NOT NULL,
+    idRegion INT NULL DEFAULT 0,
+    idCiudad INT NULL DEFAULT 0,
+    descripcion VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_PriComuna PRIMARY KEY (IdComuna)
+)
+GO
+
+CREATE TABLE priSucursales (
+    codsuc BIGINT NOT NULL,
+    nomsuc VARCHAR(100) NULL DEFAULT '',
+    dirsuc VARCHAR(100) NULL DEFAULT '',
+    comsuc INT NULL DEFAULT 0,
+    codigosii VARCHAR(20) NULL DEFAULT '',
+    CONSTRAINT PK_priSucursales PRIMARY KEY (codsuc)
+)
+GO
+
+CREATE TABLE Region (
+    Id INT NOT NULL,
+    Region VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Region PRIMARY KEY (Id)
+)
+GO
+
+CREATE TABLE Ciudad (
+    Id INT NOT NULL,
+    Id_Region INT NULL DEFAULT 0,
+    Ciudad VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Ciudad PRIMARY KEY (Id)
+)
+GO
+
+CREATE TABLE Comuna (
+    Id INT NOT NULL,
+    Id_region INT NULL DEFAULT 0,
+    Id_ciudad INT NULL DEFAULT 0,
+    Comuna VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Comuna PRIMARY KEY (Id)
+)
+GO
+
+CREATE TABLE Sucursales (
+    codsuc INT NOT NULL,
+    nomsuc VARCHAR(100) NULL DEFAULT '',
+    CONSTRAINT PK_Sucursales PRIMARY KEY (codsuc)
+)
+GO
+
+CREATE TABLE Archivos (
+    Id VARCHAR(100) NOT NULL,
+    DESCRIPCION VARCHAR(100) NULL DEFAULT '',
+    Archivo VARBINARY(MAX) NULL,
+    CONSTRAINT PK_Archivos PRIMARY KEY (Id)
+)
+GO

@@ -1,0 +1,397 @@
+''' <summary>
+''' Screen shared by the inventory documents (header, detail grid, stock effect through
+''' ClsEncabezado.Grabar). Each document form only fixes its coddoc. The document shown is the one
+''' in Tag (the datos array of the report viewer, number in datos(2)) or numerodoc when abrirdoc is
+''' set; a new one takes its number from FrmNumeroCorrelativo.
+''' </summary>
+Public Class FrmDocumentoInventario
+    Inherits DevComponents.DotNetBar.Office2007Form
+
+    Protected ReadOnly coddoc As Integer
+    Private existe As Boolean
+
+    Friend WithEvents txtNuminv As TextBox
+    Friend dtpFecDoc, dtpFecVen As DateTimePicker
+    Friend CmbCodbod, CmbBoddes, CmbCodcen, CmbTipo As ComboBox
+    Friend WithEvents txtRutcte As TextBox
+    Friend txtDocref, txtGlosa As TextBox
+    Friend lblNomcte, lblTotal As Label
+    Friend WithEvents dgvDetalle As DataGridView
+    Friend WithEvents btnNuevo, btnGrabar, btnImprimir, btnAgregar, btnQuitar, btnReferencia, btnSalir As Button
+
+    Public Sub New()
+        Me.New(0)
+    End Sub
+
+    Protected Sub New(documento As Integer)
+        coddoc = documento
+        InitializeComponent()
+    End Sub
+
+    Private Sub InitializeComponent()
+        SuspendLayout()
+        Name = [GetType]().Name
+        Size = New Size(940, 580)
+        StartPosition = FormStartPosition.CenterScreen
+        Dim barra As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}
+        btnNuevo = Boton(barra, "Nuevo") : btnGrabar = Boton(barra, "Grabar") : btnImprimir = Boton(barra, "Imprimir")
+        btnAgregar = Boton(barra, "Agregar Artículos") : btnQuitar = Boton(barra, "Quitar Línea")
+        btnReferencia = Boton(barra, "Cargar Referencia") : btnSalir = Boton(barra, "Salir")
+        Dim cab As New Panel With {.Dock = DockStyle.Top, .Height = 100}
+        txtNuminv = New TextBox : Campo(cab, "Número", txtNuminv, 0, 0)
+        dtpFecDoc = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha", dtpFecDoc, 1, 0)
+        dtpFecVen = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha Entrega", dtpFecVen, 2, 0)
+        txtRutcte = New TextBox : Campo(cab, "RUT Proveedor", txtRutcte, 3, 0)
+        CmbCodbod = Combo() : Campo(cab, "Bodega", CmbCodbod, 0, 1)
+        CmbBoddes = Combo() : Campo(cab, "Bodega Destino", CmbBoddes, 1, 1)
+        CmbCodcen = Combo() : Campo(cab, "Unidad Negocio", CmbCodcen, 2, 1)
+        CmbTipo = Combo() : Campo(cab, "Tipo", CmbTipo, 3, 1)
+        txtDocref = New TextBox : Campo(cab, "Referencia N°", txtDocref, 0, 2)
+        txtGlosa = New TextBox With {.Width = 330} : Campo(cab, "Glosa", txtGlosa, 1, 2)
+        lblNomcte = New Label With {.Location = New Point(3 * 225 + 8, 26), .AutoSize = True}
+        cab.Controls.Add(lblNomcte)
+        dgvDetalle = New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersVisible = False,
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .BackgroundColor = Color.White}
+        lblTotal = New Label With {.Dock = DockStyle.Bottom, .Height = 24, .TextAlign = ContentAlignment.MiddleRight, .Font = New Font("Tahoma", 9, FontStyle.Bold)}
+        Controls.Add(dgvDetalle) : Controls.Add(lblTotal) : Controls.Add(cab) : Controls.Add(barra)
+        ResumeLayout(False)
+    End Sub
+
+    Private Shared Function Boton(barra As FlowLayoutPanel, texto As String) As Button
+        Dim b As New Button With {.Text = texto, .AutoSize = True}
+        barra.Controls.Add(b)
+        Return b
+    End Function
+
+    Private Shared Function Combo() As ComboBox
+        Return New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    End Function
+
+    ''' <summary>Label and control in a small panel of their own, so hiding the panel hides both.</summary>
+    Private Shared Sub Campo(cab As Panel, etiqueta As String, ctrl As Control, col As Integer, fila As Integer)
+        Dim p As New Panel With {.Location = New Point(col * 225 + 4, fila * 30 + 4), .Size = New Size(If(ctrl.Width > 200, 440, 222), 26)}
+        p.Controls.Add(New Label With {.Text = etiqueta, .Location = New Point(0, 4), .Width = 92})
+        ctrl.Location = New Point(94, 1)
+        If ctrl.Width <= 200 Then ctrl.Width = 122
+        p.Controls.Add(ctrl)
+        cab.Controls.Add(p)
+    End Sub
+
+    Private Sub FrmDocumentoInventario_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim titulos() As String = {"DOCUMENTO", "RECEPCIÓN DE COMPRA", "CONSUMO", "TRASPASO", "RECEPCIÓN INTERNA", "", "ORDEN DE COMPRA", "", "SOLICITUD"}
+        Text = If(coddoc > 0 AndAlso coddoc < titulos.Length, titulos(coddoc), titulos(0))
+        txtRutcte.Parent.Visible = (coddoc = 1 OrElse coddoc = 6)
+        CmbBoddes.Parent.Visible = (coddoc = 3)
+        dtpFecVen.Parent.Visible = (coddoc = 6 OrElse coddoc = 8)
+        CmbTipo.Parent.Visible = (coddoc = 8)
+        CmbCodcen.Parent.Visible = (coddoc <> 1 AndAlso coddoc <> 3)
+        txtDocref.Parent.Visible = (coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 6)
+        btnReferencia.Visible = txtDocref.Parent.Visible
+        Try
+            Dim bod As DataTable = SqlTabla(StrCon, "SELECT codbod, nombod FROM InvBodega ORDER BY codbod")
+            Enlaza(CmbCodbod, bod, "codbod", "nombod")
+            Enlaza(CmbBoddes, bod.Copy, "codbod", "nombod")
+            Dim cen As DataTable = SqlTabla(StrCon, "SELECT idunineg, descripcion FROM conUnidadNegocio WHERE activo = 1 ORDER BY descripcion")
+            Dim ninguna As DataRow = cen.NewRow
+            ninguna("idunineg") = 0 : ninguna("descripcion") = "(NINGUNA)"
+            cen.Rows.InsertAt(ninguna, 0)
+            Enlaza(CmbCodcen, cen, "idunineg", "descripcion")
+            Dim tipos As New DataTable
+            tipos.Columns.Add("tipo", GetType(Integer)) : tipos.Columns.Add("nombre")
+            tipos.Rows.Add(1, "INSUMO/MP") : tipos.Rows.Add(2, "ABASTECIMIENTO")
+            Enlaza(CmbTipo, tipos, "tipo", "nombre")
+        Catch ex As Exception
+            Log(dirdellog, "ERROR – Al Cargar Listas " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
+        End Try
+        Dim numero As String = ""
+        If TypeOf Tag Is String() Then
+            numero = CType(Tag, String())(2)
+        ElseIf abrirdoc AndAlso Not String.IsNullOrEmpty(numerodoc) Then
+            numero = numerodoc
+        End If
+        abrirdoc = False
+        Limpiar()
+        If Not String.IsNullOrEmpty(numero) Then Abrir(numero)
+    End Sub
+
+    Private Shared Sub Enlaza(cmb As ComboBox, t As DataTable, valor As String, texto As String)
+        cmb.DataSource = t : cmb.DisplayMember = texto : cmb.ValueMember = valor
+    End Sub
+
+    Private Shared Sub Selecciona(cmb As ComboBox, valor As String)
+        Dim t As DataTable = TryCast(cmb.DataSource, DataTable)
+        If t Is Nothing Then Exit Sub
+        For i As Integer = 0 To t.Rows.Count - 1
+            If t.Rows(i)(cmb.ValueMember).ToString = valor Then cmb.SelectedIndex = i : Exit Sub
+        Next
+    End Sub
+
+    Private Shared Function Valor(cmb As ComboBox) As Integer
+        Return CInt(Num(cmb.SelectedValue))
+    End Function
+
+    Private Function Detalle() As DataTable
+        Return CType(dgvDetalle.DataSource, DataTable)
+    End Function
+
+    Private Sub Limpiar()
+        existe = False
+        txtNuminv.Text = "" : txtRutcte.Text = "" : lblNomcte.Text = "" : txtDocref.Text = "" : txtGlosa.Text = ""
+        dtpFecDoc.Value = Today : dtpFecVen.Value = Today
+        If CmbCodcen.Items.Count > 0 Then CmbCodcen.SelectedIndex = 0
+        dgvDetalle.DataSource = ClsEncabezado.TablaDetalle()
+        TotalesdedeLookup()
+    End Sub
+
+    ''' <summary>Shows stored document numero; an unknown number leaves the screen as it was.</summary>
+    Private Sub Abrir(numero As String)
+        Dim enc As New ClsEncabezado(StrCon) With {.coddoc = CStr(coddoc), .numinv = numero}
+        If Not enc.Leer Then
+            Alerta_Msgbox("Documento N° " & numero & " no existe", "Alerta")
+            Exit Sub
+        End If
+        txtNuminv.Text = enc.numinv
+        If IsDate(enc.fecdoc) Then dtpFecDoc.Value = CDate(enc.fecdoc)
+        If IsDate(enc.fecven) Then dtpFecVen.Value = CDate(enc.fecven)
+        txtRutcte.Text = If(enc.rutcte = "0", "", enc.rutcte)
+        MuestraProveedor()
+        Selecciona(CmbCodbod, enc.codbod) : Selecciona(CmbBoddes, enc.boddes)
+        Selecciona(CmbCodcen, enc.codcen) : Selecciona(CmbTipo, enc.tipo)
+        txtDocref.Text = If(enc.docref1 = "0", "", enc.docref1)
+        txtGlosa.Text = enc.glosa
+        dgvDetalle.DataSource = enc.LeerDetalle()
+        existe = True
+        TotalesdedeLookup()
+    End Sub
+
+    ''' <summary>Asks the new number; False when cancelled.</summary>
+    Private Function PideNumero() As Boolean
+        codigodoc = CStr(coddoc)
+        folio = ""
+        Dim f As New FrmNumeroCorrelativo
+        f.ShowDialog(Me)
+        If String.IsNullOrEmpty(folio) Then Return False
+        txtNuminv.Text = folio
+        existe = False
+        Return True
+    End Function
+
+    Private Sub MuestraProveedor()
+        lblNomcte.Text = ""
+        If Num(txtRutcte.Text) = 0 Then Exit Sub
+        Try
+            Dim v As Object = SqlValor(StrCon, "SELECT nomcte FROM conCtacte WHERE rutcte = @rutcte", "@rutcte", CInt(Num(txtRutcte.Text)))
+            lblNomcte.Text = If(v Is Nothing, "NO EXISTE", v.ToString.Trim)
+        Catch ex As Exception
+            Log(dirdellog, "ERROR – Al Leer Proveedor " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub txtRutcte_Leave(sender As Object, e As EventArgs) Handles txtRutcte.Leave
+        MuestraProveedor()
+    End Sub
+
+    Private Sub txtNuminv_KeyDown(sender As Object, e As KeyEventArgs) Handles txtNuminv.KeyDown
+        If e.KeyCode = Keys.Enter AndAlso IsNumeric(txtNuminv.Text) Then Abrir(txtNuminv.Text.Trim)
+    End Sub
+
+    ''' <summary>Renumbers the lines, recomputes line totals and the document total.</summary>
+    Public Sub TotalesdedeLookup()
+        Dim t As DataTable = Detalle()
+        If t Is Nothing Then Exit Sub
+        Dim n As Integer = 0
+        Dim suma As Decimal = 0
+        For Each r As DataRow In t.Rows
+            If r.RowState = DataRowState.Deleted Then Continue For
+            n += 1
+            r("numlin") = n
+            r("pretot") = Math.Round(Num(r("cantidad")) * Num(r("preuni")), 2)
+            suma += CDec(r("pretot"))
+        Next
+        lblTotal.Text = "Líneas: " & n & "     Total: " & suma.ToString("N0") & "  "
+        FormatoGrilla()
+    End Sub
+
+    ''' <summary>Writes back the line extras edited in FrmAdicional_LineaDetalleOC (adicional_detalle).</summary>
+    Public Sub actualiza_linea(actualizar As Boolean)
+        If Not actualizar OrElse Not adicional_detalle.ContainsKey("row") Then Exit Sub
+        Dim i As Integer = CInt(Num(adicional_detalle("row")))
+        If i < 0 OrElse i >= dgvDetalle.Rows.Count Then Exit Sub
+        Dim r As DataRow = CType(dgvDetalle.Rows(i).DataBoundItem, DataRowView).Row
+        For Each c As String In {"codcen", "item", "unialt"}
+            If adicional_detalle.ContainsKey(c) Then r(c) = CInt(Num(adicional_detalle(c)))
+        Next
+        If adicional_detalle.ContainsKey("canalt") Then r("cantidadalt") = Num(adicional_detalle("canalt"))
+        TotalesdedeLookup()
+    End Sub
+
+    Private Sub FormatoGrilla()
+        Dim titulos As New Dictionary(Of String, String) From {{"numlin", "N°"}, {"codbus", "Código"}, {"nomart", "Descripción"}, {"abruni", "Unidad"}, {"cantidad", "Cantidad"}, {"preuni", "Precio Unit."}, {"pretot", "Total"}}
+        If coddoc = 6 Then titulos.Add("fecent", "Entrega")
+        If coddoc = 6 OrElse coddoc = 8 Then titulos.Add("salcan", "Saldo")
+        If coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 6 Then titulos.Add("docref1", "Referencia")
+        For Each c As DataGridViewColumn In dgvDetalle.Columns
+            c.Visible = titulos.ContainsKey(c.Name)
+            If c.Visible Then c.HeaderText = titulos(c.Name)
+            c.ReadOnly = Not {"codbus", "cantidad", "preuni", "fecent"}.Contains(c.Name)
+            If c.Name = "nomart" Then c.FillWeight = 300
+        Next
+    End Sub
+
+    Private Sub dgvDetalle_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgvDetalle.DataBindingComplete
+        FormatoGrilla()
+    End Sub
+
+    Private Sub dgvDetalle_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellEndEdit
+        Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
+        If dgvDetalle.Columns(e.ColumnIndex).Name = "codbus" Then DatosArticulo(r, r("codbus").ToString.Trim)
+        BeginInvoke(New MethodInvoker(AddressOf TotalesdedeLookup))
+    End Sub
+
+    Private Sub dgvDetalle_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgvDetalle.DataError
+        e.Cancel = True
+    End Sub
+
+    ''' <summary>Fills name, unit and codes of the line from InvArticulos; False when the code is unknown.</summary>
+    Private Function DatosArticulo(r As DataRow, codbus As String) As Boolean
+        Dim t As DataTable = SqlTabla(StrCon, "SELECT a.codbus, a.nomart, a.coduni, a.codfam, a.codsub, a.codart, u.abruni FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE a.codbus = @codbus OR a.codalt = @codbus", "@codbus", codbus)
+        If t.Rows.Count = 0 Then
+            Alerta_Msgbox("Artículo " & codbus & " no existe", "Alerta")
+            r("nomart") = "" : Return False
+        End If
+        For Each c As String In {"codbus", "nomart", "coduni", "codfam", "codsub", "codart", "abruni"}
+            r(c) = t.Rows(0)(c)
+        Next
+        If IsDBNull(r("cantidad")) Then r("cantidad") = 1
+        If IsDBNull(r("preuni")) Then r("preuni") = 0
+        If IsDBNull(r("codbod")) Then r("codbod") = Valor(CmbCodbod)
+        If IsDBNull(r("fecent")) Then r("fecent") = dtpFecVen.Value.ToShortDateString
+        Return True
+    End Function
+
+    Private Sub btnNuevo_Click(sender As Object, e As EventArgs) Handles btnNuevo.Click
+        Limpiar()
+        PideNumero()
+    End Sub
+
+    Private Sub btnAgregar_Click(sender As Object, e As EventArgs) Handles btnAgregar.Click
+        codigobod = CStr(Valor(CmbCodbod))
+        codigobus = ""
+        Dim ayu As New AyuConsultaArticulos With {.frmorigen = Me, .Grillaorigen = dgvDetalle, .lookup = True}
+        ayu.ShowDialog(Me)
+        If Not String.IsNullOrEmpty(codigobus) Then
+            Dim r As DataRow = Detalle().NewRow
+            If DatosArticulo(r, codigobus) Then Detalle().Rows.Add(r)
+        End If
+        codigobus = ""
+        TotalesdedeLookup()
+    End Sub
+
+    Private Sub btnQuitar_Click(sender As Object, e As EventArgs) Handles btnQuitar.Click
+        If dgvDetalle.CurrentRow Is Nothing Then Exit Sub
+        CType(dgvDetalle.CurrentRow.DataBoundItem, DataRowView).Row.Delete()
+        Detalle().AcceptChanges()
+        TotalesdedeLookup()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the pending lines (salcan &gt; 0) of the referenced purchase order (receipt) or request
+    ''' (consumption, purchase order; picked in ayuSolicitudes when no number is typed).
+    ''' </summary>
+    Private Sub btnReferencia_Click(sender As Object, e As EventArgs) Handles btnReferencia.Click
+        Dim refdoc As Integer = If(coddoc = 1, 6, 8)
+        If txtDocref.Text.Trim = "" AndAlso refdoc = 8 Then
+            retornoInteger = 0
+            Dim ayu As New ayuSolicitudes With {.Tag = New String() {If(coddoc = 2, "1", "2"), "", "0", "0"}}
+            ayu.ShowDialog(Me)
+            If retornoInteger = 0 Then Exit Sub
+            txtDocref.Text = retornoInteger.ToString
+        End If
+        If Not IsNumeric(txtDocref.Text) Then Exit Sub
+        Try
+            Dim t As DataTable = SqlTabla(StrCon, "SELECT d.numlin, d.codbus, d.nomart, d.coduni, d.salcan, d.preuni, d.codcen, d.item, d.fecent, u.abruni FROM invDetalle d LEFT JOIN InvUnidadMedida u ON u.coduni = d.coduni WHERE d.coddoc = @coddoc AND d.numinv = @numinv AND d.salcan > 0 ORDER BY d.numlin",
+                "@coddoc", refdoc, "@numinv", CLng(txtDocref.Text))
+            If t.Rows.Count = 0 Then
+                Alerta_Msgbox("El documento de referencia no existe o no tiene saldo pendiente", "Alerta")
+                Exit Sub
+            End If
+            Dim det As DataTable = Detalle()
+            For Each l As DataRow In t.Rows
+                Dim r As DataRow = det.NewRow
+                For Each c As String In {"codbus", "nomart", "coduni", "preuni", "codcen", "item", "abruni"}
+                    r(c) = l(c)
+                Next
+                r("cantidad") = l("salcan") : r("fecent") = Txt(l, "fecent")
+                r("codbod") = Valor(CmbCodbod) : r("tipref1") = refdoc
+                r("docref1") = CLng(txtDocref.Text) : r("numlinorden") = l("numlin")
+                det.Rows.Add(r)
+            Next
+            TotalesdedeLookup()
+        Catch ex As Exception
+            Log(dirdellog, "ERROR – Al Cargar Referencia " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>Line extras of orders and requests (unit, business unit, item, alternate quantity).</summary>
+    Private Sub dgvDetalle_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellDoubleClick
+        If e.RowIndex < 0 OrElse (coddoc <> 6 AndAlso coddoc <> 8) Then Exit Sub
+        If dgvDetalle.Columns(e.ColumnIndex).ReadOnly = False Then Exit Sub
+        Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
+        adicional_detalle.Clear()
+        adicional_detalle("row") = e.RowIndex.ToString
+        For Each c As String In {"codbus", "cantidad", "preuni", "codcen", "item", "unialt"}
+            adicional_detalle(c) = Num(r(c)).ToString
+        Next
+        adicional_detalle("canalt") = Num(r("cantidadalt")).ToString
+        For Each c As String In {"porcdescuento", "descuento", "porcadicional", "adicional", "codana", "tip_impadi"}
+            adicional_detalle(c) = "0"
+        Next
+        adicional_detalle("max_descuento") = "100"
+        Dim f As New FrmAdicional_LineaDetalleOC
+        f.ShowDialog(Me)
+        actualiza_linea(True)
+    End Sub
+
+    Private Sub btnGrabar_Click(sender As Object, e As EventArgs) Handles btnGrabar.Click
+        dgvDetalle.EndEdit()
+        TotalesdedeLookup()
+        Dim lineas As Integer = 0
+        For Each r As DataRow In Detalle().Rows
+            If r.RowState <> DataRowState.Deleted AndAlso r("codbus").ToString.Trim <> "" Then lineas += 1
+        Next
+        If lineas = 0 Then Alerta_Msgbox("El documento no tiene líneas", "Alerta") : Exit Sub
+        If Valor(CmbCodbod) = 0 Then Alerta_Msgbox("Debe indicar la bodega", "Alerta") : Exit Sub
+        If coddoc = 3 AndAlso (Valor(CmbBoddes) = 0 OrElse Valor(CmbBoddes) = Valor(CmbCodbod)) Then
+            Alerta_Msgbox("La bodega de destino debe ser distinta de la de origen", "Alerta") : Exit Sub
+        End If
+        If (coddoc = 1 OrElse coddoc = 6) AndAlso Num(txtRutcte.Text) = 0 Then Alerta_Msgbox("Debe indicar el proveedor", "Alerta") : Exit Sub
+        If txtNuminv.Text.Trim = "" AndAlso Not PideNumero() Then Exit Sub
+        Dim enc As New ClsEncabezado(StrCon) With {.coddoc = CStr(coddoc), .numinv = txtNuminv.Text.Trim,
+            .fecdoc = dtpFecDoc.Value.ToShortDateString, .rutcte = CStr(Num(txtRutcte.Text)), .codbod = CStr(Valor(CmbCodbod)),
+            .boddes = CStr(If(coddoc = 3, Valor(CmbBoddes), 0)), .codcen = CStr(Valor(CmbCodcen)), .glosa = txtGlosa.Text.Trim}
+        If dtpFecVen.Parent.Visible Then enc.fecven = dtpFecVen.Value.ToShortDateString
+        If coddoc = 8 Then
+            enc.tipo = CStr(Math.Max(1, Valor(CmbTipo)))
+            Dim par As New ParametrosInv(StrCon)
+            enc.aprobacion = If(par.Leer AndAlso par.aprobaciones = 1, "0", "1")
+        End If
+        If Num(txtDocref.Text) > 0 Then
+            enc.docref1 = CStr(CLng(Num(txtDocref.Text)))
+            enc.tipref1 = If(coddoc = 1, "6", "8")
+        End If
+        If enc.Grabar(Detalle()) Then
+            existe = True
+            Abrir(enc.numinv)
+            Mensaje_Balloom(Me, "Notificación", Text & " N° " & enc.numinv & " grabado", 5, 1)
+        End If
+    End Sub
+
+    Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
+        If Not existe Then Alerta_Msgbox("Debe grabar el documento antes de imprimirlo", "Alerta") : Exit Sub
+        Imprimir_Documentos(False, coddoc, CLng(txtNuminv.Text))
+    End Sub
+
+    Private Sub btnSalir_Click(sender As Object, e As EventArgs) Handles btnSalir.Click
+        Close()
+    End Sub
+End Class
