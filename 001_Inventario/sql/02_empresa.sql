@@ -1217,6 +1217,24 @@ CREATE TABLE venEncabezado (
     logmod VARCHAR(20) NULL DEFAULT '',
     fecing DATETIME NULL,
     fecmod DATETIME NULL,
+    numinvfin BIGINT NULL DEFAULT 0,
+    exento DECIMAL(18,4) NULL DEFAULT 0,
+    codpag INT NULL DEFAULT 0,
+    codlis INT NULL DEFAULT 0,
+    maniva INT NULL DEFAULT 1,
+    descuentos DECIMAL(18,4) NULL DEFAULT 0,
+    tipref1 INT NULL DEFAULT 0,
+    tipref2 INT NULL DEFAULT 0,
+    tipref3 INT NULL DEFAULT 0,
+    docref1 BIGINT NULL DEFAULT 0,
+    docref2 BIGINT NULL DEFAULT 0,
+    docref3 BIGINT NULL DEFAULT 0,
+    fecref1 DATETIME NULL,
+    fecref2 DATETIME NULL,
+    fecref3 DATETIME NULL,
+    codmot INT NULL DEFAULT 0,
+    motivo VARCHAR(100) NULL DEFAULT '',
+    coment1 VARCHAR(250) NULL DEFAULT '',
     CONSTRAINT PK_venEncabezado PRIMARY KEY (grudoc, coddoc, numinv)
 )
 GO
@@ -1230,7 +1248,35 @@ CREATE TABLE venDetalle (
     cantidad DECIMAL(18,4) NULL DEFAULT 0,
     preuni DECIMAL(18,4) NULL DEFAULT 0,
     pretot DECIMAL(18,4) NULL DEFAULT 0,
+    nomart VARCHAR(100) NULL DEFAULT '',
+    glolin VARCHAR(250) NULL DEFAULT '',
+    porcdescuento DECIMAL(18,4) NULL DEFAULT 0,
+    descuento DECIMAL(18,4) NULL DEFAULT 0,
+    porcadicional DECIMAL(18,4) NULL DEFAULT 0,
+    adicional DECIMAL(18,4) NULL DEFAULT 0,
+    canalt DECIMAL(18,4) NULL DEFAULT 0,
+    tip_impadi INT NULL DEFAULT 0,
+    codana INT NULL DEFAULT 0,
+    codcen INT NULL DEFAULT 0,
+    exento INT NULL DEFAULT 0,
     CONSTRAINT PK_venDetalle PRIMARY KEY (grudoc, coddoc, numinv, numlin)
+)
+GO
+
+CREATE TABLE VenDocumentos (
+    grudoc INT NOT NULL,
+    coddoc INT NOT NULL,
+    nombre VARCHAR(100) NULL DEFAULT '',
+    codsii INT NULL DEFAULT 0,
+    folio BIGINT NULL DEFAULT 0,
+    CONSTRAINT PK_VenDocumentos PRIMARY KEY (grudoc, coddoc)
+)
+GO
+
+CREATE TABLE conParametros (
+    largo_cla INT NULL DEFAULT 2,
+    largo_sub INT NULL DEFAULT 2,
+    largo_cta INT NULL DEFAULT 3
 )
 GO
 

@@ -97,3 +97,13 @@ GO
 INSERT INTO Usuarios (login, nomusu, cargo, codcen, perfil, perfilven, clave)
 VALUES ('admin', 'ADMINISTRADOR', 'ADMINISTRADOR', '0', 'ADMIN', 'ADMIN', 'admin')
 GO
+
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 33, 'FACTURA ELECTRONICA', 33, 0)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 34, 'FACTURA EXENTA ELECTRONICA', 34, 0)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 39, 'BOLETA ELECTRONICA', 39, 0)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 61, 'NOTA DE CREDITO ELECTRONICA', 61, 0)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (50, 52, 'GUIA DE DESPACHO ELECTRONICA', 52, 0)
+GO
+
+INSERT INTO conParametros (largo_cla, largo_sub, largo_cta) VALUES (2, 2, 3)
+GO

@@ -23,16 +23,64 @@ Public Class FrmMenuPrincipal
 
         Dim abastecimiento = Grupo("Abastecimiento", "nodo001")
         Opcion(abastecimiento, "Archivo de Proveedores", "nodo002", Sub() Abrir(New FrmProveedores))
+        Opcion(abastecimiento, "Orden de Compra", "nodo008", Sub() Abrir(New FrmOrdendeCompra))
+        Opcion(abastecimiento, "Generar Orden de Compra", "nodo010", Sub() Abrir(FrmGenerarOC))
+        Opcion(abastecimiento, "Requisición de Materiales", "nodo014", Sub() Abrir(New FrmSolicitud))
+
+        Dim inventario = Grupo("Inventario", "nodo020")
+        Opcion(inventario, "Artículos", "nodo021", Sub() Abrir(FrmMaestroArticulos))
+        Opcion(inventario, "Unidades de Medida", "nodo028", Sub() Abrir(New FrmUnidades))
+        Opcion(inventario, "Ubicaciones de Almacén", "nodo035", Sub() Abrir(New FrmBodegas))
+        Opcion(inventario, "Sublíneas", "nodo041", Sub() Abrir(New FrmSubFamilias))
+        Opcion(inventario, "Provisión Salidas", "nodo048", Sub() Abrir(New FrmConsumo))
+        Opcion(inventario, "Provisión Entradas", "nodo055", Sub() Abrir(New FrmEntrada))
+        Opcion(inventario, "Inventario Físico", "nodo062", Sub() Abrir(New FrmTomaInventario))
+        Opcion(inventario, "Movimientos Internos", "nodo069", Sub() Abrir(New FrmTraspaso))
+        Opcion(inventario, "Devoluciones", "nodo069", Sub() Abrir(New FrmDevolucion))
+
+        Dim costos = Grupo("Costos", "nodo078")
+        Opcion(costos, "Cálculo de Costos", "nodo080", Sub() Abrir(FrmCalculoCostos))
+        Opcion(costos, "Corrección Monetaria", "nodo099", Sub() Abrir(FrmCorrecionMonetaria))
+
+        Dim ventas = Grupo("Ventas", "")
+        Opcion(ventas, "Documentos de Venta", "", Sub() Abrir(FrmDocumentos))
+        Opcion(ventas, "Clientes", "", Sub() Abrir(New FrmClientes))
 
         Dim informes = Grupo("Informes", "nodo020")
+        Opcion(informes, "Auxiliar de Existencia", "", Sub() Abrir(New FrmImpAuxiliarExistencia))
+        Opcion(informes, "Stock por Bodega", "", Sub() Abrir(FrmStockBodega))
+        Opcion(informes, "Stock Crítico", "", Sub() Abrir(FrmStockCritico))
+        Opcion(informes, "Stock Valorizado", "", Sub() Abrir(FrmStockValorizado))
+        Opcion(informes, "Stock de Componentes", "", Sub() Abrir(FrmStockComponentes))
+        Opcion(informes, "Stock por Bodegas", "", Sub() Informe(17))
+        Opcion(informes, "Stock Negativo", "", Sub() Informe(19))
+        Opcion(informes, "Entradas / Pendiente Orden de Compra", "", Sub() Abrir(FrmEntradasCompra))
+        Opcion(informes, "Ranking Proveedores", "", Sub() Informe(4))
+        Opcion(informes, "Compras Mensuales", "", Sub() Informe(5))
+        Opcion(informes, "Entregas por Solicitud", "", Sub() Abrir(FrmInformeSolicitud))
+        Opcion(informes, "Consumos", "", Sub() Abrir(FrmInformeConsumos))
+        Opcion(informes, "Recepciones de Compras e Internas", "", Sub() Abrir(FrmInformeEntrada))
+        Opcion(informes, "Informe de Recepciones", "", Sub() Abrir(FrmInformeDeRecepciones))
+        Opcion(informes, "Guías de Despacho", "", Sub() Abrir(FrmInformeGuias))
+        Opcion(informes, "Toma de Inventario", "", Sub() Abrir(FrmInformeToma))
+        Dim listados = Opcion(informes, "Listados", "", Sub()
+                                                          End Sub)
+        Dim nombres() As String = {"Artículos", "Pendiente Orden de Compra", "Entregas por Solicitud", "Ranking Proveedores",
+                                   "Compras Mensuales", "Consumos", "Orden de Compra", "Auxiliar de Existencia", "Stock", "Recepciones"}
+        For n As Integer = 1 To nombres.Length
+            Dim numero As Integer = n
+            Opcion(listados, nombres(n - 1), "", Sub() Listado(numero))
+        Next
 
         Dim administracion = Grupo("Administración", "nodo082")
+        Opcion(administracion, "Usuarios", "nodo082", Sub() Abrir(FrmUsuarios))
+        Opcion(administracion, "Perfiles", "nodo109", Sub() Abrir(New FrmPerfiles))
 
         Dim utilidades = Grupo("Utilidades", "")
-        Opcion(utilidades, "Clientes", "", Sub() Abrir(New FrmClientes))
         Opcion(utilidades, "Impresora", "", Sub() Abrir(New FrmImpresoras))
         Opcion(utilidades, "Diseño de Documentos", "", Sub() Abrir(New FrmDiseñadorDocumentos))
         Opcion(utilidades, "Archivos", "", Sub() Abrir(New FrmArchivos))
+        Opcion(utilidades, "Imágenes de Artículos", "", Sub() Abrir(New FrmPruebaImagenes))
         Opcion(utilidades, "Salir", "", Sub() Close())
     End Sub
 
@@ -93,6 +141,9 @@ Public Class FrmMenuPrincipal
     ''' Opens a sales document of this application by its number.
     ''' </summary>
     Public Sub abrirDocumento(ByVal coddoc As String, ByVal grudoc As String, ByVal numinv As String)
+        FrmDocumentos.Show()
+        FrmDocumentos.Activate()
+        FrmDocumentos.AbrirDocumento(grudoc, coddoc, numinv)
     End Sub
 
 End Class

@@ -38,7 +38,7 @@ Module Inicio
         permisos.LeerPermisos()
         Insertar_Log(True)
 
-        mdlEmpresa.Actualizar(Val(rutempresa))
+        My.DTE.Estructuras.Empresa.mdlEmpresa.Actualizar(Val(rutempresa))
         Dim parametros As New ParametrosInv(StrCon)
         parametros.Leer()
         FrmMenuPrincipal.unRegistro = New Registro(StrCon)

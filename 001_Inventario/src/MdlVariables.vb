@@ -21,7 +21,7 @@ Module MdlVariables
 
     Public cantidadQuiebre As Integer
 
-    Private msgusr As String
+    Public msgusr As String
 
     Public dirini As String = My.Application.Info.DirectoryPath + "\config.ini" 'path del archivo de config
     Public dirdellog As String = My.Application.Info.DirectoryPath + "\log\Inventario_Log.txt" ' directorio de log de errores

@@ -442,7 +442,6 @@ Public Class Proveedores
             sql &= "        ," & Literal(_faxcte1)
             sql &= "        ," & Literal(_ciudad)
             sql &= ")"
-            _bd.EjecutarSQL(sql, False, True)
         End If
 
         _bd.EjecutarSQL(sql, False, True)

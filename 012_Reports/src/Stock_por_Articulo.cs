@@ -13,13 +13,8 @@ namespace Reports
     /// assigned before rendering, because the SQL command handlers read them when the data sources
     /// are prepared.
     /// </summary>
-    public class Stock_por_Articulo : Stimulsoft.Report.StiReport
+    public partial class Stock_por_Articulo : Stimulsoft.Report.StiReport
     {
-		public string RutEmpresa;
-        public int SoloSaldo;
-        public Stock_por_Articulo.sp_Registro_SelDataSource sp_Registro_Sel;
-        public Stock_por_Articulo.sp_invStock_CriticoDataSource sp_invStock_Critico;
-
       /// <summary>
       /// This handler rebuilds the registry query from the current RutEmpresa. The company header
       /// therefore always matches the value set before rendering.

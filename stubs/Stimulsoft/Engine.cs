@@ -29,6 +29,7 @@ namespace Stimulsoft.Report
         readonly StiReport report;
         readonly List<StiDataSource> extraSources = new List<StiDataSource>();
         readonly Dictionary<StiSimpleText, List<StiText>> pending = new Dictionary<StiSimpleText, List<StiText>>();
+        readonly Dictionary<StiSimpleText, StiGetValue> finals = new Dictionary<StiSimpleText, StiGetValue>();
         readonly List<KeyValuePair<StiText, string>> lateExpressions = new List<KeyValuePair<StiText, string>>();
         StiPage design, current;
         List<Block> blocks;
@@ -73,7 +74,8 @@ namespace Stimulsoft.Report
         /// <summary>Applies the final text to the copies printed with StoreToPrinted since the last call.</summary>
         public void SetText(StiSimpleText text, StiGetValue getValue)
         {
-            if (!pending.TryGetValue(text, out var list) || list.Count == 0) return;
+            // A total set before its band prints (a summary after its data band) fills the copy printed later.
+            if (!pending.TryGetValue(text, out var list) || list.Count == 0) { finals[text] = getValue; return; }
             int saved = report.PageNumber;
             foreach (var copy in list) { report.PageNumber = copy.PageNumber; copy.TextValue = getValue(copy); }
             report.PageNumber = saved;
@@ -120,11 +122,13 @@ namespace Stimulsoft.Report
                 if (c is StiHeaderBand || c is StiGroupHeaderBand) before.Add((StiBand)c);
                 else if (c is StiDataBand d)
                 {
-                    last = new Block { Data = d };
-                    last.Headers.AddRange(before.OfType<StiHeaderBand>());
-                    last.Groups.AddRange(before.OfType<StiGroupHeaderBand>());
+                    var block = new Block { Data = d };
+                    block.Headers.AddRange(before.OfType<StiHeaderBand>());
+                    block.Groups.AddRange(before.OfType<StiGroupHeaderBand>());
                     before.Clear();
-                    result.Add(last);
+                    result.Add(block);
+                    // An empty band with no source does not take the footers that follow it.
+                    if (!string.IsNullOrEmpty(d.DataSourceName) || d.Components.Count > 0 || last == null) last = block;
                 }
                 else if (last != null && before.Count == 0 && c is StiGroupFooterBand gf) last.GroupFooters.Add(gf);
                 else if (last != null && before.Count == 0 && c is StiFooterBand f) last.Footers.Add(f);
@@ -299,7 +303,8 @@ namespace Stimulsoft.Report
                 HorAlignment = st?.HorAlignment ?? default, VertAlignment = st?.VertAlignment ?? default,
             };
             current.Components.Add(copy);
-            if (store)
+            if (store && finals.TryGetValue(t, out var final)) { finals.Remove(t); copy.TextValue = copy.Text = final(copy); }
+            else if (store)
             {
                 if (!pending.TryGetValue(t, out var list)) pending[t] = list = new List<StiText>();
                 list.Add(copy);

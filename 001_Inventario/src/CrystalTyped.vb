@@ -1,0 +1,147 @@
+Imports System.IO
+Imports CrystalDecisions.CrystalReports.Engine
+
+' The typed Crystal reports of the program, one class per .rpt, each naming its report in
+' ResourceName. The .rpt layouts are not part of the sources; the classes carry the names the
+' cached report components (CachedCrp*.vb, CRYSTAL.vb, _CrystalReports.vb) build.
+
+''' <summary>Base of the typed reports: ResourceName is the class name plus ".rpt".</summary>
+Public MustInherit Class InformeCrystal
+    Inherits ReportClass
+
+    Public Overrides Property ResourceName As String
+        Get
+            Return Me.GetType().Name & ".rpt"
+        End Get
+        Set(value As String)
+        End Set
+    End Property
+
+    ''' <summary>Loads the .rpt at a Windows-style path (backslashes, any letter case) here too.</summary>
+    Public Shadows Sub Load(filename As String)
+        MyBase.Load(RutaLocal(filename))
+    End Sub
+
+    ''' <summary>
+    ''' The path as this file system spells it: "\" read as a separator and each part matched
+    ''' without regard to case when it is not found as written.
+    ''' </summary>
+    Public Shared Function RutaLocal(ruta As String) As String
+        If String.IsNullOrEmpty(ruta) OrElse File.Exists(ruta) OrElse Path.DirectorySeparatorChar = "\"c Then Return ruta
+        Dim partes As String() = ruta.Replace("\"c, "/"c).Split("/"c)
+        Dim actual As String = If(partes(0) = "", "/", partes(0))
+        For i As Integer = 1 To partes.Length - 1
+            If partes(i) = "" Then Continue For
+            Dim siguiente As String = Path.Combine(actual, partes(i))
+            If Not File.Exists(siguiente) AndAlso Not Directory.Exists(siguiente) AndAlso Directory.Exists(actual) Then
+                Dim parte As String = partes(i)
+                Dim igual As String = Directory.GetFileSystemEntries(actual).FirstOrDefault(Function(x) String.Equals(Path.GetFileName(x), parte, StringComparison.OrdinalIgnoreCase))
+                If igual IsNot Nothing Then siguiente = igual
+            End If
+            actual = siguiente
+        Next
+        Return actual
+    End Function
+End Class
+
+Public Class CrpConsumo
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpDevolucion
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpEntrada
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpEstNegocio
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpGuias
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaArticulos
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaBodega
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaCentroCosto
+    Inherits InformeCrystal
+End Class
+
+Public Class crpListadoBancos
+    Inherits InformeCrystal
+End Class
+
+Public Class crpListadoMonedas
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListadoUnidadesMed
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaFormasPago
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaProveedores
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaSubFamilia
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpListaUsuario
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpOrden
+    Inherits InformeCrystal
+End Class
+
+Public Class CrpSolicitud
+    Inherits InformeCrystal
+End Class
+
+''' <summary>
+''' Articles with their images (FrmPruebaImagenes), loaded from informes\Articulos_mas_imagenes.rpt
+''' beside the program. Its tables: sp_Registro_Sel;1 (company, ALREMEX) and InvArticulos.
+''' </summary>
+Public Class Articulos_mas_imagenes
+    Inherits InformeCrystal
+
+    Public Sub New()
+        Database.Tables.Add("sp_Registro_Sel;1")
+        Database.Tables.Add("InvArticulos")
+    End Sub
+End Class
+
+''' <summary>Window that shows one Crystal report in crvInforme.</summary>
+Public Class FrmCrystalReport
+    Inherits Form
+
+    Friend WithEvents crvInforme As CrystalDecisions.Windows.Forms.CrystalReportViewer
+
+    Public Sub New()
+        crvInforme = New CrystalDecisions.Windows.Forms.CrystalReportViewer()
+        SuspendLayout()
+        crvInforme.Dock = DockStyle.Fill
+        crvInforme.Name = "crvInforme"
+        Controls.Add(crvInforme)
+        ClientSize = New Size(900, 600)
+        Name = "FrmCrystalReport"
+        StartPosition = FormStartPosition.CenterScreen
+        WindowState = FormWindowState.Maximized
+        Text = "Informe"
+        ResumeLayout(False)
+    End Sub
+End Class

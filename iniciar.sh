@@ -1,0 +1,25 @@
+#!/usr/bin/env bash
+# Starts the program with its stand-ins: builds it, starts the SQL Server stand-in (loading the
+# database scripts into a new data folder) and the S3 stand-in unless they already listen on the
+# ports config.ini names, then runs Inventario.exe under Mono.
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build Enterprise.sln -nologo -v q
+ini=001_Inventario/config.ini
+escucha() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
+esperar() { for i in $(seq 1 120); do escucha "$1" && return 0; sleep 1; done; return 1; }
+
+sql_port=$(grep -i '^server=' "$ini" | sed 's/.*,//' | tr -d '\r')
+if ! escucha "$sql_port"; then
+  mkdir -p data/sql
+  scripts=(); [ -z "$(ls -A data/sql)" ] && scripts=(001_Inventario/sql/*.sql)
+  dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll --port "$sql_port" --data data/sql "${scripts[@]}" > data/sqlserver.log 2>&1 &
+  esperar "$sql_port"
+fi
+s3_port=$(grep -i '^ServiceURL=' "$ini" | sed 's/.*://' | tr -d '\r/')
+if ! escucha "$s3_port"; then
+  mkdir -p data/s3
+  dotnet stubs/S3/bin/Debug/net10.0/S3.dll --port "$s3_port" data/s3 > data/s3.log 2>&1 &
+  esperar "$s3_port"
+fi
+LANG=es_CL.UTF-8 MONO_IOMAP=all mono bin/Inventario.exe

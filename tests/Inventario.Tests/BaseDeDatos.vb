@@ -1,0 +1,27 @@
+Imports Inventario
+
+''' <summary>
+''' Points the program's globals at the SQL Server stand-in that .ci/run starts (port in
+''' SQLSERVER_PORT, else the one config.ini names), the way Sub Main does, logged in as admin.
+''' </summary>
+Public Module BaseDeDatos
+
+    Public Sub Preparar()
+        Dim ini As New CIniClass
+        ini.Archivo = dirini
+        mi_Servidor = ini.LeeIni("DEFAULT", "server")
+        Dim puerto As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
+        If Not String.IsNullOrEmpty(puerto) Then mi_Servidor = "127.0.0.1," & puerto
+        usuario = ini.LeeIni("DEFAULT", "user")
+        pass = ini.LeeIni("DEFAULT", "password")
+        rutempresa = ini.LeeIni("DEFAULT", "rutempresa")
+        bdempresa = ini.LeeIni("DEFAULT", "bdempresa")
+        Miproceso = Process.GetCurrentProcess()
+        culture = New Globalization.CultureInfo("es-CL")
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Dim conexion As New ClsConexion
+        conexion.BDD_("Inventario")
+        login_id = "admin"
+    End Sub
+
+End Module
