@@ -920,6 +920,7 @@ CREATE PROCEDURE sp_invConsumoListar
     @codbodi INT = 0, @codbodf INT = 9999, @itemini INT = 0, @itemfin INT = 999999
 AS
 BEGIN
+    -- @tipo: 2 consumos, 4 devoluciones, 0 both (FrmInformeConsumos). Rows come by article, the report's group.
     SET NOCOUNT ON
     SELECT CASE e.coddoc WHEN 2 THEN 'CONSUMO' ELSE 'DEVOLUCION' END AS Tipo, e.numinv AS Numero, e.fecdoc AS Fecha,
            d.codbod AS [Cod. Bodega], ISNULL(b.nombod, '') AS [Des. Bodega],
@@ -935,7 +936,7 @@ BEGIN
     LEFT JOIN conUnidadNegocio n ON n.idunineg = e.codcen
     LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
     LEFT JOIN ConItem i ON i.codigo = d.item
-    WHERE ((@tipo = 0 AND e.coddoc IN (2, 4)) OR (@tipo = 1 AND e.coddoc = 2) OR (@tipo = 2 AND e.coddoc = 4) OR (@tipo NOT IN (0, 1, 2) AND e.coddoc = @tipo))
+    WHERE ((@tipo = 0 AND e.coddoc IN (2, 4)) OR (@tipo IN (2, 4) AND e.coddoc = @tipo))
       AND e.codcen BETWEEN @coduninegi AND @coduninegf
       AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
       AND e.numinv BETWEEN @numdoci AND @numdocf
@@ -944,7 +945,7 @@ BEGIN
       AND a.codfam BETWEEN @codfami AND @codfamf
       AND d.codbod BETWEEN @codbodi AND @codbodf
       AND d.item BETWEEN @itemini AND @itemfin
-    ORDER BY e.fecdoc, e.numinv, d.numlin
+    ORDER BY d.codbus, e.fecdoc, e.numinv, d.numlin
 END
 GO
 
@@ -967,39 +968,66 @@ BEGIN
 END
 GO
 
+-- Ledger of each article: an opening row dated 01-01-1900 (alias SIN ALIAS, which the reports print as INICIAL) with
+-- the stock and value of the documents before @fechai, then the period's movements with the running stock and saldo
+-- (previous + entrada - salida; value = quantity x cost). @bodega '0' takes every warehouse (a transfer is then both).
 CREATE PROCEDURE sp_invAuxiliar_Existencia_Stim
     @fechai DATETIME, @fechaf DATETIME, @codbusi VARCHAR(30), @codbusf VARCHAR(30),
     @famini VARCHAR(10), @famfin VARCHAR(10), @subini VARCHAR(10), @subfin VARCHAR(10), @bodega VARCHAR(10) = '0'
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT d.codbus, 1 AS grudoc, d.coddoc, d.fecdoc, d.numinv, a.nomart, ISNULL(u.abruni, '') AS abruni,
-           CASE WHEN d.coddoc IN (1, 4) OR (d.coddoc = 3 AND e.boddes = CONVERT(INT, @bodega)) THEN d.cantidad ELSE 0 END AS entrada,
-           CASE WHEN d.coddoc = 2 OR (d.coddoc = 3 AND e.boddes <> CONVERT(INT, @bodega)) THEN d.cantidad ELSE 0 END AS salida,
-           d.preuni, d.costo,
-           CASE WHEN d.coddoc IN (1, 4) THEN CONVERT(BIGINT, d.cantidad * d.costo) ELSE 0 END AS debe,
-           CASE WHEN d.coddoc IN (2, 3) THEN CONVERT(BIGINT, d.cantidad * d.costo) ELSE 0 END AS haber,
-           CASE d.coddoc WHEN 1 THEN 'ENT' WHEN 2 THEN 'CON' WHEN 3 THEN 'TRA' ELSE 'DEV' END AS alias_doc,
-           CASE WHEN d.coddoc IN (1, 4) THEN '+' ELSE '-' END AS operac,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad ELSE 0 - d.cantidad END AS stock,
-           CONVERT(BIGINT, CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad * d.costo ELSE 0 - d.cantidad * d.costo END) AS saldo,
-           e.fecing, CONVERT(BIGINT, d.coddoc) AS orden, 0 AS sistema, e.fecing AS horadoc, d.fecdoc AS fecha,
-           CONVERT(BIGINT, d.numlin) AS linea, CONVERT(BIGINT, d.numinv) AS orden2,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidadalt ELSE 0 END AS entradaalt,
-           CONVERT(BIGINT, d.numlin) AS num_linea,
-           CASE WHEN d.coddoc IN (2, 3) THEN d.cantidadalt ELSE 0 END AS salidaalt,
-           d.cantidadalt AS stockalt, d.codbod AS bodega
+    DECLARE @bod INT
+    SET @bod = CONVERT(INT, ISNULL(NULLIF(@bodega, ''), '0'))
+    SELECT d.codbus, d.coddoc, d.fecdoc, d.numinv, d.numlin, d.preuni, d.costo, d.codbod, e.fecing, a.nomart, ISNULL(u.abruni, '') AS abruni,
+           CASE WHEN d.coddoc IN (1, 4) OR (d.coddoc = 3 AND (@bod = 0 OR e.boddes = @bod)) THEN 1 ELSE 0 END AS ent,
+           CASE WHEN d.coddoc = 2 OR (d.coddoc = 3 AND (@bod = 0 OR d.codbod = @bod)) THEN 1 ELSE 0 END AS sal,
+           d.cantidad, d.cantidadalt
+    INTO #mov
     FROM invDetalle d
     INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
     INNER JOIN InvArticulos a ON a.codbus = d.codbus
     LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
-    WHERE d.coddoc IN (1, 2, 3, 4)
-      AND d.fecdoc >= @fechai AND d.fecdoc < DATEADD(day, 1, @fechaf)
-      AND d.codbus BETWEEN @codbusi AND @codbusf
-      AND a.codfam BETWEEN @famini AND @famfin
-      AND a.codsub BETWEEN @subini AND @subfin
-      AND (ISNULL(@bodega, '0') IN ('', '0') OR d.codbod = CONVERT(INT, @bodega) OR e.boddes = CONVERT(INT, @bodega))
-    ORDER BY d.codbus, d.fecdoc, d.coddoc, d.numinv, d.numlin
+    WHERE d.coddoc IN (1, 2, 3, 4) AND d.fecdoc < DATEADD(day, 1, @fechaf)
+      AND d.codbus BETWEEN @codbusi AND @codbusf AND a.codfam BETWEEN @famini AND @famfin AND a.codsub BETWEEN @subini AND @subfin
+      AND (@bod = 0 OR d.codbod = @bod OR (d.coddoc = 3 AND e.boddes = @bod))
+    SELECT codbus, MAX(nomart) AS nomart, MAX(abruni) AS abruni, MAX(CASE WHEN fecdoc >= @fechai THEN 1 ELSE 0 END) AS conmov,
+           SUM(CASE WHEN fecdoc < @fechai THEN (ent - sal) * cantidad ELSE 0 END) AS stock,
+           SUM(CASE WHEN fecdoc < @fechai THEN (ent - sal) * cantidad * costo ELSE 0 END) AS saldo,
+           SUM(CASE WHEN fecdoc < @fechai THEN (ent - sal) * cantidadalt ELSE 0 END) AS stockalt
+    INTO #ini FROM #mov GROUP BY codbus
+    SELECT r.coddoc, r.numinv, r.numlin, SUM((m.ent - m.sal) * m.cantidad) AS stock, SUM((m.ent - m.sal) * m.cantidad * m.costo) AS saldo,
+           SUM((m.ent - m.sal) * m.cantidadalt) AS stockalt
+    INTO #run
+    FROM #mov r
+    INNER JOIN #mov m ON m.codbus = r.codbus AND m.fecdoc >= @fechai
+     AND (m.fecdoc < r.fecdoc OR (m.fecdoc = r.fecdoc AND (m.coddoc < r.coddoc OR (m.coddoc = r.coddoc
+          AND (m.numinv < r.numinv OR (m.numinv = r.numinv AND m.numlin <= r.numlin))))))
+    WHERE r.fecdoc >= @fechai
+    GROUP BY r.coddoc, r.numinv, r.numlin
+    SELECT m.codbus, 1 AS grudoc, m.coddoc, m.fecdoc, m.numinv, m.nomart, m.abruni, m.ent * m.cantidad AS entrada, m.sal * m.cantidad AS salida,
+           m.preuni, m.costo, CONVERT(BIGINT, m.ent * m.cantidad * m.costo) AS debe, CONVERT(BIGINT, m.sal * m.cantidad * m.costo) AS haber,
+           CASE m.coddoc WHEN 1 THEN 'ENT' WHEN 2 THEN 'CON' WHEN 3 THEN 'TRA' ELSE 'DEV' END AS alias_doc,
+           CASE WHEN m.ent = 1 THEN '+' ELSE '-' END AS operac, i.stock + r.stock AS stock, CONVERT(BIGINT, i.saldo + r.saldo) AS saldo,
+           m.fecing, CONVERT(BIGINT, m.coddoc) AS orden, 0 AS sistema, m.fecing AS horadoc, m.fecdoc AS fecha,
+           CONVERT(BIGINT, m.numlin) AS linea, CONVERT(BIGINT, m.numinv) AS orden2, m.ent * m.cantidadalt AS entradaalt,
+           CONVERT(BIGINT, m.numlin) AS num_linea, m.sal * m.cantidadalt AS salidaalt, i.stockalt + r.stockalt AS stockalt, m.codbod AS bodega
+    FROM #mov m
+    INNER JOIN #run r ON r.coddoc = m.coddoc AND r.numinv = m.numinv AND r.numlin = m.numlin
+    INNER JOIN #ini i ON i.codbus = m.codbus
+    UNION ALL
+    SELECT codbus, 1, 0, CONVERT(DATETIME, '01-01-1900', 105), 0, nomart, abruni,
+           CASE WHEN stock > 0 THEN stock ELSE 0 END, CASE WHEN stock < 0 THEN 0 - stock ELSE 0 END,
+           0, CASE WHEN stock = 0 THEN 0 ELSE saldo * 1.0 / stock END,
+           CONVERT(BIGINT, CASE WHEN saldo > 0 THEN saldo ELSE 0 END), CONVERT(BIGINT, CASE WHEN saldo < 0 THEN 0 - saldo ELSE 0 END),
+           'SIN ALIAS', '+', stock, CONVERT(BIGINT, saldo), CONVERT(DATETIME, '01-01-1900', 105), CONVERT(BIGINT, 0), 0,
+           CONVERT(DATETIME, '01-01-1900', 105), CONVERT(DATETIME, '01-01-1900', 105), CONVERT(BIGINT, 0), CONVERT(BIGINT, 0),
+           CASE WHEN stockalt > 0 THEN stockalt ELSE 0 END, CONVERT(BIGINT, 0), CASE WHEN stockalt < 0 THEN 0 - stockalt ELSE 0 END, stockalt, @bod
+    FROM #ini WHERE conmov = 1 OR stock <> 0 OR saldo <> 0
+    ORDER BY codbus, fecdoc, orden, orden2, linea
+    DROP TABLE #mov
+    DROP TABLE #ini
+    DROP TABLE #run
 END
 GO
 
@@ -1012,6 +1040,8 @@ BEGIN
 END
 GO
 
+-- As sp_invAuxiliar_Existencia_Stim, by family and sub-family; the opening row's alias is INICIAL (the report sums
+-- its stock as the opening stock). @stock 2 keeps only the articles whose stock at @fecfin is negative.
 CREATE PROCEDURE sp_invAuxiliar_Existencia_Stim_StockValorizado
     @fecini DATETIME, @fecfin DATETIME, @codbusi VARCHAR(30), @codbusf VARCHAR(30),
     @famini VARCHAR(10), @famfin VARCHAR(10), @subini VARCHAR(10), @subfin VARCHAR(10),
@@ -1019,36 +1049,59 @@ CREATE PROCEDURE sp_invAuxiliar_Existencia_Stim_StockValorizado
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT d.codbus, 1 AS grudoc, d.coddoc, d.fecdoc, d.numinv, a.nomart, ISNULL(u.abruni, '') AS abruni, d.preuni,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad ELSE 0 END AS entrada,
-           d.cantidad, d.costo,
-           CASE WHEN d.coddoc IN (2, 3) THEN d.cantidad ELSE 0 END AS salida,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad * d.costo ELSE 0 - d.cantidad * d.costo END AS saldo,
-           0 AS estado,
-           CASE d.coddoc WHEN 1 THEN 'ENT' WHEN 2 THEN 'CON' WHEN 3 THEN 'TRA' ELSE 'DEV' END AS alias_doc,
-           CASE WHEN d.coddoc IN (1, 4) THEN '+' ELSE '-' END AS operac,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad ELSE 0 - d.cantidad END AS stock,
-           CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad * d.costo ELSE 0 END AS debe,
-           CASE WHEN d.coddoc IN (2, 3) THEN d.cantidad * d.costo ELSE 0 END AS haber,
+    SET @bodega = ISNULL(@bodega, 0)
+    SELECT d.codbus, d.coddoc, d.fecdoc, d.numinv, d.numlin, d.preuni, d.costo, a.nomart, ISNULL(u.abruni, '') AS abruni,
            a.codfam, ISNULL(f.nomfam, '') AS nomfam, a.codsub, ISNULL(s.nomsub, '') AS nomsub,
-           d.numlin AS linea, d.fecdoc AS fecha, d.coddoc AS orden, d.numinv AS orden2
+           CASE WHEN d.coddoc IN (1, 4) OR (d.coddoc = 3 AND (@bodega = 0 OR e.boddes = @bodega)) THEN 1 ELSE 0 END AS ent,
+           CASE WHEN d.coddoc = 2 OR (d.coddoc = 3 AND (@bodega = 0 OR d.codbod = @bodega)) THEN 1 ELSE 0 END AS sal, d.cantidad
+    INTO #mov
     FROM invDetalle d
     INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
     INNER JOIN InvArticulos a ON a.codbus = d.codbus
     LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
     LEFT JOIN InvFamilia f ON f.codfam = a.codfam
     LEFT JOIN InvSubFamilia s ON s.codfam = a.codfam AND s.codsub = a.codsub
-    WHERE d.coddoc IN (1, 2, 3, 4)
-      AND d.fecdoc >= @fecini AND d.fecdoc < DATEADD(day, 1, @fecfin)
-      AND d.codbus BETWEEN @codbusi AND @codbusf
-      AND a.codfam BETWEEN @famini AND @famfin
-      AND a.codsub BETWEEN @subini AND @subfin
-      AND (ISNULL(@bodega, 0) = 0 OR d.codbod = @bodega)
-      AND (@StockCero = 1 OR a.stogen <> 0 OR @stock = 0)
-    ORDER BY a.codfam, a.codsub, d.codbus, d.fecdoc, d.coddoc, d.numinv, d.numlin
+    WHERE d.coddoc IN (1, 2, 3, 4) AND d.fecdoc < DATEADD(day, 1, @fecfin)
+      AND d.codbus BETWEEN @codbusi AND @codbusf AND a.codfam BETWEEN @famini AND @famfin AND a.codsub BETWEEN @subini AND @subfin
+      AND (@bodega = 0 OR d.codbod = @bodega OR (d.coddoc = 3 AND e.boddes = @bodega))
+    SELECT codbus, MAX(nomart) AS nomart, MAX(abruni) AS abruni, MAX(codfam) AS codfam, MAX(nomfam) AS nomfam, MAX(codsub) AS codsub,
+           MAX(nomsub) AS nomsub, MAX(CASE WHEN fecdoc >= @fecini THEN 1 ELSE 0 END) AS conmov, SUM((ent - sal) * cantidad) AS final,
+           SUM(CASE WHEN fecdoc < @fecini THEN (ent - sal) * cantidad ELSE 0 END) AS stock,
+           SUM(CASE WHEN fecdoc < @fecini THEN (ent - sal) * cantidad * costo ELSE 0 END) AS saldo
+    INTO #ini FROM #mov GROUP BY codbus
+    SELECT r.coddoc, r.numinv, r.numlin, SUM((m.ent - m.sal) * m.cantidad) AS stock, SUM((m.ent - m.sal) * m.cantidad * m.costo) AS saldo
+    INTO #run
+    FROM #mov r
+    INNER JOIN #mov m ON m.codbus = r.codbus AND m.fecdoc >= @fecini
+     AND (m.fecdoc < r.fecdoc OR (m.fecdoc = r.fecdoc AND (m.coddoc < r.coddoc OR (m.coddoc = r.coddoc
+          AND (m.numinv < r.numinv OR (m.numinv = r.numinv AND m.numlin <= r.numlin))))))
+    WHERE r.fecdoc >= @fecini
+    GROUP BY r.coddoc, r.numinv, r.numlin
+    SELECT m.codbus, 1 AS grudoc, m.coddoc, m.fecdoc, m.numinv, m.nomart, m.abruni, m.preuni, m.ent * m.cantidad AS entrada, m.cantidad,
+           m.costo, m.sal * m.cantidad AS salida, i.saldo + r.saldo AS saldo, 0 AS estado,
+           CASE m.coddoc WHEN 1 THEN 'ENT' WHEN 2 THEN 'CON' WHEN 3 THEN 'TRA' ELSE 'DEV' END AS alias_doc,
+           CASE WHEN m.ent = 1 THEN '+' ELSE '-' END AS operac, i.stock + r.stock AS stock,
+           m.ent * m.cantidad * m.costo AS debe, m.sal * m.cantidad * m.costo AS haber,
+           m.codfam, m.nomfam, m.codsub, m.nomsub, m.numlin AS linea, m.fecdoc AS fecha, m.coddoc AS orden, m.numinv AS orden2
+    FROM #mov m
+    INNER JOIN #run r ON r.coddoc = m.coddoc AND r.numinv = m.numinv AND r.numlin = m.numlin
+    INNER JOIN #ini i ON i.codbus = m.codbus
+    WHERE @stock <> 2 OR i.final < 0
+    UNION ALL
+    SELECT codbus, 1, 0, CONVERT(DATETIME, '01-01-1900', 105), 0, nomart, abruni, 0, 0, stock,
+           CASE WHEN stock = 0 THEN 0 ELSE saldo * 1.0 / stock END, 0, saldo, 0, 'INICIAL', '+', stock,
+           CASE WHEN saldo > 0 THEN saldo ELSE 0 END, CASE WHEN saldo < 0 THEN 0 - saldo ELSE 0 END,
+           codfam, nomfam, codsub, nomsub, 0, CONVERT(DATETIME, '01-01-1900', 105), 0, 0
+    FROM #ini WHERE (conmov = 1 OR stock <> 0 OR saldo <> 0) AND (@stock <> 2 OR final < 0)
+    ORDER BY codfam, codsub, codbus, fecdoc, orden, orden2, linea
+    DROP TABLE #mov
+    DROP TABLE #ini
+    DROP TABLE #run
 END
 GO
 
+-- @Documento 3 or 4: guides of that code (tipo between @tipoIni and @tipoFin); 1: consumptions (2) and returns (4)
+-- for the Consumos_y_Devoluciones page. Rows come by business unit, then (page 3) by item.
 CREATE PROCEDURE sp_invConsumos_Inf
     @numdoci BIGINT, @numdocf BIGINT, @coduninegi INT, @coduninegf INT, @emisioni DATETIME, @emisionf DATETIME,
     @codbusi VARCHAR(200), @codbusf VARCHAR(200), @codfami VARCHAR(200), @codfamf VARCHAR(200),
@@ -1073,18 +1126,17 @@ BEGIN
     LEFT JOIN ConItem i ON i.codigo = d.item
     LEFT JOIN priSucursales so ON so.codsuc = e.sucorigen
     LEFT JOIN priSucursales sd ON sd.codsuc = e.sucdestino
-    WHERE e.coddoc = @Documento
+    WHERE ((@Documento = 1 AND e.coddoc IN (2, 4)) OR (@Documento <> 1 AND e.coddoc = @Documento AND e.tipo BETWEEN @tipoIni AND @tipoFin))
       AND e.numinv BETWEEN @numdoci AND @numdocf
       AND (@coduninegi = 0 OR e.codcen BETWEEN @coduninegi AND @coduninegf)
       AND e.fecdoc >= @emisioni AND e.fecdoc < DATEADD(day, 1, @emisionf)
       AND d.codbus BETWEEN @codbusi AND @codbusf
       AND a.codfam BETWEEN @codfami AND @codfamf
       AND a.codsub BETWEEN @codsubi AND @codsubf
-      AND e.tipo BETWEEN @tipoIni AND @tipoFin
       AND (@sucorigen = 0 OR e.sucorigen = @sucorigen)
       AND (@sucdestino = 0 OR e.sucdestino = @sucdestino)
       AND d.codbod BETWEEN @codigobodegainicial AND @codigobodegafinal
-    ORDER BY e.numinv, d.numlin
+    ORDER BY e.codcen, CASE WHEN @Documento = 1 THEN d.item ELSE 0 END, e.numinv, e.coddoc, d.numlin
 END
 GO
 
@@ -1102,6 +1154,7 @@ BEGIN
 END
 GO
 
+-- @tipo: 0 purchase receipts (coddoc 1), 1 internal receipts (coddoc 4), 4 (Todas) both. Rows come by warehouse, then supplier.
 CREATE PROCEDURE sp_invEntradas_Inf
     @uninegi INT, @uninegf INT, @numdoci INT, @numdocf INT, @emisioni DATETIME, @emisionf DATETIME,
     @codbusi VARCHAR(100), @codbusf VARCHAR(100), @famini VARCHAR(10), @famfin VARCHAR(10),
@@ -1119,7 +1172,7 @@ BEGIN
     LEFT JOIN conUnidadNegocio n ON n.idunineg = e.codcen
     LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
     LEFT JOIN InvBodega b ON b.codbod = d.codbod
-    WHERE ((@tipo IN (0, 1) AND e.coddoc = 1) OR (@tipo = 4 AND e.coddoc = 4) OR (@tipo NOT IN (0, 1, 4) AND e.coddoc IN (1, 4)))
+    WHERE ((@tipo = 0 AND e.coddoc = 1) OR (@tipo = 1 AND e.coddoc = 4) OR (@tipo NOT IN (0, 1) AND e.coddoc IN (1, 4)))
       AND (@uninegi = 0 OR e.codcen BETWEEN @uninegi AND @uninegf)
       AND e.numinv BETWEEN @numdoci AND @numdocf
       AND e.fecdoc >= @emisioni AND e.fecdoc < DATEADD(day, 1, @emisionf)
@@ -1128,7 +1181,7 @@ BEGIN
       AND a.codsub BETWEEN @subini AND @subfin
       AND d.codbod BETWEEN @codbodi AND @codbodf
       AND (@ctactei = 0 OR e.rutcte BETWEEN @ctactei AND @ctactef)
-    ORDER BY e.fecdoc, e.numinv, d.numlin
+    ORDER BY d.codbod, e.rutcte, e.fecdoc, e.numinv, d.numlin
 END
 GO
 
@@ -1152,7 +1205,7 @@ BEGIN
       AND d.codbus BETWEEN @codbusi AND @codbusf
       AND a.codfam BETWEEN @famini AND @famfin
       AND a.codsub BETWEEN @subini AND @subfin
-    ORDER BY c.nomcte, d.codbus, e.fecdoc
+    ORDER BY e.rutcte, d.codbus, e.fecdoc
 END
 GO
 
@@ -1231,6 +1284,225 @@ BEGIN
       AND a.codsub BETWEEN @codsubi AND @codsubf
       AND (@usuario = '0' OR @usuario = '' OR e.loging = @usuario)
       AND (@solosaldo NOT IN ('True', '1') OR s.salcan > 0)
-    ORDER BY s.numinv, s.numlin
+    ORDER BY e.codcen, s.numinv, s.numlin
+END
+GO
+
+-- ===================== Reports invStockComponentes, InvInformeDeRecepciones, invConsumosItems =====================
+
+-- Composite articles (compuesto = 1) in the ranges, each with its stock summed over the warehouses.
+CREATE PROCEDURE sp_invStock_Componentes
+    @codbusini VARCHAR(100), @codbusfin VARCHAR(100), @codfamini VARCHAR(50), @codfamfin VARCHAR(50),
+    @codsubini VARCHAR(50), @codsubfin VARCHAR(50)
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT a.codbus, a.nomart, ISNULL(u.abruni, '') AS abruni, a.codfam, a.codsub, ISNULL(SUM(s.saltot), 0) AS saltot
+    FROM InvArticulos a
+    LEFT JOIN InvStock s ON s.codbus = a.codbus
+    LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
+    WHERE a.compuesto = 1
+      AND a.codbus BETWEEN @codbusini AND @codbusfin
+      AND a.codfam BETWEEN @codfamini AND @codfamfin
+      AND a.codsub BETWEEN @codsubini AND @codsubfin
+    GROUP BY a.codbus, a.nomart, u.abruni, a.codfam, a.codsub
+    ORDER BY a.codbus
+END
+GO
+
+-- Lines of the purchase receptions (coddoc 1), each with the quantity of the purchase-order line it
+-- refers to (tipref1 6, docref1, numlinorden); a line with no order counts as received as ordered.
+-- @diferencias 1 keeps only the lines whose quantity differs from the order.
+CREATE PROCEDURE sp_invInformeDeRecepciones
+    @fecini DATETIME, @fecfin DATETIME, @codbusdesde VARCHAR(100), @codbushasta VARCHAR(100),
+    @guiadesde BIGINT, @guiahasta BIGINT, @diferencias INT = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT 1 AS grudoc, e.coddoc, e.numinv, e.fecdoc, e.rutcte, ISNULL(c.nomcte, '') AS nomcte, d.codbus, a.nomart, d.cantidad,
+           CASE WHEN o.numinv IS NULL THEN 0 ELSE o.numinv END AS numoc, ISNULL(o.cantidad, d.cantidad) AS pedido,
+           d.cantidad - ISNULL(o.cantidad, d.cantidad) AS diferencia
+    FROM invDetalle d
+    INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
+    INNER JOIN InvArticulos a ON a.codbus = d.codbus
+    LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
+    LEFT JOIN invDetalle o ON d.tipref1 = 6 AND o.coddoc = 6 AND o.numinv = d.docref1 AND o.numlin = d.numlinorden
+    WHERE e.coddoc = 1
+      AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
+      AND d.codbus BETWEEN @codbusdesde AND @codbushasta
+      AND e.numinv BETWEEN @guiadesde AND @guiahasta
+      AND (@diferencias = 0 OR d.cantidad <> ISNULL(o.cantidad, d.cantidad))
+    ORDER BY e.fecdoc, e.numinv, d.numlin
+END
+GO
+
+-- Consumption lines ordered by expense item. @tipo is the document code Informe sends (2 consumos,
+-- 4 devoluciones) or 0 for both; @marca 'TODAS' keeps every brand and '' the articles without one.
+CREATE PROCEDURE sp_invConsumoItems
+    @tipo INT = 0, @coduninegi INT = 0, @coduninegf INT = 999999, @fecini DATETIME, @fecfin DATETIME,
+    @numdoci BIGINT = 0, @numdocf BIGINT = 999999999, @codbusi VARCHAR(100) = '', @codbusf VARCHAR(100) = 'ZZZZZZZZZZ',
+    @codsubi VARCHAR(50) = '', @codsubf VARCHAR(50) = 'ZZZZZZZZZZ', @codfami VARCHAR(50) = '', @codfamf VARCHAR(50) = 'ZZZZZZZZZZ',
+    @codbodi INT = 0, @codbodf INT = 9999, @itemini INT = 0, @itemfin INT = 999999, @marca VARCHAR(100) = 'TODAS'
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT d.item, ISNULL(i.descripcion, '') AS desitem, 1 AS grudoc, e.coddoc, e.numinv, e.fecdoc,
+           CASE e.coddoc WHEN 2 THEN 'CONSUMO' ELSE 'DEVOLUCION' END AS tipodoc,
+           d.codbus, a.nomart, ISNULL(u.abruni, '') AS abruni, d.cantidad, d.costo, d.cantidad * d.costo AS total
+    FROM invDetalle d
+    INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
+    INNER JOIN InvArticulos a ON a.codbus = d.codbus
+    LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
+    LEFT JOIN ConItem i ON i.codigo = d.item
+    WHERE ((@tipo = 0 AND e.coddoc IN (2, 4)) OR (@tipo <> 0 AND e.coddoc = @tipo))
+      AND e.codcen BETWEEN @coduninegi AND @coduninegf
+      AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
+      AND e.numinv BETWEEN @numdoci AND @numdocf
+      AND d.codbus BETWEEN @codbusi AND @codbusf
+      AND a.codsub BETWEEN @codsubi AND @codsubf
+      AND a.codfam BETWEEN @codfami AND @codfamf
+      AND d.codbod BETWEEN @codbodi AND @codbodf
+      AND d.item BETWEEN @itemini AND @itemfin
+      AND (ISNULL(@marca, 'TODAS') = 'TODAS' OR ISNULL(a.marca, '') = @marca)
+    ORDER BY d.item, e.fecdoc, e.numinv, d.numlin
+END
+GO
+
+-- ===================== Reports TrazaOC_PE, TrazaOC_PE_Comparativo, InvRankProveedores, InvComprasMensuales, invOrdenCompra, InvToma =====================
+
+-- Receipt lines (coddoc 1) against the purchase-order line they fill (tipref1 6, docref1, numlinorden;
+-- numlinorden 0 matches the order's lines of the same article). The filters apply to the order:
+-- 0 in @numdoc, @proveedor, @unineg or @item keeps every one. @tipo 1 compares quantities, any
+-- other value prices; @condif 1 keeps only the lines where they differ.
+CREATE PROCEDURE sp_invTrazaOC_PE
+    @numdoc BIGINT = 0, @fecini DATETIME, @fecfin DATETIME, @proveedor INT = 0,
+    @codbusi VARCHAR(100) = '', @codbusf VARCHAR(100) = 'ZZZZZZZZZZ', @codfami VARCHAR(50) = '', @codfamf VARCHAR(50) = 'ZZZZZZZZZZ',
+    @codsubi VARCHAR(50) = '', @codsubf VARCHAR(50) = 'ZZZZZZZZZZ', @unineg INT = 0, @item INT = 0, @tipo INT = 1, @condif INT = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT o.numinv AS numoc, o.fecdoc AS fecoc, e.rutcte, ISNULL(c.digcte, '') AS digcte, ISNULL(c.nomcte, '') AS nomcte,
+           1 AS grudoc, p.coddoc, p.numinv, p.fecdoc, o.codbus, a.nomart, o.cantidad AS cantidadoc, o.preuni AS preunioc,
+           p.cantidad, p.preuni,
+           CASE WHEN @tipo = 1 THEN o.cantidad - p.cantidad ELSE o.preuni - p.preuni END AS diferencia
+    FROM invDetalle o
+    INNER JOIN invEncabezado e ON e.coddoc = o.coddoc AND e.numinv = o.numinv
+    INNER JOIN invDetalle p ON p.coddoc = 1 AND p.tipref1 = 6 AND p.docref1 = o.numinv AND p.codbus = o.codbus
+                           AND (p.numlinorden = o.numlin OR ISNULL(p.numlinorden, 0) = 0)
+    INNER JOIN InvArticulos a ON a.codbus = o.codbus
+    LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
+    WHERE o.coddoc = 6
+      AND (@numdoc = 0 OR o.numinv = @numdoc)
+      AND o.fecdoc >= @fecini AND o.fecdoc < DATEADD(day, 1, @fecfin)
+      AND (@proveedor = 0 OR e.rutcte = @proveedor)
+      AND o.codbus BETWEEN @codbusi AND @codbusf
+      AND a.codfam BETWEEN @codfami AND @codfamf
+      AND a.codsub BETWEEN @codsubi AND @codsubf
+      AND (@unineg = 0 OR e.codcen = @unineg)
+      AND (@item = 0 OR o.item = @item)
+      AND (@condif = 0 OR (@tipo = 1 AND o.cantidad <> p.cantidad) OR (@tipo <> 1 AND o.preuni <> p.preuni))
+    ORDER BY o.numinv, o.numlin, p.numinv
+END
+GO
+
+-- Purchase-order lines (coddoc 6) still pending (salcan > 0): ordered, received and pending
+-- quantity and the pending amount. Same filters as sp_invTrazaOC_PE.
+CREATE PROCEDURE sp_invTrazaOC_PE_Comparativo
+    @numdoc BIGINT = 0, @fecini DATETIME, @fecfin DATETIME, @proveedor INT = 0,
+    @codbusi VARCHAR(100) = '', @codbusf VARCHAR(100) = 'ZZZZZZZZZZ', @codfami VARCHAR(50) = '', @codfamf VARCHAR(50) = 'ZZZZZZZZZZ',
+    @codsubi VARCHAR(50) = '', @codsubf VARCHAR(50) = 'ZZZZZZZZZZ', @unineg INT = 0, @item INT = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT 1 AS grudoc, o.coddoc, o.numinv, o.fecdoc, e.rutcte, ISNULL(c.digcte, '') AS digcte, ISNULL(c.nomcte, '') AS nomcte,
+           o.codbus, a.nomart, o.cantidad, o.cantidad - o.salcan AS recibido, o.salcan, o.preuni, o.salcan * o.preuni AS pendiente
+    FROM invDetalle o
+    INNER JOIN invEncabezado e ON e.coddoc = o.coddoc AND e.numinv = o.numinv
+    INNER JOIN InvArticulos a ON a.codbus = o.codbus
+    LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
+    WHERE o.coddoc = 6 AND o.salcan > 0
+      AND (@numdoc = 0 OR o.numinv = @numdoc)
+      AND o.fecdoc >= @fecini AND o.fecdoc < DATEADD(day, 1, @fecfin)
+      AND (@proveedor = 0 OR e.rutcte = @proveedor)
+      AND o.codbus BETWEEN @codbusi AND @codbusf
+      AND a.codfam BETWEEN @codfami AND @codfamf
+      AND a.codsub BETWEEN @codsubi AND @codsubf
+      AND (@unineg = 0 OR e.codcen = @unineg)
+      AND (@item = 0 OR o.item = @item)
+    ORDER BY o.numinv, o.numlin
+END
+GO
+
+-- Suppliers by the amount of their purchase receipts (coddoc 1) in the dates, largest first.
+CREATE PROCEDURE sp_invRankProveedores
+    @fecini DATETIME, @fecfin DATETIME
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT e.rutcte, ISNULL(c.digcte, '') AS digcte, ISNULL(c.nomcte, '') AS nomcte,
+           COUNT(DISTINCT e.numinv) AS documentos, SUM(d.cantidad * d.preuni) AS total
+    FROM invEncabezado e
+    INNER JOIN invDetalle d ON d.coddoc = e.coddoc AND d.numinv = e.numinv
+    LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
+    WHERE e.coddoc = 1
+      AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
+    GROUP BY e.rutcte, c.digcte, c.nomcte
+    ORDER BY total DESC, e.rutcte
+END
+GO
+
+-- Purchase receipts (coddoc 1) in the dates, summed by year and month.
+CREATE PROCEDURE sp_invComprasMensuales
+    @fecini DATETIME, @fecfin DATETIME
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT YEAR(e.fecdoc) AS agno, MONTH(e.fecdoc) AS mes, COUNT(DISTINCT e.numinv) AS documentos,
+           SUM(d.cantidad * d.preuni) AS total
+    FROM invEncabezado e
+    INNER JOIN invDetalle d ON d.coddoc = e.coddoc AND d.numinv = e.numinv
+    WHERE e.coddoc = 1
+      AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
+    GROUP BY YEAR(e.fecdoc), MONTH(e.fecdoc)
+    ORDER BY agno, mes
+END
+GO
+
+-- Lines of one document (@numdoc 0: every document of the code), with its supplier.
+CREATE PROCEDURE sp_invOrdenCompra
+    @coddoc INT = 6, @numdoc BIGINT = 0
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT 1 AS grudoc, e.coddoc, e.numinv, e.fecdoc, e.rutcte, ISNULL(c.digcte, '') AS digcte, ISNULL(c.nomcte, '') AS nomcte,
+           d.numlin, d.codbus, ISNULL(a.nomart, d.nomart) AS nomart, ISNULL(u.abruni, '') AS abruni,
+           d.cantidad, d.preuni, d.cantidad * d.preuni AS pretot, d.salcan
+    FROM invEncabezado e
+    INNER JOIN invDetalle d ON d.coddoc = e.coddoc AND d.numinv = e.numinv
+    LEFT JOIN InvArticulos a ON a.codbus = d.codbus
+    LEFT JOIN InvUnidadMedida u ON u.coduni = d.coduni
+    LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
+    WHERE e.coddoc = @coddoc AND (@numdoc = 0 OR e.numinv = @numdoc)
+    ORDER BY e.numinv, d.numlin
+END
+GO
+
+-- Lines of a physical count: InvToma of the warehouse and date not yet in a document, or in
+-- this count's, with the counted less the logical stock.
+CREATE PROCEDURE sp_invToma
+    @codtoma INT, @bodega INT, @fecha DATETIME
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT t.codbus, ISNULL(a.nomart, '') AS nomart, ISNULL(u.abruni, '') AS abruni, ISNULL(b.nombod, '') AS nombod,
+           t.stock_logico, t.stock_fisico, t.stock_fisico - t.stock_logico AS diferencia
+    FROM InvToma t
+    LEFT JOIN InvArticulos a ON a.codbus = t.codbus
+    LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
+    LEFT JOIN InvBodega b ON b.codbod = t.bodega
+    WHERE t.bodega = @bodega
+      AND t.fecha_toma >= @fecha AND t.fecha_toma < DATEADD(day, 1, @fecha)
+      AND (ISNULL(t.documento, 0) = 0 OR t.documento = @codtoma)
+    ORDER BY t.codbus
 END
 GO

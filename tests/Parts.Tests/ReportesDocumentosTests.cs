@@ -125,8 +125,8 @@ INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, docref1, numlinorden, ca
         {
             var hoy = F(DateTime.Today);
             Informes.Ejecutar(@"
-DELETE FROM invDetalle WHERE coddoc IN (1, 3, 4) AND numinv IN (907001, 907002)
-DELETE FROM invEncabezado WHERE coddoc IN (1, 3, 4) AND numinv IN (907001, 907002)
+DELETE FROM invDetalle WHERE coddoc IN (2, 3, 4) AND numinv IN (907001, 907002)
+DELETE FROM invEncabezado WHERE coddoc IN (2, 3, 4) AND numinv IN (907001, 907002)
 DELETE FROM InvArticulos WHERE codbus = 'T007A1'
 DELETE FROM conUnidadNegocio WHERE idunineg = 907
 DELETE FROM priSucursales WHERE codsuc IN (907, 908)
@@ -137,12 +137,12 @@ INSERT INTO InvArticulos (codbus, nomart, codfam, codsub) VALUES ('T007A1', 'ART
 INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, sucorigen, sucdestino) VALUES (4, 907001, CONVERT(DATETIME, '" + hoy + @"', 105), 907, 907, 908)
 INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, sucorigen, sucdestino) VALUES (4, 907002, CONVERT(DATETIME, '" + hoy + @"', 105), 907, 907, 908)
 INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, sucorigen, sucdestino) VALUES (3, 907001, CONVERT(DATETIME, '" + hoy + @"', 105), 907, 907, 908)
-INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, item) VALUES (1, 907001, CONVERT(DATETIME, '" + hoy + @"', 105), 907, 0)
+INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, item) VALUES (2, 907001, CONVERT(DATETIME, '" + hoy + @"', 105), 907, 0)
 INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (4, 907001, 1, 'T007A1', 907, 2, 75)
 INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (4, 907001, 2, 'T007A1', 907, 3, 50)
 INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (4, 907002, 1, 'T007A1', 907, 5, 20)
 INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (3, 907001, 1, 'T007A1', 907, 4, 10)
-INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (1, 907001, 1, 'T007A1', 907, 5, 10)");
+INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo) VALUES (2, 907001, 1, 'T007A1', 907, 5, 10)");
             Func<int, StiReport> cargar = documento =>
             {
                 var r = Informes.Cargar("InvConsumos");
@@ -177,8 +177,8 @@ INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo)
             Assert.DoesNotContain("S.Destino", textos);
             Assert.Contains("1 @ 3 @ 907001", Tags(report, "Text105"));
 
-            // Documento 1: only Consumos_y_Devoluciones. A code-1 row prints its quantity negated
-            // and 0 in the consumption and return columns.
+            // Documento 1: only Consumos_y_Devoluciones, with the consumption (code 2) and the returns (code 4):
+            // each quantity in its own column, 0 in the other, and returns negated in the net column.
             report = cargar(1);
             textos = Informes.Textos(report);
             Assert.All(report.RenderedPages, p => Assert.Equal("Consumos_y_Devoluciones", p.Name));
@@ -188,9 +188,9 @@ INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, costo)
             Assert.Contains("-5,00", textos);
             var consumo = report.RenderedPages.SelectMany(p => p.Components.OfType<StiText>())
                 .Where(t => t.Name == "Datasp_invTrazaOC_PE_cantidad" || t.Name == "Text3").Select(t => t.TextValue).ToArray();
-            Assert.Equal(new[] { "0", "0" }, consumo);
+            Assert.Equal(new[] { "5,00", "0", "0", "2,00", "0", "3,00", "0", "5,00" }, consumo);
             Assert.Contains("Página 1 de 1", textos);
-            Assert.Contains("1 @ 1 @ 907001", Tags(report, "Datasp_invTrazaOC_PE_numOC"));
+            Assert.Contains("1 @ 2 @ 907001", Tags(report, "Datasp_invTrazaOC_PE_numOC"));
         }
     }
 }

@@ -119,6 +119,29 @@ namespace Parts.Tests
             Assert.Equal("2.250", total["Text41"]);
         }
 
+        [Fact]
+        public void Auxiliar_de_existencia_abre_con_el_saldo_anterior_y_lo_arrastra()
+        {
+            Articulo("E5I", "PERNO E5I", "F5");
+            Documento(1, 951001, "05-01-2031", 1, 0, "E5I", 10, 50);   // before the period
+            Documento(2, 951002, "10-03-2031", 1, 0, "E5I", 4, 50);
+            var report = Informes.Cargar("invAuxiliarExistencia");
+            report["fecini"] = new DateTime(2031, 3, 1);
+            report["fecfin"] = new DateTime(2031, 3, 31);
+            report["bodega"] = 1;
+            var impresos = Impresos(report);
+            // Opening row (01-01-1900, printed INICIAL) with the earlier stock and value; the consumption runs on from it.
+            var desde = impresos.SkipWhile(t => !(t.Name == "Text11" && t.TextValue == "E5I")).ToArray();
+            var inicial = Fila(desde, "Text24", "INICIAL", false).ToDictionary(t => t.Name, t => t.TextValue);
+            Assert.Equal("10,00", inicial["Text36"]);
+            Assert.Equal("500", inicial["Text39"]);
+            var consumo = Fila(impresos, "Text24", "1 @ 2 @ 951002").ToDictionary(t => t.Name, t => t.TextValue);
+            Assert.Equal("6,00", consumo["Text36"]);
+            Assert.Equal("300", consumo["Text39"]);
+            var total = impresos.SkipWhile(t => !(t.Name == "Text42" && t.TextValue == "E5I")).Take(7).ToDictionary(t => t.Name, t => t.TextValue);
+            Assert.Equal("6,00", total["Text57"]);
+        }
+
         /// <summary>The printed cells of the data row holding the given cell (from its Text11 to the next), found by text or by tag.</summary>
         static StiText[] Fila(StiText[] impresos, string nombre, string valor, bool porTag = true)
         {
@@ -139,7 +162,7 @@ namespace Parts.Tests
             // The row dated 1900-01-01 at midnight hides its date and price cells.
             var fila1900 = Fila(impresos, "Text24", "1 @ 1 @ 960004");
             Assert.DoesNotContain(fila1900, t => t.Name == "Text15" || t.Name == "Text35");
-            // Alternate units beside the base units; stock is printed as delivered, not accumulated.
+            // Alternate units beside the base units; stock and saldo run on from the rows before.
             var entrada = Fila(impresos, "Text24", "1 @ 1 @ 960001").ToDictionary(t => t.Name, t => t.TextValue);
             Assert.Equal("120,00", entrada["Text22"]);
             Assert.Equal("120,00", entrada["Text63"]);
@@ -147,8 +170,8 @@ namespace Parts.Tests
             var consumo = Fila(impresos, "Text24", "1 @ 2 @ 960002").ToDictionary(t => t.Name, t => t.TextValue);
             Assert.Equal("45,00", consumo["Text32"]);
             Assert.Equal("45,00", consumo["Text64"]);
-            Assert.Equal("-45,00", consumo["Text36"]);
-            Assert.Equal("-2.250", consumo["Text39"]);
+            Assert.Equal("75,00", consumo["Text36"]);
+            Assert.Equal("3.750", consumo["Text39"]);
             // Article totals: balance 120 - 45 in base and alternate units, debe and haber.
             var total = impresos.SkipWhile(t => !(t.Name == "Text34" && t.TextValue == "Total PERNO E6A")).Take(10).ToDictionary(t => t.Name, t => t.TextValue);
             Assert.Equal("120", total["Text31"]);

@@ -219,15 +219,15 @@ namespace Parts.Tests
             Informes.Ejecutar("INSERT INTO InvSubFamilia (codfam, codsub, nomsub) VALUES ('F13', 'S13', 'SUBFAMILIA T13')");
             Articulo("ZZT13A", "PINTURA T13", "F13", "S13");
             Articulo("ZZT13B", "BROCHA T13", "F13", "S13");
-            Documento(1, 950001, "05-05-2034", 0, "ZZT13A", 1, 5, 100, "ZZT13B", 1, 2, 50);
-            Documento(1, 950002, "10-05-2034", 0, "ZZT13A", 1, 3, 120);
-            Documento(2, 950003, "15-05-2034", 0, "ZZT13A", 1, 4, 110);
+            Documento(1, 950001, "05-05-2034", 0, "ZZT13A", 913, 5, 100, "ZZT13B", 913, 2, 50);
+            Documento(1, 950002, "10-05-2034", 0, "ZZT13A", 913, 3, 120);
+            Documento(2, 950003, "15-05-2034", 0, "ZZT13A", 913, 4, 110);
             var report = Informes.Cargar("invStockValorizado");
             report["fecini"] = new DateTime(2034, 5, 1);
             report["fecfin"] = new DateTime(2034, 5, 31);
             report["resumen"] = resumen;
             report["stock"] = 0;
-            report["bodega"] = 0;
+            report["bodega"] = 913;   // a warehouse of its own: other articles' opening rows stay out
             report["subtitulo"] += "Desde 01-05-2034 al 31-05-2034";
             return report;
         }
@@ -250,7 +250,7 @@ namespace Parts.Tests
             Assert.Equal("4,00", a["Text21"]);       // exit 4
             Assert.Equal("4,00", a["Text22"]);       // 0 + 8 - 4
             Assert.Equal("110,00", a["Text23"]);     // cost of the article's last row
-            Assert.Equal("-440,00", a["Text90"]);    // saldo of that row
+            Assert.Equal("420,00", a["Text90"]);     // running saldo of that row: 500 + 360 - 440
             var total = Fila(impresos, impresos.Single(t => t.Name == "Text26"));
             Assert.Equal("10,00", total["Text25"]);
             Assert.Equal("6,00", total["Text28"]);
@@ -265,8 +265,8 @@ namespace Parts.Tests
             Assert.Equal("FAMILIA T13", familia["Text64"]);
             Assert.Equal("10,00", familia["Text54"]);
             Assert.Equal("6,00", familia["Text56"]);
-            Assert.Equal("-340,00", familia["Text63"]);   // last saldo of each article: -440 + 100
-            Assert.Equal("-340,00", Texto(impresos, "Text45"));
+            Assert.Equal("520,00", familia["Text63"]);    // last saldo of each article: 420 + 100
+            Assert.Equal("520,00", Texto(impresos, "Text45"));
             Assert.DoesNotContain(impresos, t => t.Name == "Text11");
 
             impresos = Impresos(StockValorizado(3));
@@ -275,11 +275,11 @@ namespace Parts.Tests
             Assert.Equal("SUBFAMILIA T13", sub["Text97"]);
             Assert.Equal("4,00", sub["Text88"]);
             Assert.Equal("6,00", sub["Text89"]);
-            Assert.Equal("-340,00", sub["Text24"]);
+            Assert.Equal("520,00", sub["Text24"]);
             var fam = Fila(impresos, impresos.Single(t => t.Name == "Text100"));
             Assert.Equal("6,00", fam["Text105"]);
-            Assert.Equal("-340,00", fam["Text91"]);
-            Assert.Equal("-340,00", Texto(impresos, "Text96"));
+            Assert.Equal("520,00", fam["Text91"]);
+            Assert.Equal("520,00", Texto(impresos, "Text96"));
         }
 
         [Fact]
@@ -290,7 +290,7 @@ namespace Parts.Tests
             Informes.Textos(report);
             Assert.EndsWith("@subfin,3,0,'01-01-1900',1,@StockCero,@stock", ((Stimulsoft.Report.Dictionary.StiSqlSource)report.DataSources["sp_invStockValorizado"]).SqlCommand);
 
-            // The procedure gives no INICIAL rows, so the rows are handed to the report directly.
+            // Rows handed to the report directly, with an INICIAL row whose entrada and debe are set, to check what each total takes from it.
             var filas = new System.Data.DataTable("sp_invStockValorizado");
             foreach (var n in new[] { "codbus", "nomart", "alias_doc", "codfam", "codsub" }) filas.Columns.Add(n, typeof(string));
             foreach (var n in new[] { "stock", "entrada", "salida", "costo", "saldo", "debe", "haber" }) filas.Columns.Add(n, typeof(decimal));
