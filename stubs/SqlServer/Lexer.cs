@@ -195,7 +195,7 @@ namespace SqlServer
                         bool cont = false;
                         if (w == "SELECT") cont = prev.IsAny("UNION", "ALL", "EXCEPT", "INTERSECT") || (kind == "INSERT" && !seenSel) || (kind == "WITH" && !seenMain);
                         else if (w == "SET") cont = kind == "UPDATE" && !seenSet || (kind == "WITH" && seenMain && !seenSet);
-                        else if (w == "INSERT" || w == "UPDATE" || w == "DELETE") cont = (kind == "WITH" && !seenMain) || prev.Is("ON");
+                        else if (w == "INSERT" || w == "UPDATE" || w == "DELETE") cont = (kind == "WITH" && !seenMain) || (prev.Is("ON") && kind != "SET");
                         else if (w == "WITH") cont = (p + 1 < t.Count && (t[p + 1].Op("(") || t[p + 1].IsAny("TIES", "CHECK", "NOCHECK"))) || kind == "CREATE" || kind == "ALTER";
                         else if (w == "EXEC" || w == "EXECUTE") cont = kind == "INSERT" && !seenSel;
                         if (!cont) break;
