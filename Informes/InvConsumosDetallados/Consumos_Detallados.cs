@@ -16,7 +16,8 @@ namespace Reports
     /// </summary>
     public class Consumos_Detallados : StiReport
     {
-        public string RutEmpresa;
+        /// <summary>Never null: Listado reads its type before it sets it.</summary>
+        public string RutEmpresa = "";
         public int tipo;
         public int coduninegi;
         public int coduninegf = 999999;

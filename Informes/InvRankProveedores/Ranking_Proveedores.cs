@@ -16,7 +16,8 @@ namespace Reports
     /// </summary>
     public class Ranking_Proveedores : StiReport
     {
-        public string RutEmpresa;
+        /// <summary>Never null: Listado reads its type before it sets it.</summary>
+        public string RutEmpresa = "";
         public DateTime FecIni = new DateTime(1900, 1, 1);
         public DateTime FecFin = DateTime.Today;
         public int posicion;

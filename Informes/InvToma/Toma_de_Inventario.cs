@@ -16,7 +16,8 @@ namespace Reports
     /// </summary>
     public class Toma_de_Inventario : StiReport
     {
-        public string RutEmpresa;
+        /// <summary>Never null: Listado reads its type before it sets it.</summary>
+        public string RutEmpresa = "";
         public int codToma;
         public int bodega;
         public DateTime fecha = DateTime.Today;

@@ -18,7 +18,8 @@ namespace Reports
     /// </summary>
     public class Pendiente_Orden_de_Compra : StiReport
     {
-        public string RutEmpresa;
+        /// <summary>Never null: Listado reads its type before it sets it.</summary>
+        public string RutEmpresa = "";
         public int Tipo = 1;
         public DateTime FecIni = new DateTime(1900, 1, 1);
         public DateTime FecFin = DateTime.Today;

@@ -18,7 +18,8 @@ namespace Reports
     /// </summary>
     public class Orden_de_Compra : StiReport
     {
-        public string RutEmpresa;
+        /// <summary>Never null: Listado reads its type before it sets it.</summary>
+        public string RutEmpresa = "";
         public decimal totalOrden;
         public StiPage Page1;
         public StiReportTitleBand ReportTitleBand1;
@@ -112,7 +113,7 @@ namespace Reports
                 x += anchos[i];
             }
             ((StiText)DataBand1.Components[0]).GetTag += numinv__GetTag;
-            Texto(FooterBand1, "Text16", 0, 10, "Total");
+            Texto(FooterBand1, "Text16", 0, 10, "Total Orden de Compra");
             Texto(FooterBand1, "Text17", x - 4, 2.2, null, Text17__GetValue, true);
             this.DataBand1.BeginRender += DataBand1__BeginRender;
             this.DataBand1.Rendering += DataBand1__Rendering;
