@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Starts the program with its stand-ins: builds it, starts the SQL Server stand-in (loading the
 # database scripts into a new data folder) and the S3 stand-in unless they already listen on the
-# ports config.ini names, then runs Inventario.exe under Mono.
+# ports config.ini names, and the sales program stand-in, then runs Inventario.exe under Mono.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Enterprise.sln -nologo -v q
@@ -21,5 +21,12 @@ if ! escucha "$s3_port"; then
   mkdir -p data/s3
   dotnet stubs/S3/bin/Debug/net10.0/S3.dll --port "$s3_port" data/s3 > data/s3.log 2>&1 &
   esperar "$s3_port"
+fi
+# The sales program stand-in answers on the named pipe of the company's RUT (documents of groups 10/50).
+valor() { grep -i "^$1=" "$ini" | head -1 | sed 's/^[^=]*=//' | tr -d '\r'; }
+rut=$(valor rutempresa)
+if ! ss -xl | grep -F "CoreFxPipe_Ventas y Distribucion - $rut" > /dev/null; then
+  mkdir -p data
+  mono stubs/Ventas/bin/Debug/net48/Ventas.exe "$rut" "Data Source=$(valor server);Initial Catalog=$(valor ventas);User ID=$(valor user);Password=$(valor password)" > data/ventas.log 2>&1 &
 fi
 LANG=es_CL.UTF-8 MONO_IOMAP=all mono bin/Inventario.exe

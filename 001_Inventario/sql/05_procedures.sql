@@ -84,7 +84,6 @@ BEGIN
       AND (@codsub = '' OR a.codsub = @codsub)
       AND (@compuestos = 0 OR a.compuesto = 1)
       AND (@facturables = 0 OR ISNULL(f.facturable, 0) = 1)
-      AND (@sistema = '' OR a.sistema = @sistema)
       AND (@activo = 2 OR a.activo = @activo)
     ORDER BY a.codbus
 END
@@ -1119,7 +1118,7 @@ BEGIN
     LEFT JOIN conUnidadNegocio n ON n.idunineg = e.codcen
     LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
     LEFT JOIN InvBodega b ON b.codbod = d.codbod
-    WHERE ((@tipo IN (0, 1) AND e.coddoc = 1) OR (@tipo = 4 AND e.coddoc = 4) OR (@tipo NOT IN (0, 1, 4) AND e.coddoc IN (1, 4)))
+    WHERE ((@tipo IN (0, 1) AND e.coddoc = 1) OR (@tipo NOT IN (0, 1) AND e.coddoc IN (1, 4)))
       AND (@uninegi = 0 OR e.codcen BETWEEN @uninegi AND @uninegf)
       AND e.numinv BETWEEN @numdoci AND @numdocf
       AND e.fecdoc >= @emisioni AND e.fecdoc < DATEADD(day, 1, @emisionf)

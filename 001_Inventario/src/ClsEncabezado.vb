@@ -145,6 +145,9 @@ Public Class ClsEncabezado
 
             Dim lineas As New List(Of DataRow)
             For Each r As DataRow In detalle.Rows
+                ' A line still being edited in the grid keeps its typed values as proposed ones, which
+                ' ImportRow below would not copy.
+                If r.RowState <> DataRowState.Deleted Then r.EndEdit()
                 If r.RowState <> DataRowState.Deleted AndAlso Not IsDBNull(r("codbus")) AndAlso CStr(r("codbus")).Trim <> "" Then lineas.Add(r)
             Next
             Dim suma As Decimal = 0
