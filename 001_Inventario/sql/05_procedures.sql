@@ -50,7 +50,7 @@ CREATE PROCEDURE sp_invArticulos
     @facturables INT = 0,
     @balanza INT = 0,
     @origen INT = 0,
-    @sistema VARCHAR(100) = '',
+    @sistema VARCHAR(100) = '', -- the calling program ("Ven"/"Inv"), not a filter
     @activo INT = 2
 AS
 BEGIN
@@ -84,7 +84,6 @@ BEGIN
       AND (@codsub = '' OR a.codsub = @codsub)
       AND (@compuestos = 0 OR a.compuesto = 1)
       AND (@facturables = 0 OR ISNULL(f.facturable, 0) = 1)
-      AND (@sistema = '' OR a.sistema = @sistema)
       AND (@activo = 2 OR a.activo = @activo)
     ORDER BY a.codbus
 END

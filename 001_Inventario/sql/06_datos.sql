@@ -34,10 +34,11 @@ VALUES (1, '2', '3', '5', '0', '0', '0', '1', '0', '0', '0', CONVERT(VARCHAR(4),
         CONVERT(VARCHAR(10), GETDATE(), 105), '', '1.0', '', 0, 0, 0)
 GO
 
+-- directorio1/2: the folder the electronic-document files go to (no screen sets them).
 INSERT INTO VenParametros (id, larfam, larsub, larart, [año], periodo, fecha, coment, version, conpedido,
-                           default_sucursal, a_servidor, cotizacion_bloqueado, documento_bloqueado, NP_bloqueado)
+                           default_sucursal, a_servidor, cotizacion_bloqueado, documento_bloqueado, NP_bloqueado, directorio1, directorio2)
 VALUES (1, '2', '3', '5', YEAR(GETDATE()), YEAR(GETDATE()), CONVERT(VARCHAR(10), GETDATE(), 105), '', '1.0', '0',
-        '0', '', '0', '0', '0')
+        '0', '', '0', '0', '0', '/tmp/inventario/dte', '/tmp/inventario/dte')
 GO
 
 INSERT INTO InvPeriodos ([año], mes01, mes02, mes03, mes04, mes05, mes06, mes07, mes08, mes09, mes10, mes11, mes12, loging, fecing, logmod, fecmod)

@@ -51,7 +51,7 @@ Public Class FrmDocumentoInventario
         lblNomcte = New Label With {.Location = New Point(3 * 225 + 8, 26), .AutoSize = True}
         cab.Controls.Add(lblNomcte)
         dgvDetalle = New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersVisible = False,
-            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .BackgroundColor = Color.White}
+            .BackgroundColor = Color.White}
         lblTotal = New Label With {.Dock = DockStyle.Bottom, .Height = 24, .TextAlign = ContentAlignment.MiddleRight, .Font = New Font("Tahoma", 9, FontStyle.Bold)}
         Controls.Add(dgvDetalle) : Controls.Add(lblTotal) : Controls.Add(cab) : Controls.Add(barra)
         ResumeLayout(False)
@@ -234,7 +234,8 @@ Public Class FrmDocumentoInventario
             c.Visible = titulos.ContainsKey(c.Name)
             If c.Visible Then c.HeaderText = titulos(c.Name)
             c.ReadOnly = Not {"codbus", "cantidad", "preuni", "fecent"}.Contains(c.Name)
-            If c.Name = "nomart" Then c.FillWeight = 300
+            c.Width = If(c.Name = "nomart", 330, 95)
+            If c.ValueType Is GetType(Decimal) Then c.DefaultCellStyle.Format = "#,##0.####"
         Next
     End Sub
 
@@ -326,10 +327,29 @@ Public Class FrmDocumentoInventario
                 r("docref1") = CLng(txtDocref.Text) : r("numlinorden") = l("numlin")
                 det.Rows.Add(r)
             Next
+            If coddoc = 6 Then ElegirOferta(CLng(txtDocref.Text))
             TotalesdedeLookup()
         Catch ex As Exception
             Log(dirdellog, "ERROR – Al Cargar Referencia " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A request with supplier offers (invOfertas): the offer picked in ayuOfertaOC gives the order's
+    ''' supplier and the price of each line loaded from the request.
+    ''' </summary>
+    Private Sub ElegirOferta(solicitud As Long)
+        If Num(SqlValor(StrCon, "SELECT COUNT(*) FROM InvOfertas WHERE coddoc = 8 AND numinv = @numinv", "@numinv", solicitud)) = 0 Then Exit Sub
+        retornoInteger = 0 : retornoString = "" : codigodoc = "8"
+        Dim ayu As New ayuOfertaOC With {.numinv = CInt(solicitud)}
+        ayu.ShowDialog(Me)
+        If retornoInteger = 0 Then Exit Sub
+        txtRutcte.Text = retornoString : MuestraProveedor()
+        For Each r As DataRow In Detalle().Rows
+            If CLng(Num(r("docref1"))) <> solicitud Then Continue For
+            Dim ofertas As DataTable = New ClsOfertas(StrCon) With {.Numinv = CStr(solicitud), .Numlin = CStr(r("numlinorden"))}.ObtenerOfertas(retornoInteger)
+            If ofertas.Rows.Count > 0 Then r("preuni") = Num(ofertas.Rows(0)("preuni"))
+        Next
     End Sub
 
     ''' <summary>Line extras of orders and requests (unit, business unit, item, alternate quantity).</summary>

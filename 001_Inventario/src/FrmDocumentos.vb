@@ -556,6 +556,7 @@ Public Class FrmDocumentos
         If Not existe OrElse Array.IndexOf(CodigosElectronicos, CodSII) < 0 Then Return False
         Dim par As New ParametrosVen(StrCon)
         If Not par.Leer() OrElse String.IsNullOrEmpty(par.directorio1) OrElse par.directorio1.Trim = "" Then Return False
+        IO.Directory.CreateDirectory(par.directorio1)
         LlenaDatosArchivo()
         dgvdetalle_g = dgvDetalle
         Try

@@ -183,7 +183,7 @@ Public Class ayuOfertaOC
                 retornoString = dgvAyuda.Rows(rowI).Cells("rutProveedor2").Value.ToString
                 Me.Close()
             Case dgvAyuda.Columns("total3").Index
-                retornoInteger = 2
+                retornoInteger = 3
                 retornoString = dgvAyuda.Rows(rowI).Cells("rutProveedor3").Value.ToString
                 Me.Close()
             Case Else
