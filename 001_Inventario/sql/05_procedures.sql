@@ -50,7 +50,7 @@ CREATE PROCEDURE sp_invArticulos
     @facturables INT = 0,
     @balanza INT = 0,
     @origen INT = 0,
-    @sistema VARCHAR(100) = '',
+    @sistema VARCHAR(100) = '', -- the calling program ("Ven"/"Inv"), not a filter
     @activo INT = 2
 AS
 BEGIN
