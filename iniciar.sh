@@ -5,6 +5,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Enterprise.sln -nologo -v q
+locale -a 2>/dev/null | grep -qi '^es_CL.utf8$' || localedef -i es_CL -f UTF-8 es_CL.UTF-8 || true
 ini=001_Inventario/config.ini
 escucha() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 esperar() { for i in $(seq 1 120); do escucha "$1" && return 0; sleep 1; done; return 1; }

@@ -31,6 +31,7 @@ Public Class FrmMenuPrincipal
         Opcion(inventario, "Artículos", "nodo021", Sub() Abrir(FrmMaestroArticulos))
         Opcion(inventario, "Unidades de Medida", "nodo028", Sub() Abrir(New FrmUnidades))
         Opcion(inventario, "Ubicaciones de Almacén", "nodo035", Sub() Abrir(New FrmBodegas))
+        Opcion(inventario, "Líneas", "nodo041", Sub() Abrir(New FrmFamilias))
         Opcion(inventario, "Sublíneas", "nodo041", Sub() Abrir(New FrmSubFamilias))
         Opcion(inventario, "Provisión Salidas", "nodo048", Sub() Abrir(New FrmConsumo))
         Opcion(inventario, "Provisión Entradas", "nodo055", Sub() Abrir(New FrmEntrada))

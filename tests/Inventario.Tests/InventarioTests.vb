@@ -170,6 +170,21 @@ Public Class InventarioTests
     End Sub
 
     <Fact>
+    Public Sub Linea_se_graba_y_no_se_borra_con_articulos()
+        Dim cod As String = Codigo("L", 5)
+        Dim f As New Familias(StrCon)
+        f.codfam = cod
+        f.nomfam = "LINEA"
+        f.Grabar()
+        Dim f2 As New Familias(StrCon)
+        f2.codfam = cod
+        Assert.True(f2.Leer())
+        Assert.False(f2.FamEnUso())
+        Sql("INSERT INTO InvArticulos (codbus, codfam) VALUES (@c, @f)", "@c", Codigo("LF", 6), "@f", cod)
+        Assert.True(f2.FamEnUso())
+    End Sub
+
+    <Fact>
     Public Sub Bodega_se_graba_con_comillas_y_su_uso_se_informa()
         Dim vacia As New Bodega(StrCon)
         vacia.codbod = ""
