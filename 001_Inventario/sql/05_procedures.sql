@@ -840,6 +840,8 @@ GO
 
 -- ===================== Customers, geography, company =====================
 
+-- FrmClientes and FrmProveedores call these three with the same arguments (0, 99999999, 1), so the
+-- lists hold every account in the RUT range, whatever its type.
 CREATE PROCEDURE sp_ConCuentaCorriente_Extendido
     @rutini INT = 0, @rutfin INT = 99999999, @tipo INT = 1
 AS
@@ -849,7 +851,7 @@ BEGIN
            c.foncte1, c.foncte2, c.faxcte1, c.emacte, c.codpag, c.plapag, c.maxcred, c.status, c.coment
     FROM conCtacte c
     LEFT JOIN PriComuna m ON m.IdComuna = c.comcte
-    WHERE c.rutcte BETWEEN @rutini AND @rutfin AND (c.tipo = @tipo OR c.tipo = 9)
+    WHERE c.rutcte BETWEEN @rutini AND @rutfin
     ORDER BY c.nomcte
 END
 GO
@@ -863,7 +865,7 @@ BEGIN
            k.foncon1, k.foncon2, k.faxcon1, k.coment
     FROM conCtacte c
     INNER JOIN conContactos k ON k.rutcte = c.rutcte
-    WHERE c.rutcte BETWEEN @rutini AND @rutfin AND (c.tipo = @tipo OR c.tipo = 9)
+    WHERE c.rutcte BETWEEN @rutini AND @rutfin
     ORDER BY c.nomcte, k.codcon
 END
 GO
@@ -876,7 +878,7 @@ BEGIN
     SELECT c.rutcte, c.digcte, c.nomcte, s.codsuc, s.nomsuc, s.dirsuc, s.dirdes, s.ciudad, s.fonsuc, s.faxsuc
     FROM conCtacte c
     INNER JOIN ConSucursales s ON s.rutcte = c.rutcte
-    WHERE c.rutcte BETWEEN @rutini AND @rutfin AND (c.tipo = @tipo OR c.tipo = 9)
+    WHERE c.rutcte BETWEEN @rutini AND @rutfin
     ORDER BY c.nomcte, s.codsuc
 END
 GO

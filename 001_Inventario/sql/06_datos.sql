@@ -1,4 +1,5 @@
--- The rows the program needs to start: the company, the parameter rows, the periods of the current year,
+-- The rows the program needs to start: the company, the parameter rows, the periods of the current year, one warehouse
+-- (screens that list warehouses select the first one), a region with its city and communes (customers and suppliers need a commune),
 -- and the user admin (password admin, kept as plain text as Usuarios.vb compares it) with a profile that opens every menu node.
 -- Batches end with a line GO.
 
@@ -25,6 +26,18 @@ INSERT INTO Registro (rutemp, digemp, empresa, nombre_fantasia, giremp, giro, di
 VALUES (76123456, '0', 'EMPRESA DE INVENTARIO LIMITADA', 'EMPRESA DE INVENTARIO', 'COMERCIALIZADORA', 'COMERCIALIZADORA',
         'AV. PRINCIPAL 100', 'SANTIAGO', 0, 13, 0, '', '', '', '', 0, 0, 'SANTIAGO CENTRO', '', 0, '', '',
         CONVERT(DATETIME, '01-01-2020', 105), 0, CONVERT(DATETIME, '01-01-2020', 105), 0, '', '')
+GO
+
+INSERT INTO InvBodega (codbod, nombod) VALUES (1, 'BODEGA CENTRAL')
+GO
+
+INSERT INTO Region (Id, Region) VALUES (13, 'Metropolitana de Santiago')
+INSERT INTO Ciudad (Id, Id_Region, Ciudad) VALUES (1, 13, 'SANTIAGO')
+INSERT INTO Comuna (Id, Id_region, Id_ciudad, Comuna) VALUES (13101, 13, 1, 'Santiago')
+INSERT INTO Comuna (Id, Id_region, Id_ciudad, Comuna) VALUES (13123, 13, 1, 'Providencia')
+INSERT INTO priRegion (idRegion, descripcion) VALUES (13, 'METROPOLITANA DE SANTIAGO')
+INSERT INTO PriComuna (IdComuna, idRegion, idCiudad, descripcion) VALUES (13101, 13, 1, 'SANTIAGO')
+INSERT INTO PriComuna (IdComuna, idRegion, idCiudad, descripcion) VALUES (13123, 13, 1, 'PROVIDENCIA')
 GO
 
 INSERT INTO InvParametros (id, larfam, larsub, larart, manejaitem, conventa, cenxdetalle, modfecha, validaoc,

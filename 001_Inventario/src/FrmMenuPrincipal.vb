@@ -78,7 +78,13 @@ Public Class FrmMenuPrincipal
 
         Dim utilidades = Grupo("Utilidades", "")
         Opcion(utilidades, "Impresora", "", Sub() Abrir(New FrmImpresoras))
-        Opcion(utilidades, "Diseño de Documentos", "", Sub() Abrir(New FrmDiseñadorDocumentos))
+        ' The designer edits the template of the document code in its Tag.
+        Dim diseno = Opcion(utilidades, "Diseño de Documentos", "", Sub()
+                                                                    End Sub)
+        For Each plantilla As String In {"1 Parte de Entrada", "2 Consumo", "3 Traspaso", "4 Devolución", "6 Orden de Compra", "8 Solicitud"}
+            Dim codigo As Integer = CInt(plantilla.Split(" "c)(0))
+            Opcion(diseno, plantilla.Substring(2), "", Sub() Abrir(New FrmDiseñadorDocumentos With {.Tag = codigo}))
+        Next
         Opcion(utilidades, "Archivos", "", Sub() Abrir(New FrmArchivos))
         Opcion(utilidades, "Imágenes de Artículos", "", Sub() Abrir(New FrmPruebaImagenes))
         Opcion(utilidades, "Salir", "", Sub() Close())

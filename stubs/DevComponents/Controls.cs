@@ -15,14 +15,12 @@ namespace DevComponents.DotNetBar
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public bool WordWrap { get; set; }
 
-        private static readonly Regex Markup = new Regex("<br\\s*/?>|<[^>]*>", RegexOptions.IgnoreCase);
-
         /// <summary>Text markup such as &lt;b&gt;..&lt;/b&gt; is drawn as plain text.</summary>
         protected override void OnPaint(PaintEventArgs e)
         {
             string text = Text ?? "";
             if (text.IndexOf('<') < 0) { base.OnPaint(e); return; }
-            string plain = Markup.Replace(text, m => m.Value.StartsWith("<br", StringComparison.OrdinalIgnoreCase) ? "\n" : "");
+            string plain = TextMarkup.Plain(text);
             var flags = TextFormatFlags.WordBreak;
             if (TextAlign == ContentAlignment.MiddleCenter || TextAlign == ContentAlignment.TopCenter || TextAlign == ContentAlignment.BottomCenter)
                 flags |= TextFormatFlags.HorizontalCenter;
@@ -30,11 +28,20 @@ namespace DevComponents.DotNetBar
         }
     }
 
+    /// <summary>Text markup such as &lt;b&gt;..&lt;/b&gt; is kept out of the shown text.</summary>
     public class ButtonX : Button
     {
+        public override string Text { get => base.Text; set => base.Text = TextMarkup.Plain(value); }
         public eButtonColor ColorTable { get; set; }
         public eDotNetBarStyle Style { get; set; }
         public eButtonTextAlignment TextAlignment { get; set; }
+    }
+
+    internal static class TextMarkup
+    {
+        private static readonly Regex Markup = new Regex("<br\\s*/?>|<[^>]*>", RegexOptions.IgnoreCase);
+        public static string Plain(string text) =>
+            text == null || text.IndexOf('<') < 0 ? text : Markup.Replace(text, m => m.Value.StartsWith("<br", StringComparison.OrdinalIgnoreCase) ? "\n" : "").Trim();
     }
 
     /// <summary>Settings of a button shown inside a text or number box.</summary>

@@ -45,7 +45,7 @@ namespace DevComponents.DotNetBar
             set { visible = value; foreach (var v in Views) v.Visible = value; }
         }
 
-        internal string DisplayText => text ?? "";
+        internal string DisplayText => TextMarkup.Plain(text) ?? "";
 
         internal void OnStructureChanged()
         {
