@@ -19,4 +19,11 @@ Public Class AyuOfertas
 
     End Sub
 
+    ' The chosen file stays in TextBoxX1 for the caller.
+    Private Sub BtnArchivo1_Click(sender As Object, e As EventArgs) Handles BtnArchivo1.Click
+        Using dlg As New OpenFileDialog
+            If dlg.ShowDialog(Me) = DialogResult.OK Then TextBoxX1.Text = dlg.FileName : Close()
+        End Using
+    End Sub
+
 End Class

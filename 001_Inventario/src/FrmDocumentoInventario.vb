@@ -17,7 +17,7 @@ Public Class FrmDocumentoInventario
     Friend txtDocref, txtGlosa As TextBox
     Friend lblNomcte, lblTotal As Label
     Friend WithEvents dgvDetalle As DataGridView
-    Friend WithEvents btnNuevo, btnGrabar, btnImprimir, btnAgregar, btnQuitar, btnReferencia, btnSalir As Button
+    Friend WithEvents btnNuevo, btnGrabar, btnImprimir, btnAgregar, btnQuitar, btnReferencia, btnOfertas, btnSalir As Button
 
     Public Sub New()
         Me.New(0)
@@ -36,7 +36,7 @@ Public Class FrmDocumentoInventario
         Dim barra As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}
         btnNuevo = Boton(barra, "Nuevo") : btnGrabar = Boton(barra, "Grabar") : btnImprimir = Boton(barra, "Imprimir")
         btnAgregar = Boton(barra, "Agregar Artículos") : btnQuitar = Boton(barra, "Quitar Línea")
-        btnReferencia = Boton(barra, "Cargar Referencia") : btnSalir = Boton(barra, "Salir")
+        btnReferencia = Boton(barra, "Cargar Referencia") : btnOfertas = Boton(barra, "Ofertas") : btnSalir = Boton(barra, "Salir")
         Dim cab As New Panel With {.Dock = DockStyle.Top, .Height = 100}
         txtNuminv = New TextBox : Campo(cab, "Número", txtNuminv, 0, 0)
         dtpFecDoc = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha", dtpFecDoc, 1, 0)
@@ -87,6 +87,7 @@ Public Class FrmDocumentoInventario
         CmbCodcen.Parent.Visible = (coddoc <> 1 AndAlso coddoc <> 3)
         txtDocref.Parent.Visible = (coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 6)
         btnReferencia.Visible = txtDocref.Parent.Visible
+        btnOfertas.Visible = (coddoc = 8)
         Try
             Dim bod As DataTable = SqlTabla(StrCon, "SELECT codbod, nombod FROM InvBodega ORDER BY codbod")
             Enlaza(CmbCodbod, bod, "codbod", "nombod")
@@ -159,7 +160,9 @@ Public Class FrmDocumentoInventario
         Selecciona(CmbCodcen, enc.codcen) : Selecciona(CmbTipo, enc.tipo)
         txtDocref.Text = If(enc.docref1 = "0", "", enc.docref1)
         txtGlosa.Text = enc.glosa
-        dgvDetalle.DataSource = enc.LeerDetalle()
+        Dim det As DataTable = enc.LeerDetalle()
+        If coddoc = 8 Then LeerOfertas(enc.numinv, det)
+        dgvDetalle.DataSource = det
         existe = True
         TotalesdedeLookup()
     End Sub
@@ -177,15 +180,20 @@ Public Class FrmDocumentoInventario
     End Function
 
     Private Sub MuestraProveedor()
-        lblNomcte.Text = ""
-        If Num(txtRutcte.Text) = 0 Then Exit Sub
+        lblNomcte.Text = NombreProveedor(txtRutcte.Text)
+    End Sub
+
+    ''' <summary>Name of supplier rut, "NO EXISTE" when unknown, "" when no rut.</summary>
+    Private Shared Function NombreProveedor(rut As Object) As String
+        If Num(rut) = 0 Then Return ""
         Try
-            Dim v As Object = SqlValor(StrCon, "SELECT nomcte FROM conCtacte WHERE rutcte = @rutcte", "@rutcte", CInt(Num(txtRutcte.Text)))
-            lblNomcte.Text = If(v Is Nothing, "NO EXISTE", v.ToString.Trim)
+            Dim v As Object = SqlValor(StrCon, "SELECT nomcte FROM conCtacte WHERE rutcte = @rutcte", "@rutcte", CInt(Num(rut)))
+            Return If(v Is Nothing, "NO EXISTE", v.ToString.Trim)
         Catch ex As Exception
             Log(dirdellog, "ERROR – Al Leer Proveedor " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
+            Return ""
         End Try
-    End Sub
+    End Function
 
     Private Sub txtRutcte_Leave(sender As Object, e As EventArgs) Handles txtRutcte.Leave
         MuestraProveedor()
@@ -339,7 +347,8 @@ Public Class FrmDocumentoInventario
     ''' supplier and the price of each line loaded from the request.
     ''' </summary>
     Private Sub ElegirOferta(solicitud As Long)
-        If Num(SqlValor(StrCon, "SELECT COUNT(*) FROM InvOfertas WHERE coddoc = 8 AND numinv = @numinv", "@numinv", solicitud)) = 0 Then Exit Sub
+        Dim lineas As DataTable = SqlTabla(StrCon, "SELECT numlin, rutProveedor1, rutProveedor2, rutProveedor3 FROM InvOfertas WHERE coddoc = 8 AND numinv = @numinv", "@numinv", solicitud)
+        If lineas.Rows.Count = 0 Then Exit Sub
         retornoInteger = 0 : retornoString = "" : codigodoc = "8"
         Dim ayu As New ayuOfertaOC With {.numinv = CInt(solicitud)}
         ayu.ShowDialog(Me)
@@ -347,6 +356,8 @@ Public Class FrmDocumentoInventario
         txtRutcte.Text = retornoString : MuestraProveedor()
         For Each r As DataRow In Detalle().Rows
             If CLng(Num(r("docref1"))) <> solicitud Then Continue For
+            ' Only lines offered by the supplier picked (a line without offers keeps its price).
+            If lineas.Select("numlin = " & CInt(Num(r("numlinorden"))) & " AND rutProveedor" & retornoInteger & " = " & CLng(Num(retornoString))).Length = 0 Then Continue For
             Dim ofertas As DataTable = New ClsOfertas(StrCon) With {.Numinv = CStr(solicitud), .Numlin = CStr(r("numlinorden"))}.ObtenerOfertas(retornoInteger)
             If ofertas.Rows.Count > 0 Then r("preuni") = Num(ofertas.Rows(0)("preuni"))
         Next
@@ -400,10 +411,110 @@ Public Class FrmDocumentoInventario
             enc.tipref1 = If(coddoc = 1, "6", "8")
         End If
         If enc.Grabar(Detalle()) Then
+            If coddoc = 8 Then GrabarOfertas(enc.numinv, Detalle())
             existe = True
             Abrir(enc.numinv)
             Mensaje_Balloom(Me, "Notificación", Text & " N° " & enc.numinv & " grabado", 5, 1)
         End If
+    End Sub
+
+    Private Shared ReadOnly CamposOferta() As String = {"RutProveedor", "Preuni", "RutaArchivo"}
+
+    ''' <summary>
+    ''' Offers of request numinv from invOfertas into column "oferta" of its lines (a ClsOfertas per
+    ''' line, matched by numlin; DBNull when the line has none).
+    ''' </summary>
+    Friend Shared Sub LeerOfertas(numinv As String, t As DataTable)
+        If Not t.Columns.Contains("oferta") Then t.Columns.Add("oferta", GetType(ClsOfertas))
+        For Each l As DataRow In SqlTabla(StrCon, "SELECT * FROM InvOfertas WHERE coddoc = 8 AND numinv = @numinv", "@numinv", CLng(numinv)).Rows
+            For Each r As DataRow In t.Select("numlin = " & CInt(l("numlin")))
+                Dim o As New ClsOfertas(StrCon) With {.Numinv = numinv, .Numlin = Txt(l, "numlin"), .IdLinea = Txt(l, "idLinea")}
+                For n As Integer = 1 To 3
+                    For Each c As String In CamposOferta
+                        CallByName(o, c & n, CallType.Let, Txt(l, c & n, If(c = "RutaArchivo", "", "0")))
+                    Next
+                Next
+                r("oferta") = o
+            Next
+        Next
+        t.AcceptChanges()
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the offers of request numinv (codigodoc 8) by those in column "oferta" of its saved
+    ''' lines: Borrar_Ofertas, then Grabar_Ofertas per line with numlin, article and quantity of the
+    ''' line and pretot n = cantidad × preuni n.
+    ''' </summary>
+    Friend Shared Sub GrabarOfertas(numinv As String, t As DataTable)
+        codigodoc = "8"
+        Dim ofertas As New ClsOfertas(StrCon) With {.Numinv = numinv}
+        ofertas.Borrar_Ofertas()
+        If Not t.Columns.Contains("oferta") Then Exit Sub
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        For Each r As DataRow In t.Rows
+            If r.RowState = DataRowState.Deleted OrElse IsDBNull(r("oferta")) OrElse Txt(r, "codbus") = "" Then Continue For
+            Dim o As ClsOfertas = CType(r("oferta"), ClsOfertas)
+            Dim cant As Decimal = Num(r("cantidad"))
+            ' Grabar_Ofertas writes the numbers into the SQL text, so they go without the comma of es-CL.
+            Dim g As New ClsOfertas(StrCon) With {.Numinv = numinv, .Numlin = CStr(r("numlin")), .Codbus = Txt(r, "codbus"), .Nomart = Txt(r, "nomart"),
+                .Cantidad = cant.ToString(inv), .IdLinea = If(o.IdLinea, "")}
+            For n As Integer = 1 To 3
+                Dim p As Decimal = Num(CallByName(o, "Preuni" & n, CallType.Get))
+                CallByName(g, "RutProveedor" & n, CallType.Let, CLng(Num(CallByName(o, "RutProveedor" & n, CallType.Get))).ToString)
+                CallByName(g, "Preuni" & n, CallType.Let, p.ToString(inv))
+                CallByName(g, "Pretot" & n, CallType.Let, Math.Round(cant * p, 2).ToString(inv))
+                CallByName(g, "RutaArchivo" & n, CallType.Let, If(CallByName(o, "RutaArchivo" & n, CallType.Get), ""))
+            Next
+            g.Grabar_Ofertas()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Offers 1..3 of the selected request line: supplier RUT and unit price typed in the grid, the
+    ''' file of an offer chosen in AyuOfertas (double-click on Archivo). Kept in the line until the
+    ''' request is saved; a line whose three RUTs are empty keeps no offer.
+    ''' </summary>
+    Private Sub btnOfertas_Click(sender As Object, e As EventArgs) Handles btnOfertas.Click
+        dgvDetalle.EndEdit()
+        If dgvDetalle.CurrentRow Is Nothing Then Exit Sub
+        Dim r As DataRow = CType(dgvDetalle.CurrentRow.DataBoundItem, DataRowView).Row
+        If Txt(r, "codbus") = "" Then Exit Sub
+        If Not Detalle().Columns.Contains("oferta") Then Detalle().Columns.Add("oferta", GetType(ClsOfertas)) : FormatoGrilla()
+        Dim o As ClsOfertas = If(IsDBNull(r("oferta")), New ClsOfertas(StrCon), CType(r("oferta"), ClsOfertas))
+        Dim t As New DataTable
+        t.Columns.Add("Oferta", GetType(Integer)) : t.Columns.Add("RUT Proveedor", GetType(Integer)) : t.Columns.Add("Proveedor")
+        t.Columns.Add("Precio Unit.", GetType(Decimal)) : t.Columns.Add("Archivo")
+        For n As Integer = 1 To 3
+            Dim rut As Integer = CInt(Num(CallByName(o, "RutProveedor" & n, CallType.Get)))
+            t.Rows.Add(n, rut, NombreProveedor(rut), Num(CallByName(o, "Preuni" & n, CallType.Get)), CallByName(o, "RutaArchivo" & n, CallType.Get))
+        Next
+        Dim g As New DataGridView With {.Dock = DockStyle.Fill, .DataSource = t, .AllowUserToAddRows = False, .RowHeadersVisible = False,
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .BackgroundColor = Color.White}
+        Dim ok As New Button With {.Text = "Aceptar", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
+        Dim f As New Form With {.Text = "Ofertas de " & Txt(r, "nomart"), .Size = New Size(700, 190), .StartPosition = FormStartPosition.CenterParent}
+        f.Controls.Add(g) : f.Controls.Add(ok)
+        AddHandler f.Shown, Sub() Array.ForEach({0, 2, 4}, Sub(i) g.Columns(i).ReadOnly = True)
+        AddHandler g.DataError, Sub(s, ev) ev.Cancel = True
+        AddHandler g.CellEndEdit, Sub(s, ev) If ev.ColumnIndex = 1 Then t.Rows(ev.RowIndex)(2) = NombreProveedor(t.Rows(ev.RowIndex)(1))
+        AddHandler g.CellDoubleClick,
+            Sub(s, ev)
+                If ev.RowIndex < 0 OrElse ev.ColumnIndex <> 4 Then Exit Sub
+                Dim ayu As New AyuOfertas With {.oferta = ev.RowIndex + 1, .nomart = Txt(r, "nomart")}
+                ayu.TextBoxX1.Text = Txt(t.Rows(ev.RowIndex), "Archivo")
+                ayu.ShowDialog(f)
+                t.Rows(ev.RowIndex)("Archivo") = ayu.TextBoxX1.Text
+            End Sub
+        If f.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        g.EndEdit()
+        Dim hay As Boolean = False
+        For n As Integer = 1 To 3
+            Dim l As DataRow = t.Rows(n - 1)
+            hay = hay OrElse Num(l(1)) <> 0
+            CallByName(o, "RutProveedor" & n, CallType.Let, CStr(Num(l(1))))
+            CallByName(o, "Preuni" & n, CallType.Let, CStr(Num(l(3))))
+            CallByName(o, "RutaArchivo" & n, CallType.Let, Txt(l, "Archivo"))
+        Next
+        r("oferta") = If(hay, o, CObj(DBNull.Value))
     End Sub
 
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click

@@ -3,7 +3,8 @@ Imports Inventario
 
 ''' <summary>
 ''' Inventory documents through ClsEncabezado: a receipt read back with its stock effect, the
-''' check behind "Documento Ya Existe", and a consumption against a request.
+''' check behind "Documento Ya Existe", a consumption against a request and the supplier offers of a
+''' request line.
 ''' </summary>
 Public Class DocumentosTests
 
@@ -110,6 +111,38 @@ Public Class DocumentosTests
 
         Assert.Equal(2D, CDec(sol.LeerDetalle().Rows(0)("salcan")))
         Assert.Equal(7D, Stock("DOC-001", 1))
+    End Sub
+
+    <Fact>
+    Public Sub Ofertas_de_una_linea_de_solicitud_se_guardan_y_dan_el_precio_del_proveedor()
+        Dim sol As ClsEncabezado = Documento(8, 880004)
+        sol.tipo = "2" : sol.aprobacion = "1"
+        Dim t As DataTable = ClsEncabezado.TablaDetalle()
+        Linea(t, "DOC-001", 10, 0)
+        Linea(t, "DOC-002", 4, 0)
+        Assert.True(sol.Grabar(t))
+
+        ' As the request screen keeps them: a ClsOfertas in column "oferta" of the line, stored
+        ' after the request.
+        FrmDocumentoInventario.LeerOfertas("880004", t)
+        t.Rows(1)("oferta") = New ClsOfertas(StrCon) With {.RutProveedor1 = "76555444", .Preuni1 = "120,5", .RutProveedor2 = "77111222", .Preuni2 = "99"}
+        FrmDocumentoInventario.GrabarOfertas("880004", t)
+
+        Dim d As DataTable = sol.LeerDetalle()
+        FrmDocumentoInventario.LeerOfertas("880004", d)
+        Assert.True(IsDBNull(d.Rows(0)("oferta")))
+        Dim o As ClsOfertas = CType(d.Rows(1)("oferta"), ClsOfertas)
+        Assert.Equal("77111222", o.RutProveedor2)
+        Assert.Equal(120.5D, CDec(o.Preuni1))
+        ' What an order loading this request takes for offer 2 of line 2 (ayuOfertaOC, ObtenerOfertas).
+        Dim precio As DataTable = New ClsOfertas(StrCon) With {.Numinv = "880004", .Numlin = "2"}.ObtenerOfertas(2)
+        Assert.Equal(99D, CDec(precio.Rows(0)("preuni")))
+        Assert.Equal(396D, CDec(Ejecutar("SELECT pretot2 FROM InvOfertas WHERE coddoc = 8 AND numinv = 880004 AND numlin = 2")))
+
+        ' Storing again replaces them: a line whose offer was taken away keeps none.
+        d.Rows(1)("oferta") = DBNull.Value
+        FrmDocumentoInventario.GrabarOfertas("880004", d)
+        Assert.Equal(0, CInt(Ejecutar("SELECT COUNT(*) FROM InvOfertas WHERE coddoc = 8 AND numinv = 880004")))
     End Sub
 
 End Class
