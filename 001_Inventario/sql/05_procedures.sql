@@ -874,11 +874,18 @@ CREATE PROCEDURE sp_ConCuentaCorriente_Despachos
 AS
 BEGIN
     SET NOCOUNT ON
+    -- Branches and the dispatch addresses that FrmDirDespacho keeps (codsuc 0).
     SELECT c.rutcte, c.digcte, c.nomcte, s.codsuc, s.nomsuc, s.dirsuc, s.dirdes, s.ciudad, s.fonsuc, s.faxsuc
     FROM conCtacte c
     INNER JOIN ConSucursales s ON s.rutcte = c.rutcte
     WHERE c.rutcte BETWEEN @rutini AND @rutfin
-    ORDER BY c.nomcte, s.codsuc
+    UNION ALL
+    SELECT c.rutcte, c.digcte, c.nomcte, 0, 'DESPACHO', '', d.dirdes, ISNULL(ci.Ciudad, ''), '', ''
+    FROM conCtacte c
+    INNER JOIN conDirecciones d ON d.rutcte = c.rutcte
+    LEFT JOIN Ciudad ci ON ci.Id = d.ciudes
+    WHERE c.rutcte BETWEEN @rutini AND @rutfin
+    ORDER BY 3, 1, 4
 END
 GO
 

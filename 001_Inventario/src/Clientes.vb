@@ -776,9 +776,20 @@ Public Class Clientes
             Dim r As DataRow = Fila("SELECT idRegion FROM PriComuna WHERE IdComuna = @id", "@id", idcom)
             If r IsNot Nothing Then idreg = Entero(r(0))
         End If
-        Dim idciu As Integer = IdPorNombre(_ciudes, "SELECT Id FROM Ciudad WHERE Ciudad = @nombre")
+        Dim idciu As Integer = IdCiudad(_ciudes, idreg)
         Return Ejecutar("INSERT INTO conDirecciones (rutcte, dirdes, comdes, ciudes, regdes) VALUES (@rutcte, @dirdes, @comdes, @ciudes, @regdes)",
                         "@rutcte", rut, "@dirdes", _dirdes.Trim, "@comdes", idcom, "@ciudes", idciu, "@regdes", idreg) > 0
+    End Function
+
+    ''' <summary>Id of city nombre in Ciudad; a city not listed yet is added (next Id, region idreg) so what was typed is kept.</summary>
+    Private Function IdCiudad(ByVal nombre As String, ByVal idreg As Integer) As Integer
+        Dim id As Integer = IdPorNombre(nombre, "SELECT Id FROM Ciudad WHERE Ciudad = @nombre")
+        If id <> 0 OrElse Texto(nombre).Trim = "" Then Return id
+        Dim r As DataRow = Fila("SELECT ISNULL(MAX(Id), 0) + 1 FROM Ciudad")
+        If r Is Nothing Then Return 0
+        id = Entero(r(0))
+        If Ejecutar("INSERT INTO Ciudad (Id, Id_Region, Ciudad) VALUES (@id, @reg, @nombre)", "@id", id, "@reg", idreg, "@nombre", Texto(nombre).Trim.ToUpper) < 1 Then Return 0
+        Return id
     End Function
 
     Private Function IdPorNombre(ByVal valor As String, ByVal sql As String) As Integer
@@ -819,7 +830,7 @@ Public Class Clientes
             Dim r As DataRow = Fila("SELECT idRegion FROM PriComuna WHERE IdComuna = @id", "@id", idcom)
             If r IsNot Nothing Then idreg = Entero(r(0))
         End If
-        Dim idciu As Integer = IdPorNombre(_ciudes, "SELECT Id FROM Ciudad WHERE Ciudad = @nombre")
+        Dim idciu As Integer = IdCiudad(_ciudes, idreg)
         Return Ejecutar("UPDATE conDirecciones SET dirdes = @dirdes, comdes = @comdes, ciudes = @ciudes, regdes = @regdes WHERE id = @id",
                         "@dirdes", _dirdes.Trim, "@comdes", idcom, "@ciudes", idciu, "@regdes", idreg, "@id", id) > 0
     End Function

@@ -30,7 +30,8 @@ namespace SqlServer
         /// <summary>Dates written the way the project writes them (dd-MM-yyyy, dd/MM/yyyy HH:mm:ss.fff, yyyy-MM-dd) become ISO text.</summary>
         public static string NormDate(string s)
         {
-            if (s == null || s.Length < 8 || s.Length > 30 || !char.IsDigit(s[0])) return s;
+            // Digits alone (a RUT such as 11111111) stay text: only a datetime column reads them as yyyyMMdd.
+            if (s == null || s.Length < 8 || s.Length > 30 || !char.IsDigit(s[0]) || s.All(char.IsDigit)) return s;
             var d = ParseDate(s); return d.HasValue ? Iso(d.Value) : s;
         }
 

@@ -88,6 +88,7 @@ Public Class ClientesTests
         Assert.False(c.Leer())
         c.tipo = tipo
         c.digcte = "k"
+        c.codcte = "20240131"
         c.nomcte = "COMERCIAL O'HIGGINS"
         c.gircte = "FERRETERIA"
         c.dircte = "AV. MATTA 100"
@@ -119,6 +120,7 @@ Public Class ClientesTests
         Assert.True(l.Leer())
         Assert.Equal("COMERCIAL O'HIGGINS", l.nomcte)
         Assert.Equal("K", l.digcte)
+        Assert.Equal("20240131", l.codcte) ' a code of digits (the RUT) stays text, never a date
         Assert.Equal(1, l.tipo)
         Assert.Equal(2, l.status)
         Assert.Equal(13101, l.comcte)
@@ -213,9 +215,11 @@ Public Class ClientesTests
         c.dirdes = "Av. Matta 100 "
         c.comdes = "NO EXISTE"
         Assert.False(c.LeerDespachoNombre(CStr(Rut), "AV. MATTA 100"))
+        c.ciudes = "Chillan Viejo"
         Assert.True(c.GrabarDespacho())
         Assert.True(c.LeerDespachoNombre(CStr(Rut), "av. matta 100"))
         Assert.False(c.LeerDespachoNombre(CStr(Rut), "OTRA CALLE 1"))
+        Assert.Equal("CHILLAN VIEJO", c.LeerDespachos().Rows(0)("ciudad")) ' a typed city is kept
         Assert.Equal(1, c.LeerDespachos().Rows.Count)
         BorrarRut(Rut)
     End Sub
