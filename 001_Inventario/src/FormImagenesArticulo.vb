@@ -21,8 +21,8 @@ Public Class FormImagenesArticulo
     Public codigoarticulo As String = ""
     Dim openDlg As New OpenFileDialog
     ''' <summary>
-    ''' Holds only the rows of the last source loaded, because each CargaDocumentacion call replaces
-    ''' it; AbrirVisor passes it to the viewer as it stands.
+    ''' Holds the rows of the last database load (the bucket rows stay in a table of their own);
+    ''' AbrirVisor passes it to the viewer, which reads each image's date from it.
     ''' </summary>
     Public dtfiles As DataTable = New DataTable
     ''' <summary>
@@ -54,8 +54,9 @@ Public Class FormImagenesArticulo
     ''' </summary>
     Sub CargaDocumentacion(ByVal lookup As Boolean, ByVal maestro As Boolean, Optional ByVal woocommerce As Boolean = False)
         Try
-            ' Every call resets all eighteen slots on both tabs, including Tag, Image and label,
-            ' before filling the slots of the chosen source.
+            ' Each call resets the nine slots of the chosen source only, including Tag, Image and
+            ' label, before filling them; the other tab keeps its images.
+            If Not woocommerce Then
             PictureBox1.Tag = Nothing
             PictureBox2.Tag = Nothing
             PictureBox3.Tag = Nothing
@@ -85,7 +86,7 @@ Public Class FormImagenesArticulo
             LabelX7.Text = ""
             LabelX8.Text = ""
             LabelX9.Text = ""
-
+            Else
 
             PictureBox11.Tag = Nothing
             PictureBox12.Tag = Nothing
@@ -116,7 +117,7 @@ Public Class FormImagenesArticulo
             LabelX17.Text = ""
             LabelX18.Text = ""
             LabelX19.Text = ""
-
+            End If
 
             If woocommerce Then
                 Dim sql As String = ""
@@ -131,7 +132,7 @@ Public Class FormImagenesArticulo
                 sql = sql & " WHERE codbus=@codbus"
                 sAdapterimg.SelectCommand.CommandText = sql
                 sAdapterimg.SelectCommand.Parameters.AddWithValue("@codbus", codigoarticulo)
-                dtfiles = New DataTable
+                Dim dtfiles As New DataTable
                 sAdapterimg.Fill(dtfiles)
 
                 For Each row As DataRow In dtfiles.Rows
@@ -492,8 +493,7 @@ Public Class FormImagenesArticulo
         Return data
     End Function
     Private Sub FormImagenesArticulo_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
-        ' Loads the database images and then the bucket images. Each call clears both tabs first,
-        ' so afterwards dtfiles holds the bucket rows.
+        ' Loads the database images and then the bucket images, each onto its own tab.
         CargaDocumentacion(False, False, False)
         CargaDocumentacion(False, False, True)
     End Sub

@@ -147,7 +147,7 @@ Public Class FrmArchivos
             Return Nothing
         End If
         Dim arc As System.IO.FileStream = System.IO.File.OpenRead(strPath)
-        Dim bytes(arc.Length) As Byte
+        Dim bytes(arc.Length - 1) As Byte
 
         Try
             conn.Open()

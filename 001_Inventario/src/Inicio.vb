@@ -28,6 +28,9 @@ Module Inicio
         culture = New Globalization.CultureInfo("es-CL")
         Threading.Thread.CurrentThread.CurrentCulture = culture
         Threading.Thread.CurrentThread.CurrentUICulture = culture
+        ' Windows gives every program TMP; Mono reads variables by exact case, and the document
+        ' screen asks for "tmp" (then "temp") to open and save files.
+        If Environ("tmp") = "" Then Environment.SetEnvironmentVariable("tmp", IO.Path.GetTempPath())
 
         Dim conexion As New ClsConexion
         conexion.BDD_("Inventario")

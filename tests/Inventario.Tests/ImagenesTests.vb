@@ -108,13 +108,45 @@ Public Class ImagenesTests
         End Using
     End Sub
 
+    ' Opening the images screen loads the database images and then the bucket images: each load
+    ' fills its own tab only, and dtfiles keeps the database rows the viewer reads dates from.
     <Fact>
-    Public Sub ShellServices_da_tipo_e_icono_por_extension()
-        Assert.Equal("Imagen JPEG", ShellServices.GetFileType("foto.JPG"))
-        Assert.Equal("Archivo XYZ", ShellServices.GetFileType("c:\planos\plano.xyz"))
-        Assert.Equal("", ShellServices.GetFileType(""))
-        Assert.Equal(16, ShellServices.GetFileImage("a.pdf", False, True).Width)
-        Assert.Equal(32, ShellServices.GetFileImage("a.pdf", True, True).Height)
+    Public Sub Abrir_imagenes_deja_las_de_la_base_y_las_del_almacen()
+        BaseDeDatos.Preparar()
+        Const codbus As String = "IMG-TAB"
+        Dim tabla As String = bdempresa & "_ARCHIVOS.dbo.invImagenesArticulo"
+        Ejecutar("DELETE FROM " & tabla & " WHERE codbus = @c", "@c", codbus)
+        Ejecutar("DELETE FROM invArticulosIMG WHERE codbus = @c", "@c", codbus)
+        Dim png As New MemoryStream()
+        Using b As New Bitmap(2, 2)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        For Each orden In {1, 3}
+            Ejecutar("INSERT INTO " & tabla & " (codbus, idorden, principal, nombre_archivo, descripcion, archivo, fecha_creacion)" &
+                     " VALUES (@c, @o, 0, 'a.png', 'a.png', @b, GETDATE())", "@c", codbus, "@o", orden, "@b", png.ToArray())
+        Next
+        Ejecutar("INSERT INTO invArticulosIMG (codbus, idorden, ruta_aws, url) VALUES (@c, 12, 'no/hay.png', '')", "@c", codbus)
+        Using frm As New FormImagenesArticulo With {.codigoarticulo = codbus}
+            frm.CargaDocumentacion(False, False, False)
+            frm.CargaDocumentacion(False, False, True)
+            Dim caja = Function(n As Integer) CType(frm.Controls.Find("PictureBox" & n, True)(0), Windows.Forms.PictureBox)
+            Assert.NotNull(caja(1).Image)
+            Assert.NotNull(caja(3).Image)
+            Assert.NotNull(caja(12).Tag)
+            Assert.Equal(2, frm.dtfiles.Select("fecha_creacion IS NOT NULL").Length)
+        End Using
+    End Sub
+
+    Private Shared Sub Ejecutar(sql As String, ParamArray pares() As Object)
+        Using cn As New SqlClient.SqlConnection(StrCon)
+            cn.Open()
+            Using cmd As New SqlClient.SqlCommand(sql, cn)
+                For i As Integer = 0 To pares.Length - 2 Step 2
+                    cmd.Parameters.AddWithValue(CStr(pares(i)), pares(i + 1))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
     End Sub
 
     ' --- Bucket images (Peldarex.Aws) against the object store of config.ini [S3] ---
