@@ -36,8 +36,8 @@ namespace Reports
             Columna("nomcte", "Proveedor", 5);
             Columna("codbus", "Código", 2.9);
             Columna("nomart", "Descripción", 5.5);
-            Total(Columna("cantidad", "Recibido", 2, Numero), "cantidad");
             Columna("numoc", "O.C.", 1.5);
+            Total(Columna("cantidad", "Recibido", 2, Numero), "cantidad");
             Columna("pedido", "Pedido", 2, Numero);
             Total(Columna("diferencia", "Diferencia", 3, Numero), "diferencia");
         }

@@ -189,7 +189,8 @@ namespace Stimulsoft.Report
             get
             {
                 var m = FindMember(name);
-                if (m is FieldInfo fi) return fi.GetValue(this);
+                // A compiled report's string variable starts as "" (its generated code assigns it), never null.
+                if (m is FieldInfo fi) return fi.GetValue(this) ?? (fi.FieldType == typeof(string) ? "" : null);
                 if (m is PropertyInfo pi && pi.CanRead && pi.DeclaringType != typeof(StiReport)) return pi.GetValue(this);
                 var v = Dictionary.Variables[name];
                 if (v != null) return ChangeType(v.Value, v.Type, true);
