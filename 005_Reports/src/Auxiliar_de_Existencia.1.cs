@@ -21,6 +21,8 @@ namespace Reports
             this.sp_Registro_Sel = new Auxiliar_de_Existencia.sp_Registro_SelDataSource();
             this.sp_invAuxiliar_Existencia = new Auxiliar_de_Existencia.sp_invAuxiliar_ExistenciaDataSource();
             this.ReportName = "Auxiliar de Existencia";
+            this.fecini = new DateTime(DateTime.Today.Year, 1, 1);
+            this.fecfin = DateTime.Today;
             this.ReportAlias = "Auxiliar de Existencia";
             this.ReportUnit = StiReportUnitType.Centimeters;
             this.ScriptLanguage = StiReportLanguageType.CSharp;

@@ -15,21 +15,27 @@ namespace Reports
         }
 
         /// <summary>
-        /// Builds the ledger query each time the source connects. Only the dates and the warehouse
-        /// come from the report; the code, family and subfamily ranges are fixed to the widest
-        /// range. The warehouse goes into the text as a quoted literal.
+        /// Builds the ledger query each time the source connects, from the dates, the warehouse
+        /// (a quoted literal) and the code, family and subfamily ranges the program sets as
+        /// "@codbusi".."@subfin"; a range not set is the widest one.
         /// </summary>
         public void Getsp_invAuxiliar_Existencia_SqlCommand(object sender, System.EventArgs e)
         {
             sp_invAuxiliar_Existencia.SqlCommand = "EXECUTE sp_invAuxiliar_Existencia @fechai, @fechaf, @codbusi, @codbusf, @famini, @famfin, @subini, @subfin,'" + this.ToString(bodega).Replace("'", "''") + "'";
             sp_invAuxiliar_Existencia.Parameters["@fechai"].ParameterValue = fecini;
             sp_invAuxiliar_Existencia.Parameters["@fechaf"].ParameterValue = fecfin;
-            sp_invAuxiliar_Existencia.Parameters["@codbusi"].ParameterValue = "0";
-            sp_invAuxiliar_Existencia.Parameters["@codbusf"].ParameterValue = "ZZZZZZZZZZZZ";
-            sp_invAuxiliar_Existencia.Parameters["@famini"].ParameterValue = "0";
-            sp_invAuxiliar_Existencia.Parameters["@famfin"].ParameterValue = "ZZZZZZZZZZ";
-            sp_invAuxiliar_Existencia.Parameters["@subini"].ParameterValue = "0";
-            sp_invAuxiliar_Existencia.Parameters["@subfin"].ParameterValue = "ZZZZZZZZZZ";
+            sp_invAuxiliar_Existencia.Parameters["@codbusi"].ParameterValue = Rango("@codbusi", "0");
+            sp_invAuxiliar_Existencia.Parameters["@codbusf"].ParameterValue = Rango("@codbusf", "ZZZZZZZZZZZZ");
+            sp_invAuxiliar_Existencia.Parameters["@famini"].ParameterValue = Rango("@famini", "0");
+            sp_invAuxiliar_Existencia.Parameters["@famfin"].ParameterValue = Rango("@famfin", "ZZZZZZZZZZ");
+            sp_invAuxiliar_Existencia.Parameters["@subini"].ParameterValue = Rango("@subini", "0");
+            sp_invAuxiliar_Existencia.Parameters["@subfin"].ParameterValue = Rango("@subfin", "ZZZZZZZZZZ");
+        }
+
+        string Rango(string nombre, string todos)
+        {
+            var valor = Convert.ToString(this[nombre]);
+            return string.IsNullOrWhiteSpace(valor) ? todos : valor;
         }
 
         /// <summary>Company row of the page header.</summary>

@@ -32,6 +32,8 @@ namespace StiReports
             this.EngineVersion = StiEngineVersion.EngineV2;
             this.ReportAlias = "Entregas por Solicitud";
             this.ReportName = "Entregas por Solicitud";
+            this.FecIni = new DateTime(DateTime.Today.Year, 1, 1);
+            this.FecFin = DateTime.Today;
             this.ReportUnit = StiReportUnitType.Centimeters;
             this.ScriptLanguage = StiReportLanguageType.CSharp;
             // Guide types run over the whole range unless the caller narrows them.

@@ -29,6 +29,8 @@ namespace StiReports
             this.EngineVersion = StiEngineVersion.EngineV2;
             this.ReportAlias = "Entregas por Solicitud";
             this.ReportName = "Entregas por Solicitud";
+            this.FecIni = new DateTime(DateTime.Today.Year, 1, 1);
+            this.FecFin = DateTime.Today;
             this.ReportUnit = StiReportUnitType.Centimeters;
             this.ScriptLanguage = StiReportLanguageType.CSharp;
             StiNumberFormatService number = new StiNumberFormatService(1, ",", 2, ".", 3, true, true, " ");

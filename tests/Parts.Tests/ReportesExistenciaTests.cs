@@ -125,11 +125,17 @@ namespace Parts.Tests
             Articulo("E5I", "PERNO E5I", "F5");
             Documento(1, 951001, "05-01-2031", 1, 0, "E5I", 10, 50);   // before the period
             Documento(2, 951002, "10-03-2031", 1, 0, "E5I", 4, 50);
+            Articulo("E5K", "PERNO E5K", "F5");
+            Documento(1, 951003, "11-03-2031", 1, 0, "E5K", 3, 50);
             var report = Informes.Cargar("invAuxiliarExistencia");
             report["fecini"] = new DateTime(2031, 3, 1);
             report["fecfin"] = new DateTime(2031, 3, 31);
             report["bodega"] = 1;
+            // The article range the program sets (the drill-down from a stock line) limits the ledger.
+            report["@codbusi"] = "E5I";
+            report["@codbusf"] = "E5I";
             var impresos = Impresos(report);
+            Assert.DoesNotContain(impresos, t => t.TextValue == "E5K");
             // Opening row (01-01-1900, printed INICIAL) with the earlier stock and value; the consumption runs on from it.
             var desde = impresos.SkipWhile(t => !(t.Name == "Text11" && t.TextValue == "E5I")).ToArray();
             var inicial = Fila(desde, "Text24", "INICIAL", false).ToDictionary(t => t.Name, t => t.TextValue);
