@@ -38,6 +38,8 @@ namespace Reports
         /// <summary>Quantities and amounts: two decimals, "," for decimals and "." for thousands.</summary>
         protected static readonly StiFormatService Numero = new StiNumberFormatService(1, ",", 2, ".", 3, true, false, " ");
         protected static readonly StiFormatService Fecha = new StiDateFormatService("dd/MM/yyyy", " ");
+        protected static readonly StiFormatService FechaGuion = new StiDateFormatService("dd-MM-yyyy", " ");
+        protected static readonly StiFormatService Entero = new StiNumberFormatService(1, ",", 0, ".", 3, true, false, " ");
 
         /// <param name="nombre">ReportName, which FrmVisorStimulsoft reads to open what is double-clicked.</param>
         /// <param name="fuente">Name of the rows' source (the procedure it runs).</param>
@@ -59,13 +61,16 @@ namespace Reports
             Texto(PageHeaderBand1, "Text2", 0, 0.4, ancho / 2, () => "R.U.T. : " + ToString(sp_Registro_Sel["rutemp"]) + "-" + ToString(sp_Registro_Sel["digemp"]));
             Texto(PageHeaderBand1, "Text3", ancho / 2, 0, ancho / 2, () => "Emisión: " + DateTime.Now.ToString("g"), StiTextHorAlignment.Right);
             Texto(PageHeaderBand1, "Text4", 0, 1, ancho, () => titulo, StiTextHorAlignment.Center);
-            Texto(PageHeaderBand1, "Text5", 0, 1.5, ancho, () => subtitulo, StiTextHorAlignment.Center);
+            Texto(PageHeaderBand1, "Text5", 0, 1.5, ancho, () => TextoSubtitulo, StiTextHorAlignment.Center);
             HeaderBand1 = Banda(new StiHeaderBand { Name = "HeaderBand1" }, 0.5);
             DataBand1 = Banda(new StiDataBand { Name = "DataBand1", DataSourceName = fuente }, 0.5);
             FooterBand1 = Banda(new StiFooterBand { Name = "FooterBand1" }, 0.6);
             Pages.Clear();
             Pages.Add(Page1);
         }
+
+        /// <summary>The line under the title: subtitulo, unless a report composes its own.</summary>
+        protected virtual string TextoSubtitulo => subtitulo;
 
         StiSqlSource Fuente(string nombre, string sql)
         {
@@ -84,6 +89,13 @@ namespace Reports
         }
 
         protected void Parametro(string nombre, SqlDbType tipo, Func<object> valor) => Parametro(Datos, nombre, tipo, valor);
+
+        /// <summary>A value set on the report by a name that is no field; blank or missing gives the default.</summary>
+        protected object Valor(string nombre, object omision)
+        {
+            var v = this[nombre];
+            return v == null || v.ToString().Trim() == "" ? omision : v;
+        }
 
         /// <summary>A dictionary variable (the names report("@x") sets) with its value when the program sets none.</summary>
         protected void Variable(string nombre, Type tipo, string valor) =>
@@ -129,6 +141,13 @@ namespace Reports
             celda.GetToolTip += (s, e) => e.Value = ayuda;
         }
 
+        /// <summary>The tag "grudoc@coddoc@number" by which FrmVisorStimulsoft opens the document of the row.</summary>
+        protected void Documento(StiText celda, string numero, string separador = "@") =>
+            Enlace(celda, () => ToString(Datos["grudoc"]) + separador + ToString(Datos["coddoc"]) + separador + ToString(Datos[numero]), "Doble click: abrir documento");
+
+        /// <summary>The supplier of the row: "rut-dv name".</summary>
+        protected object RutNombre() => ToString(Datos["rutcte"]) + "-" + ToString(Datos["digcte"]) + " " + ToString(Datos["nomcte"]);
+
         /// <summary>Rows start a new group whenever the value of clave changes; the header shows titulo.</summary>
         protected void Agrupar(Func<object> clave, Func<object> titulo)
         {
@@ -144,16 +163,17 @@ namespace Reports
         /// <summary>
         /// Sum of a numeric column of Datos under its cell: in the footer over every row, and in the
         /// group footer over the rows of the group when there is a group. Rows add up as the data
-        /// band renders each one, and the group sum starts again with each group.
+        /// band renders each one, and the group sum starts again with each group. The first total
+        /// puts the label (etiqueta) before it; nombre names the footer text.
         /// </summary>
-        protected void Total(StiText celda, string columna)
+        protected void Total(StiText celda, string columna, string nombre = null, string etiqueta = "Total")
         {
             decimal total = 0, grupo = 0;
             DataBand1.BeginRender += (s, e) => total = 0;
             DataBand1.Rendering += (s, e) => { var v = Convert.ToDecimal(Datos[columna] ?? 0m); total += v; grupo += v; };
             var r = celda.ClientRectangle;
-            Texto(FooterBand1, "Total_" + columna, r.X, 0.1, r.Width, () => total, StiTextHorAlignment.Right, celda.TextFormat);
-            if (FooterBand1.Components.Count == 1) Texto(FooterBand1, "TextTotal", 0, 0.1, 4, () => "Total");
+            Texto(FooterBand1, nombre ?? "Total_" + columna, r.X, 0.1, r.Width, () => total, StiTextHorAlignment.Right, celda.TextFormat);
+            if (FooterBand1.Components.Count == 1) Texto(FooterBand1, "TextTotal", 0, 0.1, r.X, () => etiqueta);
             if (GroupHeaderBand1 == null) return;
             GroupHeaderBand1.BeginRender += (s, e) => grupo = 0;
             Texto(GroupFooterBand1, "TotalGrupo_" + columna, r.X, 0.1, r.Width, () => grupo, StiTextHorAlignment.Right, celda.TextFormat);

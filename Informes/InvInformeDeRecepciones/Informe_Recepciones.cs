@@ -30,8 +30,7 @@ namespace Reports
             Parametro("@guiadesde", SqlDbType.BigInt, () => this["@guiadesde"]);
             Parametro("@guiahasta", SqlDbType.BigInt, () => this["@guiahasta"]);
             Parametro("@diferencias", SqlDbType.Int, () => this["@diferencias"]);
-            Enlace(Columna("numinv", "N°", 2), () => ToString(Datos["grudoc"]) + "@" + ToString(Datos["coddoc"]) + "@" + ToString(Datos["numinv"]),
-                   "Doble click: abrir documento");
+            Documento(Columna("numinv", "N°", 2), "numinv");
             Columna("fecdoc", "Fecha", 2, Fecha);
             Columna("nomcte", "Proveedor", 5);
             Columna("codbus", "Código", 2.9);

@@ -27,8 +27,7 @@ namespace Reports
             Agrupar(() => Datos["codbus"], () => ToString(Datos["codbus"]) + "  " + ToString(Datos["nomart"]));
             Columna("fecdoc", "Fecha", 2.4, Fecha);
             Columna("alias_doc", "Doc.", 1.6);
-            Enlace(Columna("numinv", "N°", 2.4), () => ToString(Datos["grudoc"]) + "@" + ToString(Datos["coddoc"]) + "@" + ToString(Datos["numinv"]),
-                   "Doble click: abrir documento");
+            Documento(Columna("numinv", "N°", 2.4), "numinv");
             Columna("bodega", "Bod.", 1.6);
             Columna("abruni", "U.M.", 1.6);
             Total(Columna("entrada", "Entrada", 3, Numero), "entrada");

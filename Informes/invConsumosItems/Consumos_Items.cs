@@ -26,8 +26,7 @@ namespace Reports
             foreach (var f in new[] { "numdoci", "numdocf" }) Parametro("@" + f, SqlDbType.BigInt, () => this[f]);
             foreach (var f in new[] { "codbusi", "codbusf", "codsubi", "codsubf", "codfami", "codfamf", "marca" }) Parametro("@" + f, SqlDbType.VarChar, () => this[f]);
             Agrupar(() => Datos["item"], () => "ITEM: " + ToString(Datos["item"]) + " " + ToString(Datos["desitem"]));
-            Enlace(Columna("numinv", "N°", 2), () => ToString(Datos["grudoc"]) + "@" + ToString(Datos["coddoc"]) + "@" + ToString(Datos["numinv"]),
-                   "Doble click: abrir documento");
+            Documento(Columna("numinv", "N°", 2), "numinv");
             Columna("fecdoc", "Fecha", 2, Fecha);
             Columna("tipodoc", "Tipo", 2.5);
             Columna("codbus", "Código", 3);

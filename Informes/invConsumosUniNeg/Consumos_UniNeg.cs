@@ -27,8 +27,7 @@ namespace Reports
             foreach (var f in new[] { "codbusi", "codbusf", "codsubi", "codsubf", "codfami", "codfamf" }) Parametro("@" + f, SqlDbType.VarChar, () => this[f]);
             DataBand1.Sort = new[] { "ASC", "Cod. U.Negocio" };
             Agrupar(() => Datos["Cod. U.Negocio"], () => "UNIDAD DE NEGOCIO: " + ToString(Datos["Cod. U.Negocio"]) + " " + ToString(Datos["Des. U. Negocio"]));
-            Enlace(Columna("Numero", "N°", 2), () => ToString(Datos["grudoc"]) + "@" + ToString(Datos["coddoc"]) + "@" + ToString(Datos["Numero"]),
-                   "Doble click: abrir documento");
+            Documento(Columna("Numero", "N°", 2), "Numero");
             Columna("Fecha", "Fecha", 2, Fecha);
             Columna("Tipo", "Tipo", 2.5);
             Columna("Codigo", "Código", 3);
