@@ -17,6 +17,17 @@ Public MustInherit Class InformeCrystal
         End Set
     End Property
 
+    ''' <summary>The query of a listing whose .rpt reads its own table; empty when the caller gives the data.</summary>
+    Protected Overridable ReadOnly Property Consulta As String
+        Get
+            Return ""
+        End Get
+    End Property
+
+    Public Overrides Sub Refresh()
+        If Consulta <> "" Then SetDataSource(FrmMaestroBase.Tabla(Consulta))
+    End Sub
+
     ''' <summary>Loads the .rpt at a Windows-style path (backslashes, any letter case) here too.</summary>
     Public Shadows Sub Load(filename As String)
         MyBase.Load(RutaLocal(filename))
@@ -70,6 +81,12 @@ End Class
 
 Public Class CrpListaBodega
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT codbod AS Código, nombod AS Nombre FROM InvBodega ORDER BY codbod"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaCentroCosto
@@ -86,6 +103,12 @@ End Class
 
 Public Class CrpListadoUnidadesMed
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT coduni AS Código, nomuni AS Nombre, abruni AS Abreviatura FROM InvUnidadMedida ORDER BY coduni"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaFormasPago
@@ -98,6 +121,12 @@ End Class
 
 Public Class CrpListaSubFamilia
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT s.codfam AS Línea, f.nomfam AS Nombre_Línea, s.codsub AS Código, s.nomsub AS Nombre FROM InvSubFamilia s LEFT JOIN InvFamilia f ON f.codfam = s.codfam ORDER BY s.codfam, s.codsub"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaUsuario

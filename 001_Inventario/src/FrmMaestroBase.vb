@@ -18,7 +18,7 @@ Public Class FrmMaestroBase
     Protected esNuevo As Boolean = True
 
     Private _y As Integer = 10
-    Private _ancho As Integer = 420
+    Private _ancho As Integer = 500 ' wide enough for the six buttons in one row
 
     Public Sub New()
         Me.FormBorderStyle = FormBorderStyle.FixedSingle
@@ -126,7 +126,9 @@ Public Class FrmMaestroBase
 #Region "Layout"
     ''' <summary>Adds a row to the fields panel: the caption at the left and the controls side by side.</summary>
     Protected Sub Fila(texto As String, ParamArray c() As Control)
-        PanelCampos.Controls.Add(New Label With {.Text = texto, .AutoSize = True, .Location = New Point(12, _y + 4)})
+        Dim lbl As New Label With {.Text = texto, .AutoSize = True, .Location = New Point(12, _y + 4)}
+        PanelCampos.Controls.Add(lbl)
+        lbl.SendToBack() ' a long caption never covers the box beside it
         Dim x As Integer = 150, alto As Integer = 21
         For Each ctl As Control In c
             ctl.Location = New Point(x, _y)
@@ -143,8 +145,10 @@ Public Class FrmMaestroBase
     ''' row.
     ''' </summary>
     Protected Shared Function FilaEn(cont As Control, y As Integer, texto As String, ParamArray c() As Control) As Integer
-        cont.Controls.Add(New Label With {.Text = texto, .AutoSize = True, .Location = New Point(8, y + 4)})
-        Dim x As Integer = 140, alto As Integer = 21
+        Dim lbl As New Label With {.Text = texto, .AutoSize = True, .Location = New Point(8, y + 4)}
+        cont.Controls.Add(lbl)
+        lbl.SendToBack() ' a long caption never covers the box beside it
+        Dim x As Integer = 150, alto As Integer = 21
         For Each ctl As Control In c
             ctl.Location = New Point(x, y)
             cont.Controls.Add(ctl)
@@ -179,7 +183,7 @@ Public Class FrmMaestroBase
     End Function
 
     Protected Shared Function Lupa(nombre As String) As Button
-        Return New Button With {.Name = nombre, .Text = "...", .Size = New Size(26, 21)}
+        Return New Button With {.Name = nombre, .Text = "...", .Size = New Size(30, 23)}
     End Function
 
     ''' <summary>Empties every text box of the fields panel (also inside tabs).</summary>

@@ -1,7 +1,7 @@
 // Stand-in for CrystalDecisions.CrystalReports.Engine and CrystalDecisions.ReportSource (Crystal
-// Reports): a report document that keeps its file or resource name, parameter values and table
-// logons in memory. It reads no .rpt layout and renders nothing; CrystalReportViewer shows what
-// it holds as text.
+// Reports): a report document that keeps its file or resource name, parameter values, table
+// logons and data source in memory. It reads no .rpt layout and renders nothing;
+// CrystalReportViewer shows what it holds as text.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -26,6 +26,14 @@ namespace CrystalDecisions.CrystalReports.Engine
                 throw new FileNotFoundException("Invalid report file path.", filename);
             FileName = filename;
         }
+
+        /// <summary>The rows the report prints (a DataTable or DataSet), shown by the viewer.</summary>
+        internal object Data { get; private set; }
+
+        public void SetDataSource(object dataSet) { Data = dataSet; }
+
+        /// <summary>Reads the report's data again; a typed report whose .rpt holds the query overrides it.</summary>
+        public virtual void Refresh() { }
     }
 
     /// <summary>Base of the typed reports (one class per .rpt), which name their report in ResourceName.</summary>

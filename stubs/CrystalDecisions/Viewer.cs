@@ -1,5 +1,7 @@
 // Stand-in for CrystalDecisions.Windows.Forms.CrystalReportViewer (Crystal Reports): no layout
-// engine; it lists the report's name, its parameter values and its table logons as text.
+// engine; it lists the report's name, its parameter values, its table logons and the rows of its
+// data as text, with a Cerrar button that closes the window holding it.
+using System.Data;
 using System.IO;
 using System.Text;
 using System.Windows.Forms;
@@ -13,13 +15,19 @@ namespace CrystalDecisions.Windows.Forms
     {
         private readonly TextBox box = new TextBox
         {
-            Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, WordWrap = false, Dock = DockStyle.Fill
+            Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, WordWrap = false, Dock = DockStyle.Fill,
+            Font = new System.Drawing.Font(System.Drawing.FontFamily.GenericMonospace, 9)
         };
         private object source;
 
         public CrystalReportViewer()
         {
+            var bar = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
+            var close = new ToolStripButton("Cerrar");
+            close.Click += (s, e) => FindForm()?.Close();
+            bar.Items.Add(close);
             Controls.Add(box);
+            Controls.Add(bar);
         }
 
         /// <summary>A ReportDocument, an ICachedReport (its CreateReport is shown) or a report file path.</summary>
@@ -30,7 +38,9 @@ namespace CrystalDecisions.Windows.Forms
             {
                 source = value;
                 var cached = value as ICachedReport;
-                Text = Describe(cached != null ? cached.CreateReport() : value);
+                object doc = cached != null ? cached.CreateReport() : value;
+                (doc as ReportDocument)?.Refresh();
+                Text = Describe(doc);
                 box.Text = Text;
             }
         }
@@ -57,6 +67,18 @@ namespace CrystalDecisions.Windows.Forms
                 ConnectionInfo c = t.LogOnInfo.ConnectionInfo;
                 sb.Append("  ").Append(t.Name).Append(": servidor ").Append(c.ServerName)
                   .Append(", base de datos ").Append(c.DatabaseName).Append("\r\n");
+            }
+            var data = doc.Data as DataTable ?? (doc.Data is DataSet ds && ds.Tables.Count > 0 ? ds.Tables[0] : null);
+            if (data != null)
+            {
+                sb.Append("\r\nDatos (").Append(data.Rows.Count).Append(" filas):\r\n");
+                foreach (DataColumn c in data.Columns) sb.Append(c.ColumnName.PadRight(20));
+                sb.Append("\r\n");
+                foreach (DataRow r in data.Rows)
+                {
+                    foreach (DataColumn c in data.Columns) sb.Append(r[c].ToString().Trim().PadRight(20));
+                    sb.Append("\r\n");
+                }
             }
             return sb.ToString();
         }

@@ -204,6 +204,23 @@ Public Class InventarioTests
         Assert.Equal("* Sistema de Inventario" & vbCrLf, b2.Uso(0))
     End Sub
 
+    ''' <summary>Imprimir of units, warehouses and sublines shows the listing with their rows.</summary>
+    <Fact>
+    Public Sub Listados_de_unidades_bodegas_y_sublineas_muestran_sus_filas()
+        Dim cod As Integer = Numero()
+        Sql("INSERT INTO InvUnidadMedida (coduni, nomuni, abruni) VALUES (@c, @n, 'LT')", "@c", cod, "@n", "LITRO " & cod)
+        Dim bod As Integer = NuevaBodega()
+        Dim fam As String = Codigo("P", 3), subl As String = Codigo("S", 4)
+        LineaYSublinea(fam, subl)
+        For Each caso In {(CObj(New CachedCrpListadoUnidadesMed), "LITRO " & cod), (CObj(New CachedCrpListaBodega), "BODEGA " & bod),
+                          (CObj(New CachedCrpListaSubFamilia), "SUBLINEA " & subl)}
+            Using visor As New CrystalDecisions.Windows.Forms.CrystalReportViewer
+                visor.ReportSource = caso.Item1
+                Assert.Contains(caso.Item2, visor.Text)
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub Sublinea_guarda_NULL_en_la_cuenta_y_queda_en_uso_con_articulos()
         Dim fam As String = Codigo("G", 1), subl As String = Codigo("T", 4)
