@@ -117,6 +117,12 @@ End Class
 
 Public Class CrpListaProveedores
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT rutcte AS Rut, digcte AS Dv, nomcte AS Nombre, dircte AS Dirección, foncte1 AS Fono FROM conCtacte WHERE tipo IN (2, 9) ORDER BY nomcte"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaSubFamilia
@@ -131,6 +137,12 @@ End Class
 
 Public Class CrpListaUsuario
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT login AS Usuario, nomusu AS Nombre, cargo AS Cargo, perfil AS Perfil FROM Usuarios ORDER BY login"
+        End Get
+    End Property
 End Class
 
 Public Class CrpOrden
