@@ -1,4 +1,4 @@
--- The rows the program needs to start: the company, the parameter rows, the periods of the current year, one warehouse
+-- The rows the program needs to start: the company, the parameter rows, the periods of the current year, one warehouse, the local currency
 -- (screens that list warehouses select the first one),
 -- and the user admin (password admin, kept as plain text as Usuarios.vb compares it) with a profile that opens every menu node.
 -- Batches end with a line GO.
@@ -111,4 +111,7 @@ INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (50, 52
 GO
 
 INSERT INTO conParametros (largo_cla, largo_sub, largo_cta) VALUES (2, 2, 3)
+GO
+
+INSERT INTO ConMonedas (codmon, nommon, sigmon, mandec) VALUES (1, 'PESO CHILENO', '$', 0)
 GO
