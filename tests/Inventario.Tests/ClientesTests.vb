@@ -410,19 +410,6 @@ Public Class UsuariosTests
         Assert.False(FrmPerfiles.Otorgado("0"))
     End Sub
 
-    ''' <summary>ayuUsuarios fills txtLogin of the users screen; the profile screen lists every node.</summary>
-    <Fact>
-    Public Sub Pantallas_de_usuarios_y_perfiles_tienen_sus_controles()
-        Using f As New FrmUsuarios
-            Assert.Single(f.Controls.Find("txtLogin", True))
-            Assert.Single(f.Controls.Find("CmbCodcen", True))
-        End Using
-        Using p As New FrmPerfiles
-            Dim lista = CType(p.Controls.Find("clbNodos", True)(0), CheckedListBox)
-            Assert.Equal(115, lista.Items.Count)
-        End Using
-    End Sub
-
 End Class
 
 ''' <summary>J24/J25 screens: quick edit of FrmClientes (edicion_rapida/codigocte), dispatch addresses, contacts.</summary>

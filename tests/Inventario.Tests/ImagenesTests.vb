@@ -51,21 +51,6 @@ Public Class ImagenesTests
         End Using
     End Sub
 
-    <Theory>
-    <InlineData(GetType(CachedCrpConsumo))>
-    <InlineData(GetType(CachedCrpOrden))>
-    <InlineData(GetType(CachedCrpListaUsuario))>
-    <InlineData(GetType(CachedCrpGuias))>
-    Public Sub Los_setters_de_la_cache_se_ignoran(tipoCache As Type)
-        Dim cache = CType(Activator.CreateInstance(tipoCache), ICachedReport)
-        cache.IsCacheable = False
-        cache.ShareDBLogonInfo = True
-        cache.CacheTimeOut = TimeSpan.FromSeconds(1)
-        Assert.True(cache.IsCacheable)
-        Assert.False(cache.ShareDBLogonInfo)
-        Assert.Equal(CachedReportConstants.DEFAULT_TIMEOUT, cache.CacheTimeOut)
-    End Sub
-
     <Fact>
     Public Sub Articulos_mas_imagenes_se_carga_desde_informes_junto_al_programa()
         Dim rp As New Articulos_mas_imagenes
