@@ -154,7 +154,8 @@ namespace Reports
                 new StiDataParameter("@famini", (int)System.Data.SqlDbType.VarChar, 10),
                 new StiDataParameter("@famfin", (int)System.Data.SqlDbType.VarChar, 10),
                 new StiDataParameter("@subini", (int)System.Data.SqlDbType.VarChar, 10),
-                new StiDataParameter("@subfin", (int)System.Data.SqlDbType.VarChar, 10) });
+                new StiDataParameter("@subfin", (int)System.Data.SqlDbType.VarChar, 10),
+                new StiDataParameter("@bodega", (int)System.Data.SqlDbType.VarChar, 10) });
             this.sp_invAuxiliar_Existencia.Type = StiSqlSourceType.StoredProcedure;
             this.DataSources.Add(this.sp_Registro_Sel);
             this.DataSources.Add(this.sp_invAuxiliar_Existencia);

@@ -16,12 +16,13 @@ namespace Reports
 
         /// <summary>
         /// Builds the ledger query each time the source connects, from the dates, the warehouse
-        /// (a quoted literal) and the code, family and subfamily ranges the program sets as
+        /// and the code, family and subfamily ranges the program sets as
         /// "@codbusi".."@subfin"; a range not set is the widest one.
         /// </summary>
         public void Getsp_invAuxiliar_Existencia_SqlCommand(object sender, System.EventArgs e)
         {
-            sp_invAuxiliar_Existencia.SqlCommand = "EXECUTE sp_invAuxiliar_Existencia @fechai, @fechaf, @codbusi, @codbusf, @famini, @famfin, @subini, @subfin,'" + this.ToString(bodega).Replace("'", "''") + "'";
+            sp_invAuxiliar_Existencia.SqlCommand = "EXECUTE sp_invAuxiliar_Existencia @fechai, @fechaf, @codbusi, @codbusf, @famini, @famfin, @subini, @subfin, @bodega";
+            sp_invAuxiliar_Existencia.Parameters["@bodega"].ParameterValue = this.ToString(bodega);
             sp_invAuxiliar_Existencia.Parameters["@fechai"].ParameterValue = fecini;
             sp_invAuxiliar_Existencia.Parameters["@fechaf"].ParameterValue = fecfin;
             sp_invAuxiliar_Existencia.Parameters["@codbusi"].ParameterValue = Rango("@codbusi", "0");
