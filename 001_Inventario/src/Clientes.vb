@@ -497,27 +497,14 @@ Public Class Clientes
         Return CInt(n)
     End Function
 
-    Private Function Comando(ByVal sql As String, ByVal cn As SqlConnection, ParamArray pares() As Object) As SqlCommand
-        Dim cmd As New SqlCommand(sql, cn)
-        For i As Integer = 0 To pares.Length - 2 Step 2
-            cmd.Parameters.AddWithValue(CStr(pares(i)), If(pares(i + 1), DBNull.Value))
-        Next
-        Return cmd
-    End Function
-
-    Private Function Conexion() As SqlConnection
-        Return New SqlConnection(If(String.IsNullOrEmpty(_strCon), StrCon, _strCon))
+    Private Function Conexion() As String
+        Return If(String.IsNullOrEmpty(_strCon), StrCon, _strCon)
     End Function
 
     ''' <summary>Runs one statement with its parameters; errors are logged and give -1.</summary>
     Private Function Ejecutar(ByVal sql As String, ParamArray pares() As Object) As Integer
         Try
-            Using cn = Conexion()
-                cn.Open()
-                Using cmd = Comando(sql, cn, pares)
-                    Return cmd.ExecuteNonQuery()
-                End Using
-            End Using
+            Return SqlEjecutar(Conexion(), sql, pares)
         Catch ex As Exception
             Log(dirdellog, $"ERROR – ‘{ex.Message}’", sql, True, MessageBoxIcon.Error, "Clientes", True)
             Return -1
@@ -533,16 +520,7 @@ Public Class Clientes
 
     Private Function Tabla(ByVal sql As String, ParamArray pares() As Object) As DataTable
         Try
-            Using cn = Conexion()
-                cn.Open()
-                Using cmd = Comando(sql, cn, pares)
-                    Dim t As New DataTable
-                    Using da As New SqlDataAdapter(cmd)
-                        da.Fill(t)
-                    End Using
-                    Return t
-                End Using
-            End Using
+            Return SqlTabla(Conexion(), sql, pares)
         Catch ex As Exception
             Log(dirdellog, $"ERROR – ‘{ex.Message}’", sql, True, MessageBoxIcon.Error, "Clientes", True)
             Return Nothing
@@ -677,7 +655,7 @@ Public Class Clientes
         If rut < 0 Then Return ""
         Dim resultado As String = ""
         Try
-            Using cn = Conexion()
+            Using cn As New SqlConnection(Conexion())
                 cn.Open()
                 Using cmd As New SqlCommand("sp_conCuentaCorriente_existe", cn)
                     cmd.CommandType = CommandType.StoredProcedure

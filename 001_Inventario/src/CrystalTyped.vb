@@ -185,4 +185,12 @@ Public Class FrmCrystalReport
         Text = "Informe"
         ResumeLayout(False)
     End Sub
+
+    ''' <summary>Shows a Crystal report or listing (a cached report component) in a window of its own.</summary>
+    Public Shared Sub Mostrar(titulo As String, fuente As Object)
+        Dim frm As New FrmCrystalReport
+        frm.Text = titulo
+        frm.crvInforme.ReportSource = fuente
+        frm.Show()
+    End Sub
 End Class

@@ -102,6 +102,6 @@ Public Class FrmBodegas
     End Sub
 
     Protected Overrides Sub Imprimir()
-        MostrarListado("Listado de Bodegas", New CachedCrpListaBodega)
+        FrmCrystalReport.Mostrar("Listado de Bodegas", New CachedCrpListaBodega)
     End Sub
 End Class

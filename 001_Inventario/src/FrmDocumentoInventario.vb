@@ -57,26 +57,6 @@ Public Class FrmDocumentoInventario
         ResumeLayout(False)
     End Sub
 
-    Private Shared Function Boton(barra As FlowLayoutPanel, texto As String) As Button
-        Dim b As New Button With {.Text = texto, .AutoSize = True}
-        barra.Controls.Add(b)
-        Return b
-    End Function
-
-    Private Shared Function Combo() As ComboBox
-        Return New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-    End Function
-
-    ''' <summary>Label and control in a small panel of their own, so hiding the panel hides both.</summary>
-    Private Shared Sub Campo(cab As Panel, etiqueta As String, ctrl As Control, col As Integer, fila As Integer)
-        Dim p As New Panel With {.Location = New Point(col * 225 + 4, fila * 30 + 4), .Size = New Size(If(ctrl.Width > 200, 440, 222), 26)}
-        p.Controls.Add(New Label With {.Text = etiqueta, .Location = New Point(0, 4), .Width = 92})
-        ctrl.Location = New Point(94, 1)
-        If ctrl.Width <= 200 Then ctrl.Width = 122
-        p.Controls.Add(ctrl)
-        cab.Controls.Add(p)
-    End Sub
-
     Private Sub FrmDocumentoInventario_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim titulos() As String = {"DOCUMENTO", "RECEPCIÓN DE COMPRA", "CONSUMO", "TRASPASO", "RECEPCIÓN INTERNA", "", "ORDEN DE COMPRA", "", "SOLICITUD"}
         Text = If(coddoc > 0 AndAlso coddoc < titulos.Length, titulos(coddoc), titulos(0))

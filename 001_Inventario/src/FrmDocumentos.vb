@@ -47,18 +47,18 @@ Public Class FrmDocumentos
         btnQuitar = Boton(barra, "Quitar Línea") : btnListas = Boton(barra, "Lista de Precios") : btnGuias = Boton(barra, "Guías")
         btnNotas = Boton(barra, "Notas de Pedido") : btnSalir = Boton(barra, "Salir")
         Dim cab As New Panel With {.Dock = DockStyle.Top, .Height = 130}
-        Cmb_TipoDocto = Combo() : Campo(cab, "Documento", Cmb_TipoDocto, 0, 0)
-        txtNuminv = New TextBox : Campo(cab, "Número", txtNuminv, 1, 0)
-        dtpFecDoc = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha", dtpFecDoc, 2, 0)
-        dtpFecVen = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Vencimiento", dtpFecVen, 3, 0)
-        txtRutcte = New TextBox : Campo(cab, "RUT Cliente", txtRutcte, 0, 1)
-        CmbCodpag = Combo() : Campo(cab, "Cond. Pago", CmbCodpag, 2, 1)
-        CmbCodlis = Combo() : Campo(cab, "Lista Precios", CmbCodlis, 3, 1)
-        txtDocref = New TextBox : Campo(cab, "Referencia N°", txtDocref, 0, 2)
-        txtDocref2 = New TextBox : Campo(cab, "Nota Pedido", txtDocref2, 1, 2)
-        txtCodmot = New TextBox : Campo(cab, "Cód. Motivo", txtCodmot, 2, 2)
-        txtMotivo = New TextBox : Campo(cab, "Motivo", txtMotivo, 3, 2)
-        txtComent = New TextBox With {.Width = 330} : Campo(cab, "Comentario", txtComent, 0, 3)
+        Cmb_TipoDocto = Combo() : Campo(cab, "Documento", Cmb_TipoDocto, 0, 0, 240)
+        txtNuminv = New TextBox : Campo(cab, "Número", txtNuminv, 1, 0, 240)
+        dtpFecDoc = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha", dtpFecDoc, 2, 0, 240)
+        dtpFecVen = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Vencimiento", dtpFecVen, 3, 0, 240)
+        txtRutcte = New TextBox : Campo(cab, "RUT Cliente", txtRutcte, 0, 1, 240)
+        CmbCodpag = Combo() : Campo(cab, "Cond. Pago", CmbCodpag, 2, 1, 240)
+        CmbCodlis = Combo() : Campo(cab, "Lista Precios", CmbCodlis, 3, 1, 240)
+        txtDocref = New TextBox : Campo(cab, "Referencia N°", txtDocref, 0, 2, 240)
+        txtDocref2 = New TextBox : Campo(cab, "Nota Pedido", txtDocref2, 1, 2, 240)
+        txtCodmot = New TextBox : Campo(cab, "Cód. Motivo", txtCodmot, 2, 2, 240)
+        txtMotivo = New TextBox : Campo(cab, "Motivo", txtMotivo, 3, 2, 240)
+        txtComent = New TextBox With {.Width = 330} : Campo(cab, "Comentario", txtComent, 0, 3, 240)
         lblNomcte = New Label With {.Location = New Point(225 + 8, 34), .AutoSize = True}
         cab.Controls.Add(lblNomcte)
         dgvDetalle = New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersVisible = False,
@@ -66,25 +66,6 @@ Public Class FrmDocumentos
         lblTotal = New Label With {.Dock = DockStyle.Bottom, .Height = 24, .TextAlign = ContentAlignment.MiddleRight, .Font = New Font("Tahoma", 9, FontStyle.Bold)}
         Controls.Add(dgvDetalle) : Controls.Add(lblTotal) : Controls.Add(cab) : Controls.Add(barra)
         ResumeLayout(False)
-    End Sub
-
-    Private Shared Function Boton(barra As FlowLayoutPanel, texto As String) As Button
-        Dim b As New Button With {.Text = texto, .AutoSize = True}
-        barra.Controls.Add(b)
-        Return b
-    End Function
-
-    Private Shared Function Combo() As ComboBox
-        Return New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-    End Function
-
-    Private Shared Sub Campo(cab As Panel, etiqueta As String, ctrl As Control, col As Integer, fila As Integer)
-        Dim p As New Panel With {.Location = New Point(col * 240 + 4, fila * 30 + 4), .Size = New Size(If(ctrl.Width > 200, 470, 236), 26)}
-        p.Controls.Add(New Label With {.Text = etiqueta, .Location = New Point(0, 4), .Width = 92})
-        ctrl.Location = New Point(94, 1)
-        If ctrl.Width <= 200 Then ctrl.Width = 138
-        p.Controls.Add(ctrl)
-        cab.Controls.Add(p)
     End Sub
 
     ''' <summary>Empty detail table with the columns the line editor and the file writers read.</summary>

@@ -200,41 +200,19 @@ Public Class FrmMaestroBase
 #End Region
 
 #Region "Datos"
-    Private Shared Function Comando(cn As SqlConnection, sql As String, pares() As Object) As SqlCommand
-        Dim cmd As New SqlCommand(sql, cn)
-        For i As Integer = 0 To pares.Length - 2 Step 2
-            cmd.Parameters.AddWithValue(CStr(pares(i)), If(pares(i + 1), DBNull.Value))
-        Next
-        Return cmd
-    End Function
-
-    ''' <summary>Rows of a query; values in pairs (name, value).</summary>
+    ''' <summary>Rows of a query on StrCon; values in pairs (name, value).</summary>
     Friend Shared Function Tabla(sql As String, ParamArray pares() As Object) As DataTable
-        Dim t As New DataTable
-        Using cn As New SqlConnection(StrCon)
-            Using da As New SqlDataAdapter(Comando(cn, sql, pares))
-                da.Fill(t)
-            End Using
-        End Using
-        Return t
+        Return SqlTabla(StrCon, sql, pares)
     End Function
 
     ''' <summary>First column of the first row, Nothing when there is none or it is NULL.</summary>
     Friend Shared Function Valor(sql As String, ParamArray pares() As Object) As Object
-        Using cn As New SqlConnection(StrCon)
-            cn.Open()
-            Dim v As Object = Comando(cn, sql, pares).ExecuteScalar()
-            If IsDBNull(v) Then Return Nothing
-            Return v
-        End Using
+        Return SqlValor(StrCon, sql, pares)
     End Function
 
     ''' <summary>Runs a statement; returns the rows affected.</summary>
     Friend Shared Function Ejecutar(sql As String, ParamArray pares() As Object) As Integer
-        Using cn As New SqlConnection(StrCon)
-            cn.Open()
-            Return Comando(cn, sql, pares).ExecuteNonQuery()
-        End Using
+        Return SqlEjecutar(StrCon, sql, pares)
     End Function
 
     ''' <summary>Text typed the Chilean way ("1.234,5") or plain ("1234.5") as a number; blank is 0.</summary>
@@ -264,16 +242,5 @@ Public Class FrmMaestroBase
         End Try
     End Sub
 #End Region
-
-    ''' <summary>
-    ''' Shows a Crystal listing (one of the cached report components) in a window of its own.
-    ''' </summary>
-    Protected Sub MostrarListado(titulo As String, fuente As Object)
-        Dim visor As New CrystalDecisions.Windows.Forms.CrystalReportViewer With {.Dock = DockStyle.Fill}
-        Dim frm As New Form With {.Text = titulo, .Size = New Size(800, 600), .StartPosition = FormStartPosition.CenterScreen}
-        frm.Controls.Add(visor)
-        visor.ReportSource = fuente
-        frm.Show()
-    End Sub
 
 End Class

@@ -23,7 +23,7 @@ Public Class FrmMenuPrincipal
 
         Dim abastecimiento = Grupo("Abastecimiento", "nodo001")
         Opcion(abastecimiento, "Archivo de Proveedores", "nodo002", Sub() Abrir(New FrmProveedores))
-        Opcion(abastecimiento, "Listado de Proveedores", "nodo007", Sub() Listar("Listado de Proveedores", New CachedCrpListaProveedores))
+        Opcion(abastecimiento, "Listado de Proveedores", "nodo007", Sub() FrmCrystalReport.Mostrar("Listado de Proveedores", New CachedCrpListaProveedores))
         Opcion(abastecimiento, "Orden de Compra", "nodo008", Sub() Abrir(New FrmOrdendeCompra))
         Opcion(abastecimiento, "Generar Orden de Compra", "nodo010", Sub() Abrir(FrmGenerarOC))
         Opcion(abastecimiento, "Requisición de Materiales", "nodo014", Sub() Abrir(New FrmSolicitud))
@@ -76,7 +76,7 @@ Public Class FrmMenuPrincipal
 
         Dim administracion = Grupo("Administración", "nodo082")
         Opcion(administracion, "Usuarios", "nodo082", Sub() Abrir(FrmUsuarios))
-        Opcion(administracion, "Listado de Usuarios", "nodo082", Sub() Listar("Listado de Usuarios", New CachedCrpListaUsuario))
+        Opcion(administracion, "Listado de Usuarios", "nodo082", Sub() FrmCrystalReport.Mostrar("Listado de Usuarios", New CachedCrpListaUsuario))
         Opcion(administracion, "Perfiles", "nodo109", Sub() Abrir(New FrmPerfiles))
 
         Dim utilidades = Grupo("Utilidades", "")
@@ -117,16 +117,6 @@ Public Class FrmMenuPrincipal
         padre.DropDownItems.Add(item)
         Return item
     End Function
-
-    ''' <summary>
-    ''' Shows a Crystal listing in FrmCrystalReport.
-    ''' </summary>
-    Private Sub Listar(ByVal titulo As String, ByVal listado As Object)
-        Dim frm As New FrmCrystalReport
-        frm.Text = titulo
-        frm.crvInforme.ReportSource = listado
-        Abrir(frm)
-    End Sub
 
     Private Sub Abrir(ByVal frm As Form)
         frm.Show()

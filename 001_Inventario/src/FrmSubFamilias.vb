@@ -190,6 +190,6 @@ Public Class FrmSubFamilias
     End Sub
 
     Protected Overrides Sub Imprimir()
-        MostrarListado("Listado de Sublíneas", New CachedCrpListaSubFamilia)
+        FrmCrystalReport.Mostrar("Listado de Sublíneas", New CachedCrpListaSubFamilia)
     End Sub
 End Class

@@ -108,6 +108,6 @@ Public Class FrmUnidades
     End Sub
 
     Protected Overrides Sub Imprimir()
-        MostrarListado("Listado de Unidades de Medida", New CachedCrpListadoUnidadesMed)
+        FrmCrystalReport.Mostrar("Listado de Unidades de Medida", New CachedCrpListadoUnidadesMed)
     End Sub
 End Class

@@ -1,9 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' SQL with parameters for the document classes and forms. Values are given in pairs (name,
-''' value), e.g. SqlTabla(StrCon, "... WHERE coddoc = @coddoc", "@coddoc", 1); Nothing is sent as
-''' NULL. Errors are thrown to the caller.
+''' SQL with parameters for the classes and forms the program adds, and the header layout of the
+''' document forms. Values are given in pairs (name, value), e.g.
+''' SqlTabla(StrCon, "... WHERE coddoc = @coddoc", "@coddoc", 1); Nothing is sent as NULL. Errors
+''' are thrown to the caller.
 ''' </summary>
 Friend Module MdlDocumentos
 
@@ -72,5 +73,28 @@ Friend Module MdlDocumentos
         If v Is Nothing OrElse IsDBNull(v) OrElse Not IsDate(v) Then Return DBNull.Value
         Return CDate(v)
     End Function
+
+    Friend Function Boton(barra As FlowLayoutPanel, texto As String) As Button
+        Dim b As New Button With {.Text = texto, .AutoSize = True}
+        barra.Controls.Add(b)
+        Return b
+    End Function
+
+    Friend Function Combo() As ComboBox
+        Return New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    End Function
+
+    ''' <summary>
+    ''' Label and control of a document header in a small panel of their own, so hiding the panel
+    ''' hides both; columns are paso pixels apart.
+    ''' </summary>
+    Friend Sub Campo(cab As Panel, etiqueta As String, ctrl As Control, col As Integer, fila As Integer, Optional paso As Integer = 225)
+        Dim p As New Panel With {.Location = New Point(col * paso + 4, fila * 30 + 4), .Size = New Size(If(ctrl.Width > 200, 2 * paso - 10, paso - 3), 26)}
+        p.Controls.Add(New Label With {.Text = etiqueta, .Location = New Point(0, 4), .Width = 92})
+        ctrl.Location = New Point(94, 1)
+        If ctrl.Width <= 200 Then ctrl.Width = paso - 103
+        p.Controls.Add(ctrl)
+        cab.Controls.Add(p)
+    End Sub
 
 End Module
