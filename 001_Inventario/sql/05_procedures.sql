@@ -1109,7 +1109,8 @@ END
 GO
 
 -- @Documento 3 or 4: guides of that code (tipo between @tipoIni and @tipoFin); 1: consumptions (2) and returns (4)
--- for the Consumos_y_Devoluciones page. Rows come by business unit, then (page 3) by item.
+-- for the Consumos_y_Devoluciones page. Rows come by business unit, then (page 3) by item. With 3 and guide type 1
+-- (sales) in range, the sales dispatch guides (SII code 52) saved in venEncabezado come too, their code being 52.
 CREATE PROCEDURE sp_invConsumos_Inf
     @numdoci BIGINT, @numdocf BIGINT, @coduninegi INT, @coduninegf INT, @emisioni DATETIME, @emisionf DATETIME,
     @codbusi VARCHAR(200), @codbusf VARCHAR(200), @codfami VARCHAR(200), @codfamf VARCHAR(200),
@@ -1118,12 +1119,13 @@ CREATE PROCEDURE sp_invConsumos_Inf
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT e.coddoc, e.numinv, e.fecdoc, d.codbus, a.nomart, d.preuni, d.pretot, e.codcen,
+    SELECT e.coddoc AS coddoc, e.numinv AS numinv, e.fecdoc, d.codbus, a.nomart, d.preuni, d.pretot, e.codcen AS codcen,
            ISNULL(n.descripcion, '') AS descripcion, ISNULL(u.nomuni, '') AS nomuni, a.codsub, ISNULL(s.nomsub, '') AS nomsub,
            a.codfam, ISNULL(f.nomfam, '') AS nomfam, d.cantidad, d.costo, d.cantidad * d.costo AS costototal,
            d.item, ISNULL(i.descripcion, '') AS nombre_item, e.motivo,
            e.sucdestino AS codsuc_destino, ISNULL(sd.nomsuc, '') AS nomsuc_destino,
-           e.sucorigen AS codsuc_origen, ISNULL(so.nomsuc, '') AS nomsuc_origen, ISNULL(u.abruni, '') AS abruni
+           e.sucorigen AS codsuc_origen, ISNULL(so.nomsuc, '') AS nomsuc_origen, ISNULL(u.abruni, '') AS abruni,
+           CASE WHEN @Documento = 1 THEN d.item ELSE 0 END AS orden, d.numlin AS numlin
     FROM invDetalle d
     INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
     INNER JOIN InvArticulos a ON a.codbus = d.codbus
@@ -1144,7 +1146,73 @@ BEGIN
       AND (@sucorigen = 0 OR e.sucorigen = @sucorigen)
       AND (@sucdestino = 0 OR e.sucdestino = @sucdestino)
       AND d.codbod BETWEEN @codigobodegainicial AND @codigobodegafinal
-    ORDER BY e.codcen, CASE WHEN @Documento = 1 THEN d.item ELSE 0 END, e.numinv, e.coddoc, d.numlin
+    UNION ALL
+    SELECT v.codsii, v.numinv, v.fecdoc, d.codbus, a.nomart, d.preuni, d.pretot, d.codcen,
+           ISNULL(n.descripcion, ''), ISNULL(u.nomuni, ''), a.codsub, ISNULL(s.nomsub, ''), a.codfam, ISNULL(f.nomfam, ''),
+           d.cantidad, a.costo, d.cantidad * a.costo, 0, '', v.codmot, 0, '', v.codsuc, ISNULL(so.nomsuc, ''), ISNULL(u.abruni, ''),
+           0, d.numlin
+    FROM venDetalle d
+    INNER JOIN venEncabezado v ON v.grudoc = d.grudoc AND v.coddoc = d.coddoc AND v.numinv = d.numinv
+    INNER JOIN InvArticulos a ON a.codbus = d.codbus
+    LEFT JOIN conUnidadNegocio n ON n.idunineg = d.codcen
+    LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
+    LEFT JOIN InvFamilia f ON f.codfam = a.codfam
+    LEFT JOIN InvSubFamilia s ON s.codfam = a.codfam AND s.codsub = a.codsub
+    LEFT JOIN priSucursales so ON so.codsuc = v.codsuc
+    WHERE @Documento = 3 AND 1 BETWEEN @tipoIni AND @tipoFin AND v.codsii = 52
+      AND v.numinv BETWEEN @numdoci AND @numdocf
+      AND (@coduninegi = 0 OR d.codcen BETWEEN @coduninegi AND @coduninegf)
+      AND v.fecdoc >= @emisioni AND v.fecdoc < DATEADD(day, 1, @emisionf)
+      AND d.codbus BETWEEN @codbusi AND @codbusf
+      AND a.codfam BETWEEN @codfami AND @codfamf
+      AND a.codsub BETWEEN @codsubi AND @codsubf
+      AND (@sucorigen = 0 OR v.codsuc = @sucorigen) AND @sucdestino = 0
+    ORDER BY codcen, orden, numinv, coddoc, numlin
+END
+GO
+
+-- Monetary correction of the year: each article with stock at 31-12 gets its average cost at that date (value over
+-- stock of its costed lines) and a factor (%) from the month-end rates of currency @codmon (venParidades, last day
+-- with a rate): the annual variation (December before to December) when its last purchase is older than the year
+-- (tipomov 1), the second-semester variation (June to December) when it falls in the first semester (2), none when
+-- it falls in the second (3).
+CREATE PROCEDURE sp_invCorreccion_Calculo
+    @periodo INT, @codmon INT, @login VARCHAR(20) = ''
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @anterior INT, @dicant DECIMAL(18,4), @jun DECIMAL(18,4), @dic DECIMAL(18,4), @anual DECIMAL(18,4), @semestral DECIMAL(18,4)
+    DECLARE @inicio DATETIME, @semestre DATETIME
+    SET @anterior = @periodo - 1
+    SET @dicant = (SELECT TOP 1 mes12 FROM venParidades WHERE codmon = @codmon AND [año] = @anterior AND mes12 <> 0 ORDER BY dia DESC)
+    SET @jun = (SELECT TOP 1 mes06 FROM venParidades WHERE codmon = @codmon AND [año] = @periodo AND mes06 <> 0 ORDER BY dia DESC)
+    SET @dic = (SELECT TOP 1 mes12 FROM venParidades WHERE codmon = @codmon AND [año] = @periodo AND mes12 <> 0 ORDER BY dia DESC)
+    IF @dicant IS NULL OR @jun IS NULL OR @dic IS NULL
+    BEGIN
+        RAISERROR('Faltan paridades de la moneda: diciembre de %d, junio y diciembre de %d', 16, 1, @anterior, @periodo)
+        RETURN
+    END
+    SET @anual = ROUND((@dic / @dicant - 1) * 100, 4)
+    SET @semestral = ROUND((@dic / @jun - 1) * 100, 4)
+    SET @inicio = CONVERT(DATETIME, '01-01-' + CONVERT(VARCHAR(4), @periodo), 105)
+    SET @semestre = DATEADD(month, 6, @inicio)
+    DELETE invCorreccion WHERE periodo = @periodo
+    INSERT INTO invCorreccion (periodo, codbus, tipomov, factoranual, factorsemestral, factor, costo, ncosto, ultmov, loging, logmod, fecing, fecmod)
+    SELECT @periodo, m.codbus, m.tipomov, @anual, @semestral, m.factor, m.costo, ROUND(m.costo * (100 + m.factor) / 100, 4),
+           m.ultmov, @login, @login, GETDATE(), GETDATE()
+    FROM (SELECT t.codbus, t.costo, t.ultmov, t.tipomov,
+                 CASE t.tipomov WHEN 1 THEN @anual WHEN 2 THEN @semestral ELSE 0 END AS factor
+          FROM (SELECT s.codbus, ROUND(s.saldo / s.stock, 4) AS costo, s.ultmov,
+                       CASE WHEN s.ultmov < @inicio THEN 1 WHEN s.ultmov < @semestre THEN 2 ELSE 3 END AS tipomov
+                FROM (SELECT d.codbus,
+                             SUM(CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad WHEN d.coddoc = 2 THEN 0 - d.cantidad ELSE 0 END) AS stock,
+                             SUM(CASE WHEN d.coddoc IN (1, 4) THEN d.cantidad * d.costo WHEN d.coddoc = 2 THEN 0 - d.cantidad * d.costo ELSE 0 END) AS saldo,
+                             ISNULL(MAX(CASE WHEN d.coddoc = 1 THEN d.fecdoc END), MAX(d.fecdoc)) AS ultmov
+                      FROM invDetalle d
+                      INNER JOIN InvArticulos a ON a.codbus = d.codbus
+                      WHERE d.coddoc IN (1, 2, 3, 4) AND d.fecdoc < DATEADD(year, 1, @inicio)
+                      GROUP BY d.codbus) s
+                WHERE s.stock > 0) t) m
 END
 GO
 
@@ -1496,7 +1564,8 @@ END
 GO
 
 -- Lines of a physical count: InvToma of the warehouse and date not yet in a document, or in
--- this count's, with the counted less the logical stock.
+-- this count's (with @codtoma 0, every count of that warehouse and date, open or closed), with the
+-- counted less the logical stock.
 CREATE PROCEDURE sp_invToma
     @codtoma INT, @bodega INT, @fecha DATETIME
 AS
@@ -1510,7 +1579,7 @@ BEGIN
     LEFT JOIN InvBodega b ON b.codbod = t.bodega
     WHERE t.bodega = @bodega
       AND t.fecha_toma >= @fecha AND t.fecha_toma < DATEADD(day, 1, @fecha)
-      AND (ISNULL(t.documento, 0) = 0 OR t.documento = @codtoma)
+      AND (@codtoma = 0 OR ISNULL(t.documento, 0) = 0 OR t.documento = @codtoma)
     ORDER BY t.codbus
 END
 GO

@@ -2,7 +2,8 @@
 ''' Period cost and stock recalculation (menu Costos) over CalculoCostos for a chosen month and
 ''' year: runs sp_InvCalculo_Costo, then walks the movements of the year up to that month article
 ''' by article (weighted average cost: receipts coddoc 1 at their price, internal receipts coddoc 4
-''' at their cost or the running average, exits at the running average), records each movement in
+''' at their cost or the running average, exits at the running average), writes that cost on each
+''' line (invDetalle.costo), records each movement in
 ''' dtproceso_final and the last cost of each article, warehouse and month in
 ''' diccionarioultimocosto, writes the resulting cost of each article (ActualizaCostos) and rebuilds
 ''' the stock of every article (Limpia_Stock_Articulo, Procesar_Total_Documento, Procesar_Stock).
@@ -130,8 +131,12 @@ Public Class FrmCalculoCostos
             Dim signo As Integer = CInt(Dec(m("signo")))
             If Not stockBod.ContainsKey(bodega) Then stockBod(bodega) = 0
             Dim origen As Decimal = stockBod(bodega)
+            ' The line is costed at what it moves: a receipt at its unit cost, an exit or a transfer at
+            ' the average before it.
+            Dim costoLinea As Decimal = costo
             If signo > 0 Then
                 Dim unitario As Decimal = If(coddoc = 1, precio, If(Dec(m("costo")) <> 0, Dec(m("costo")), costo))
+                costoLinea = unitario
                 If stock + cantidad > 0 Then costo = Math.Round((Math.Max(stock, 0) * costo + cantidad * unitario) / (Math.Max(stock, 0) + cantidad), 4)
                 stock += cantidad
                 stockBod(bodega) += cantidad
@@ -141,6 +146,8 @@ Public Class FrmCalculoCostos
             Else
                 stockBod(bodega) -= cantidad
             End If
+            FrmMaestroBase.Ejecutar("UPDATE invDetalle SET costo = @costo WHERE coddoc = @coddoc AND numinv = @numinv AND numlin = @numlin",
+                                    "@costo", costoLinea, "@coddoc", coddoc, "@numinv", m("numinv"), "@numlin", m("numlin"))
             Dim fecdoc As Date = If(IsDBNull(m("fecdoc")), fechaCosto, CDate(m("fecdoc")))
             Dim saldo As Decimal = Math.Round(stock * costo, 0)
             Dim saldoBod As Decimal = Math.Round(stockBod(bodega) * costo, 0)

@@ -3,7 +3,7 @@ Public Class FrmInformeToma
 
 
     Private Sub ButtonX1_Click(sender As System.Object, e As System.EventArgs) Handles ButtonX1.Click
-        bodegaToma = CInt(CmbCodbod.SelectedValue) : fechaToma = dtpFecdoc.Value.Date
+        codToma = 0 : bodegaToma = CInt(CmbCodbod.SelectedValue) : fechaToma = dtpFecdoc.Value.Date
         Informe(15, 0, Me)
     End Sub
 

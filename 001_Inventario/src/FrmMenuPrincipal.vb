@@ -59,6 +59,7 @@ Public Class FrmMenuPrincipal
         Opcion(informes, "Entradas / Pendiente Orden de Compra", "", Sub() Abrir(FrmEntradasCompra))
         Opcion(informes, "Ranking Proveedores", "", Sub() Informe(4))
         Opcion(informes, "Compras Mensuales", "", Sub() Informe(5))
+        Opcion(informes, "Matriz de Proveedores", "", Sub() Abrir(FrmInformeMatrizProveedores))
         Opcion(informes, "Entregas por Solicitud", "", Sub() Abrir(FrmInformeSolicitud))
         Opcion(informes, "Consumos", "", Sub() Abrir(FrmInformeConsumos))
         Opcion(informes, "Recepciones de Compras e Internas", "", Sub() Abrir(FrmInformeEntrada))

@@ -139,6 +139,16 @@ Public Class FrmTomaInventario
         If e.RowIndex >= 0 Then Diferencia(dgvToma.Rows(e.RowIndex))
     End Sub
 
+    ''' <summary>A typed count must be a number (or blank, not counted); Mono takes any other text as 0 and raises no DataError.</summary>
+    Private Sub dgvToma_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgvToma.CellValidating
+        If dgvToma.Columns(e.ColumnIndex).Name <> "stock_fisico" OrElse Not dgvToma.IsCurrentCellInEditMode Then Exit Sub
+        Dim texto As String = If(e.FormattedValue, "").ToString.Trim
+        If texto <> "" AndAlso Not IsNumeric(texto) Then
+            Alerta_Msgbox("Debe ingresar una cantidad")
+            e.Cancel = True
+        End If
+    End Sub
+
     Private Sub dgvToma_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgvToma.DataError
         Alerta_Msgbox("Debe ingresar una cantidad")
         e.Cancel = True

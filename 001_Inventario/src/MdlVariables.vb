@@ -696,6 +696,9 @@ Module MdlVariables
                 Case 24
                     sFile = "invAuxiliarExistenciaalt.dll"
                     titulo_inf = "Auxiliar de Existencia alternativo"
+                Case 25
+                    sFile = "InvMatrizProveedores.dll"
+                    titulo_inf = "Informe Matriz de Proveedores"
             End Select
 
             sFile = IO.Path.Combine(path, sFile)
@@ -1058,6 +1061,19 @@ fin:
                     Dim subtitulo As String = "Desde " + FrmInformeGuias.DtpIni.Value.ToShortDateString
                     subtitulo = subtitulo & " al " & FrmInformeGuias.DtpFin.Value.ToShortDateString
                     report("subtitulo") = subtitulo
+                Case 25 'Matriz de Proveedores
+                    report("FecIni") = FrmInformeMatrizProveedores.DtpIni.Value.Date
+                    report("FecFin") = FrmInformeMatrizProveedores.DtpFin.Value.Date
+                    report("@ctactei") = FrmInformeMatrizProveedores.TxtRutDesde.Value
+                    report("@ctactef") = FrmInformeMatrizProveedores.txtruthasta.Value
+                    report("@codsuci") = FrmInformeMatrizProveedores.CmbSucIni.SelectedValue
+                    report("@codsucf") = FrmInformeMatrizProveedores.CmbSucFin.SelectedValue
+                    report("@codbusi") = FrmInformeMatrizProveedores.Txtcodbusi.Text
+                    report("@codbusf") = FrmInformeMatrizProveedores.Txtcodbusf.Text
+                    report("@famini") = FrmInformeMatrizProveedores.txtFamini.Text
+                    report("@famfin") = FrmInformeMatrizProveedores.txtFamfin.Text
+                    report("@subini") = FrmInformeMatrizProveedores.txtSubini.Text
+                    report("@subfin") = FrmInformeMatrizProveedores.txtSubfin.Text
                 Case 14 'Informe de Correccion Monetaria
                     report("periodo") = FrmCorrecionMonetaria.txtAgno.Value
                 Case 13

@@ -36,9 +36,12 @@ namespace StiReports
             this.FecFin = DateTime.Today;
             this.ReportUnit = StiReportUnitType.Centimeters;
             this.ScriptLanguage = StiReportLanguageType.CSharp;
-            // Guide types run over the whole range unless the caller narrows them.
+            // Guide types and warehouses run over the whole range unless the caller narrows them;
+            // Documento 1 shows the consumption page, the one the Consumos listing sets no value for.
             this.tipoIni = 0;
             this.tipoFin = 999999999;
+            this.codigobodegafinal = 99999999;
+            this.Documento = 1;
             StiNumberFormatService number = new StiNumberFormatService(1, ",", 2, ".", 3, true, true, " ");
             StiDateFormatService date = new StiDateFormatService("dd/MM/yyyy", " ");
             StiDateFormatService time = new StiDateFormatService("HH:mm", " ");
