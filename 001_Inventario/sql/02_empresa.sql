@@ -1259,6 +1259,7 @@ CREATE TABLE venDetalle (
     codana INT NULL DEFAULT 0,
     codcen INT NULL DEFAULT 0,
     exento INT NULL DEFAULT 0,
+    codbod INT NULL,
     CONSTRAINT PK_venDetalle PRIMARY KEY (grudoc, coddoc, numinv, numlin)
 )
 GO
@@ -1311,6 +1312,7 @@ CREATE TABLE cotNotaPedidoDetalle (
     cantidad DECIMAL(18,4) NULL DEFAULT 0,
     preuni DECIMAL(18,4) NULL DEFAULT 0,
     pretot DECIMAL(18,4) NULL DEFAULT 0,
+    codbod INT NULL,
     CONSTRAINT PK_cotNotaPedidoDetalle PRIMARY KEY (coddoc, numdoc, numlin)
 )
 GO
@@ -1329,6 +1331,7 @@ CREATE TABLE cotCotizacionDetalle (
     cod_articulo VARCHAR(30) NULL DEFAULT '',
     cantidad DECIMAL(18,4) NULL DEFAULT 0,
     preuni DECIMAL(18,4) NULL DEFAULT 0,
+    codbod INT NULL,
     CONSTRAINT PK_cotCotizacionDetalle PRIMARY KEY (numdoc, numlin)
 )
 GO

@@ -441,7 +441,9 @@ CREATE PROCEDURE sp_invBodega_uso
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT 0 AS TOTVEN, 0 AS TOTCOT,
+    SELECT (SELECT COUNT(*) FROM venDetalle WHERE codbod = @codbod) AS TOTVEN,
+           (SELECT COUNT(*) FROM cotNotaPedidoDetalle WHERE codbod = @codbod)
+         + (SELECT COUNT(*) FROM cotCotizacionDetalle WHERE codbod = @codbod) AS TOTCOT,
            (SELECT COUNT(*) FROM invEncabezado WHERE codbod = @codbod OR boddes = @codbod)
          + (SELECT COUNT(*) FROM InvStock WHERE codbod = @codbod AND saltot <> 0) AS TOTINV
 END
@@ -452,7 +454,10 @@ CREATE PROCEDURE sp_InvUnidad_uso
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT 0 AS TOTVEN, 0 AS TOTCOT,
+    -- Sales and quote lines use the unit of their article.
+    SELECT (SELECT COUNT(*) FROM venDetalle d INNER JOIN InvArticulos a ON a.codbus = d.codbus WHERE a.coduni = @coduni) AS TOTVEN,
+           (SELECT COUNT(*) FROM cotNotaPedidoDetalle d INNER JOIN InvArticulos a ON a.codbus = d.cod_articulo WHERE a.coduni = @coduni)
+         + (SELECT COUNT(*) FROM cotCotizacionDetalle d INNER JOIN InvArticulos a ON a.codbus = d.cod_articulo WHERE a.coduni = @coduni) AS TOTCOT,
            (SELECT COUNT(*) FROM InvArticulos WHERE coduni = @coduni OR codunipro = @coduni) AS TOTINV
 END
 GO
@@ -598,7 +603,15 @@ CREATE PROCEDURE Sp_VenActualiza_Precio
     @tipo INT = 2
 AS
 BEGIN
-    IF EXISTS (SELECT 1 FROM VenListaDetalle WHERE codlis = @codlis AND codbus = @codbus)
+    -- In a range list the price is the first range's (Valor1).
+    IF EXISTS (SELECT 1 FROM InvListaEncabezadoRango WHERE codlis = @codlis)
+    BEGIN
+        IF EXISTS (SELECT 1 FROM invListaDetalleRango WHERE codlis = @codlis AND codbus = @codbus)
+            UPDATE invListaDetalleRango SET Valor1 = @prelis WHERE codlis = @codlis AND codbus = @codbus
+        ELSE
+            INSERT INTO invListaDetalleRango (codlis, codbus, Valor1) VALUES (@codlis, @codbus, @prelis)
+    END
+    ELSE IF EXISTS (SELECT 1 FROM VenListaDetalle WHERE codlis = @codlis AND codbus = @codbus)
         UPDATE VenListaDetalle SET prelis = @prelis WHERE codlis = @codlis AND codbus = @codbus
     ELSE
         INSERT INTO VenListaDetalle (codlis, codbus, prelis, glosa, tipo) VALUES (@codlis, @codbus, @prelis, '', @tipo)
@@ -639,6 +652,10 @@ BEGIN
     ELSE
         INSERT INTO InvListaEncabezadoRango (codlis, nomlis, fecini, fecfin, tipo, rf, valor, loging, fecing, logmod, fecmod)
         VALUES (@codlis, @nomlis, @fecini, @fecfin, @tipo, @rf, @valor, @login, GETDATE(), @login, GETDATE())
+    -- InvListaEncabezado keeps every inventory list, where ClsListaPrecio.Folio finds the last code.
+    DELETE InvListaEncabezado WHERE codlis = @codlis
+    INSERT INTO InvListaEncabezado (codlis, nomlis, fecini, fecfin, loging, fecing, logmod, fecmod)
+    SELECT codlis, nomlis, fecini, fecfin, loging, fecing, logmod, fecmod FROM InvListaEncabezadoRango WHERE codlis = @codlis
 END
 GO
 
@@ -664,6 +681,7 @@ BEGIN
     DELETE VenListaEncabezado WHERE codlis = @codlis
     DELETE invListaDetalleRango WHERE codlis = @codlis
     DELETE InvListaEncabezadoRango WHERE codlis = @codlis
+    DELETE InvListaEncabezado WHERE codlis = @codlis
 END
 GO
 
@@ -1250,7 +1268,7 @@ BEGIN
     SELECT s.codbus AS CODBUS, a.nomart, s.codbod, ISNULL(b.nombod, '') AS nombod, ISNULL(u.abruni, '') AS abruni,
            a.codfam, a.ubiinv1, a.ubiinv2, a.ubiinv3,
            ISNULL(c.minimo, a.stomin) AS minimo, ISNULL(c.maximo, a.stomax) AS maximo,
-           a.stomin AS stockminimo, a.stomax AS stockmaximo, s.saltot
+           ISNULL(c.minimo, a.stomin) AS stockminimo, ISNULL(c.maximo, a.stomax) AS stockmaximo, s.saltot
     FROM InvStock s
     INNER JOIN InvArticulos a ON a.codbus = s.codbus
     LEFT JOIN invCritico c ON c.codbus = s.codbus AND c.codbod = s.codbod

@@ -113,5 +113,21 @@ GO
 INSERT INTO conParametros (largo_cla, largo_sub, largo_cta) VALUES (2, 2, 3)
 GO
 
+-- A small chart of accounts of the current year: the accounts marked for items (marcaItem) are the
+-- ones ayuPlandeCuentaItem offers.
+IF NOT EXISTS (SELECT 1 FROM conPlanCuentas WHERE Periodo = YEAR(GETDATE()))
+    INSERT INTO conPlanCuentas (Cuenta, descripcion, Naturaleza, Clase, Subclase, imputacion, Periodo, marcaItem)
+    SELECT '1', 'ACTIVO', 1, 0, 0, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '101', 'ACTIVO CIRCULANTE', 1, 1, 0, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '10101', 'EXISTENCIAS', 1, 1, 1, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '10101001', 'MERCADERIAS', 1, 1, 1, 1, YEAR(GETDATE()), 1
+    UNION ALL SELECT '10101002', 'MATERIAS PRIMAS', 1, 1, 1, 2, YEAR(GETDATE()), 1
+    UNION ALL SELECT '10101003', 'PRODUCTOS TERMINADOS', 1, 1, 1, 3, YEAR(GETDATE()), 1
+    UNION ALL SELECT '3', 'RESULTADO PERDIDA', 3, 0, 0, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '301', 'COSTOS DE EXPLOTACION', 3, 1, 0, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '30101', 'COSTO DE VENTAS', 3, 1, 1, 0, YEAR(GETDATE()), 0
+    UNION ALL SELECT '30101001', 'COSTO DE VENTAS', 3, 1, 1, 1, YEAR(GETDATE()), 1
+GO
+
 INSERT INTO ConMonedas (codmon, nommon, sigmon, mandec) VALUES (1, 'PESO CHILENO', '$', 0)
 GO

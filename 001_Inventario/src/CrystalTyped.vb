@@ -77,6 +77,13 @@ End Class
 
 Public Class CrpListaArticulos
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT a.codbus AS Código, a.nomart AS Nombre, a.codfam AS Línea, a.codsub AS Sublínea, u.abruni AS Unidad, a.precio AS Precio" &
+                   " FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni ORDER BY a.codbus"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaBodega

@@ -19,6 +19,8 @@ Public Class FrmMaestroArticulos
     Friend lblNomfam, lblNomsub As Label
     Friend txtCodbus, txtNomart, txtNomart2, txtComent, txtCodbar, txtCodalt As TextBox
     Friend txtPrecio, txtComision, txtMargen, txtImpAdi, txtFactorAlt, txtStomin, txtStomax As TextBox
+    ''' <summary>Minimum and maximum of the article in the warehouse of CmbBodega (invCritico).</summary>
+    Friend txtMinBodega, txtMaxBodega As TextBox
     Friend txtUbiinv1, txtUbiinv2, txtUbiinv3, txtUbiinv4, txtUbiinv5, txtUbiinv6 As TextBox
     Friend CmbCoduni, CmbCodunipro, CmbMedalt, CmbMonOri, CmbSistema As ComboBox
     Friend WithEvents CmbBodega As ComboBox
@@ -97,6 +99,8 @@ Public Class FrmMaestroArticulos
         CmbBodega = Combo("CmbBodega")
         lblStockBodega = Etiqueta("lblStockBodega", 100)
         lblCritico = Etiqueta("lblCritico", 200)
+        txtMinBodega = Texto("txtMinBodega", 80)
+        txtMaxBodega = Texto("txtMaxBodega", 80)
         BtnSaldos = New Button With {.Name = "BtnSaldos", .Text = "Saldos por Bodega", .Size = New Size(130, 25)}
         y = 8
         y = FilaEn(stock, y, "Stock mínimo / máximo", txtStomin, txtStomax)
@@ -106,6 +110,7 @@ Public Class FrmMaestroArticulos
         y = FilaEn(stock, y, "Bodega", CmbBodega)
         y = FilaEn(stock, y, "Stock en bodega", lblStockBodega)
         y = FilaEn(stock, y, "Stock crítico", lblCritico)
+        y = FilaEn(stock, y, "Mín. / máx. en bodega", txtMinBodega, txtMaxBodega)
         FilaEn(stock, y, "", BtnSaldos)
 
         txtUbiinv1 = Texto("txtUbiinv1", 200, 50) : txtUbiinv2 = Texto("txtUbiinv2", 200, 50)
@@ -250,7 +255,7 @@ Public Class FrmMaestroArticulos
     End Sub
 
     Private Sub CargarStockBodega()
-        lblStockBodega.Text = "" : lblCritico.Text = ""
+        lblStockBodega.Text = "" : lblCritico.Text = "" : txtMinBodega.Text = "" : txtMaxBodega.Text = ""
         If esNuevo OrElse CmbBodega.SelectedValue Is Nothing OrElse Not IsNumeric(CmbBodega.SelectedValue) Then Exit Sub
         Dim bodega As Integer = CInt(CmbBodega.SelectedValue)
         Dim art As New Articulos(StrCon)
@@ -258,6 +263,7 @@ Public Class FrmMaestroArticulos
         lblStockBodega.Text = Cifra(art.StockBodegaTotal(art.codbus, bodega))
         If art.StockCritico(bodega) Then
             lblCritico.Text = "Mínimo " & Cifra(art.stomin) & "  Máximo " & Cifra(art.stomax)
+            txtMinBodega.Text = Cifra(art.stomin) : txtMaxBodega.Text = Cifra(art.stomax)
         Else
             lblCritico.Text = "Sin definir"
         End If
@@ -497,8 +503,30 @@ Public Class FrmMaestroArticulos
         art.color = Lit(CmbColor.Text.Trim) : art.talla = Lit(CmbTalla.Text.Trim) : art.caracteristica = Lit(CmbCaracteristica.Text.Trim)
         art.fechaing = If(art.fechaing, "")
         art.Grabar()
+        ' The alternative code is looked up in invArticulosAlt (CodigoAlternativoenUso).
+        Ejecutar("DELETE FROM invArticulosAlt WHERE codbus = @codbus", "@codbus", codbus)
+        If art.codalt <> "" Then Ejecutar("INSERT INTO invArticulosAlt (codbus, codalt) VALUES (@codbus, @codalt)", "@codbus", codbus, "@codalt", art.codalt)
+        GrabarCritico(codbus)
         Cargar(codbus)
         Return ""
+    End Function
+
+    ''' <summary>
+    ''' The minimum and maximum typed for the warehouse of CmbBodega go to invCritico (read by
+    ''' StockCritico and the critical stock report); both boxes empty leave it undefined.
+    ''' </summary>
+    Private Sub GrabarCritico(codbus As String)
+        If CmbBodega.SelectedValue Is Nothing OrElse Not IsNumeric(CmbBodega.SelectedValue) Then Exit Sub
+        Dim bodega As Integer = CInt(CmbBodega.SelectedValue)
+        Ejecutar("DELETE FROM invCritico WHERE codbus = @codbus AND codbod = @codbod", "@codbus", codbus, "@codbod", bodega)
+        If txtMinBodega.Text.Trim = "" AndAlso txtMaxBodega.Text.Trim = "" Then Exit Sub
+        Ejecutar("INSERT INTO invCritico (codbus, codbod, minimo, maximo) VALUES (@codbus, @codbod, @minimo, @maximo)",
+                 "@codbus", codbus, "@codbod", bodega, "@minimo", Cota(txtMinBodega), "@maximo", Cota(txtMaxBodega))
+    End Sub
+
+    ''' <summary>A blank bound is NULL: the article's general minimum or maximum stands for it.</summary>
+    Private Shared Function Cota(t As TextBox) As Object
+        Return If(t.Text.Trim = "", CObj(DBNull.Value), Numero(t.Text))
     End Function
 
     Protected Overrides Sub Borrar()
@@ -513,6 +541,8 @@ Public Class FrmMaestroArticulos
         End If
         If PreguntaSimple_Msgbox("¿ Elimina el artículo " & art.nomart & " ?") <> DialogResult.Yes Then Exit Sub
         art.Borrar()
+        Ejecutar("DELETE FROM invArticulosAlt WHERE codbus = @codbus", "@codbus", art.codbus)
+        Ejecutar("DELETE FROM invCritico WHERE codbus = @codbus", "@codbus", art.codbus)
         Nuevo()
     End Sub
 
@@ -533,7 +563,7 @@ Public Class FrmMaestroArticulos
     End Function
 
     Protected Overrides Sub Imprimir()
-        Listado(1)
+        FrmCrystalReport.Mostrar("Listado de Artículos", New CachedCrpListaArticulos)
     End Sub
 
     Private Sub BtnSaldos_Click(sender As Object, e As EventArgs) Handles BtnSaldos.Click

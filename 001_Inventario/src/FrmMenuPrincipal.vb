@@ -34,6 +34,7 @@ Public Class FrmMenuPrincipal
         Opcion(inventario, "Ubicaciones de Almacén", "nodo035", Sub() Abrir(New FrmBodegas))
         Opcion(inventario, "Líneas", "nodo041", Sub() Abrir(New FrmFamilias))
         Opcion(inventario, "Sublíneas", "nodo041", Sub() Abrir(New FrmSubFamilias))
+        Opcion(inventario, "Listas de Precios", "", Sub() Abrir(New FrmListaPrecios))
         Opcion(inventario, "Provisión Salidas", "nodo048", Sub() Abrir(New FrmConsumo))
         Opcion(inventario, "Provisión Entradas", "nodo055", Sub() Abrir(New FrmEntrada))
         Opcion(inventario, "Inventario Físico", "nodo062", Sub() Abrir(New FrmTomaInventario))

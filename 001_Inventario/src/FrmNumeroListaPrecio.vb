@@ -19,8 +19,9 @@ Public Class FrmNumeroListaPrecio
 
     Private Sub BtnAceptar_Click(sender As Object, e As EventArgs) Handles BtnAceptar.Click
 
-        ' Zero and empty codes are ignored; the dialog stays open.
-        If Txt_Codigo.Text <> "0" And Txt_Codigo.Text <> "" Then
+        ' Codes that are not a whole number above zero are ignored; the dialog stays open.
+        Dim numero As Integer
+        If Integer.TryParse(Txt_Codigo.Text, numero) AndAlso numero > 0 Then
             ListaPrecio.codigo = Txt_Codigo.Text
             If ListaPrecio.Leer_Encabezado_Rango Then
                 ' The form is TopMost; it steps down so the alert is not hidden behind it.

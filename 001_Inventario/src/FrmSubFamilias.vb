@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Sublines (InvSubFamilia) of a line (InvFamilia) over the classes SubFamilias and Familias, with
-''' the four accounting accounts (the text NULL leaves an account empty). Buscar through
+''' the four accounting accounts (the text NULL leaves an account empty), each picked from the chart
+''' of accounts of the year with ayuPlandeCuentaItem (its button or F2). Buscar through
 ''' ayuSubFamilias limited to the chosen line (ayuFamilias), Nuevo proposes the next code of the
 ''' line, Borrar is refused while articles use the subline (SubEnUso). Permission nodes 042..047.
 ''' </summary>
@@ -8,9 +9,10 @@ Public Class FrmSubFamilias
     Inherits FrmMaestroBase
 
     Friend WithEvents txtCodfam, txtCodsub As TextBox
-    Friend WithEvents BtnFamilia As Button
+    Friend WithEvents BtnFamilia, BtnCtacontable, BtnCtaproductoterminado, BtnCtaexistencias, BtnCtamateriaprima As Button
     Friend lblNomfam As Label
-    Friend txtNomsub, txtCtacontable, txtCtaproductoterminado, txtCtaexistencias, txtCtamateriaprima As TextBox
+    Friend txtNomsub As TextBox
+    Friend WithEvents txtCtacontable, txtCtaproductoterminado, txtCtaexistencias, txtCtamateriaprima As TextBox
 
     Public Sub New()
         InitializeComponent()
@@ -28,13 +30,17 @@ Public Class FrmSubFamilias
         txtCtaproductoterminado = Texto("txtCtaproductoterminado", 120, 30)
         txtCtaexistencias = Texto("txtCtaexistencias", 120, 30)
         txtCtamateriaprima = Texto("txtCtamateriaprima", 120, 30)
+        BtnCtacontable = Lupa("BtnCtacontable")
+        BtnCtaproductoterminado = Lupa("BtnCtaproductoterminado")
+        BtnCtaexistencias = Lupa("BtnCtaexistencias")
+        BtnCtamateriaprima = Lupa("BtnCtamateriaprima")
         Fila("Línea", txtCodfam, BtnFamilia, lblNomfam)
         Fila("Código", txtCodsub)
         Fila("Nombre", txtNomsub)
-        Fila("Cuenta contable", txtCtacontable)
-        Fila("Cuenta prod. terminado", txtCtaproductoterminado)
-        Fila("Cuenta existencias", txtCtaexistencias)
-        Fila("Cuenta materia prima", txtCtamateriaprima)
+        Fila("Cuenta contable", txtCtacontable, BtnCtacontable)
+        Fila("Cuenta prod. terminado", txtCtaproductoterminado, BtnCtaproductoterminado)
+        Fila("Cuenta existencias", txtCtaexistencias, BtnCtaexistencias)
+        Fila("Cuenta materia prima", txtCtamateriaprima, BtnCtamateriaprima)
         Ajustar()
     End Sub
 
@@ -110,20 +116,38 @@ Public Class FrmSubFamilias
         txtCodsub.Text = siguiente.ToString.PadLeft(largo, "0"c)
     End Sub
 
+    ''' <summary>A subline code is only unique within its line, so the line is asked for first.</summary>
     Protected Overrides Sub Buscar()
-        codigofam = If(txtCodfam.ReadOnly, "", txtCodfam.Text.Trim)
+        If txtCodfam.Text.Trim = "" Then
+            Alerta_Msgbox("Debe elegir primero la línea")
+            txtCodfam.Focus()
+            Exit Sub
+        End If
+        codigofam = txtCodfam.Text.Trim
         codigosub = ""
         Using f As New ayuSubFamilias
             f.ShowDialog(Me)
         End Using
         If codigosub Is Nothing OrElse codigosub.Trim = "" Then Exit Sub
-        Dim fam As String = codigofam
-        If fam = "" Then
-            ' Without a line the code alone picks the first subline that has it.
-            Dim t As DataTable = Tabla("SELECT codfam FROM InvSubFamilia WHERE codsub = @codsub", "@codsub", codigosub.Trim)
-            If t.Rows.Count > 0 Then fam = t.Rows(0)(0).ToString
-        End If
-        Cargar(fam, codigosub)
+        Cargar(codigofam, codigosub)
+    End Sub
+
+    ''' <summary>
+    ''' Picks an account of the chart of accounts of the current year (item-marked accounts) into
+    ''' the box beside the button; F2 in the box does the same.
+    ''' </summary>
+    Private Sub BtnCuenta_Click(sender As Object, e As EventArgs) Handles BtnCtacontable.Click, BtnCtaproductoterminado.Click, BtnCtaexistencias.Click, BtnCtamateriaprima.Click
+        Dim caja As TextBox = CType(PanelCampos.Controls("txt" & CType(sender, Button).Name.Substring(3)), TextBox)
+        retornoString = ""
+        Using f As New ayuPlandeCuentaItem
+            f.Tag = Date.Today.Year
+            f.ShowDialog(Me)
+        End Using
+        If retornoString IsNot Nothing AndAlso retornoString <> "" Then caja.Text = retornoString
+    End Sub
+
+    Private Sub Cuenta_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCtacontable.KeyDown, txtCtaproductoterminado.KeyDown, txtCtaexistencias.KeyDown, txtCtamateriaprima.KeyDown
+        If e.KeyCode = Keys.F2 Then CType(PanelCampos.Controls("Btn" & CType(sender, TextBox).Name.Substring(3)), Button).PerformClick()
     End Sub
 
     Protected Overrides Sub Nuevo()

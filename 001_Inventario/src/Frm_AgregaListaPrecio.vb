@@ -21,6 +21,10 @@ Public Class Frm_AgregaListaPrecio
         Me.Close()
     End Sub
 
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Me.Close()
+    End Sub
+
 #Region "Funciones ... "
     Private Sub CargaListaPrecio()
         Dim SQL As String

@@ -696,6 +696,9 @@ Module MdlVariables
                 Case 24
                     sFile = "invAuxiliarExistenciaalt.dll"
                     titulo_inf = "Auxiliar de Existencia alternativo"
+                Case 25
+                    sFile = "InvListadePrecios.dll"
+                    titulo_inf = "Lista de Precios"
             End Select
 
             sFile = IO.Path.Combine(path, sFile)
@@ -1078,6 +1081,9 @@ fin:
                     report("tipostock") = IIf(FrmStockCritico.chkConsolida.Checked = True, 2, 1)
                     report("SoloSaldo") = FrmStockCritico.ComboBox1.SelectedIndex
 
+                Case 25
+                    ' origen is the price list screen; the report prints the list shown there.
+                    report("codlist") = CInt(CType(origen, FrmListaPrecios).txtCodlis.Text)
                 Case 15
                     report("codToma") = codToma
                     report("bodega") = bodegaToma

@@ -30,6 +30,8 @@ namespace Reports
         /// touch both to stay consistent in the designer.
         /// </summary>
         public int RutEmpresa;
+        /// <summary>The price list printed (sp_VenInforme_ListaPrecio @codlist); the program sets it.</summary>
+        public int codlist = 1;
         /// <summary>
         /// A4 page, 21 by 29.7 cm, with 1 cm margins on every side, which leaves 19 cm of usable
         /// width. All bands are 19 cm wide. Header cells and data cells share the same column
@@ -1003,13 +1005,10 @@ namespace Reports
         public void GetListaPrecios_SqlCommand(object sender, System.EventArgs e)
         {
             // The data band prints ListaPrecios, so this command decides which rows and prices
-            // appear. The @codlist parameter is bound to 1 on the next line, and the second
-            // argument is the literal 2 written into the command text. Changing either one changes
-            // every printed price.
+            // appear. The @codlist parameter is bound to the field codlist on the next line, and
+            // the second argument is the literal 2 written into the command text.
             this.ListaPrecios.SqlCommand = "EXECUTE sp_VenInforme_ListaPrecio @codlist,2";
-            // The parameter is declared with size 0, and this value is set on every connect, so a
-            // value set from outside before rendering is overwritten here.
-            this.ListaPrecios.Parameters["@codlist"].ParameterValue = 1;
+            this.ListaPrecios.Parameters["@codlist"].ParameterValue = codlist;
         }
         #endregion StiReport Designer generated code - do not modify
     

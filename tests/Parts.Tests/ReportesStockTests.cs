@@ -40,7 +40,7 @@ namespace Parts.Tests
         {
             Informes.Ejecutar("INSERT INTO InvStock (codbus, codbod, saltot) VALUES ('" + codbus + "', " + codbod + ", " + S(saltot) + ")");
             if (minimo != null)
-                Informes.Ejecutar("INSERT INTO invCritico (codbus, codbod, minimo, maximo) VALUES ('" + codbus + "', " + codbod + ", " + S(minimo.Value) + ", 0)");
+                Informes.Ejecutar("INSERT INTO invCritico (codbus, codbod, minimo, maximo) VALUES ('" + codbus + "', " + codbod + ", " + S(minimo.Value) + ", NULL)");
         }
 
         static void Bodega(int codbod, string nombre)
@@ -204,7 +204,7 @@ namespace Parts.Tests
             Assert.Equal(14m, D(fila["Text36"]));            // saltot 10 + 4
             Assert.Equal(18m, D(fila["Text38"]));            // minimo 12 + 6
             Assert.Equal("35,000", fila["Text37"]);          // stockmaximo 17.5 twice
-            Assert.Equal(0m, D(fila["Text39"]));           // 14 - 14
+            Assert.Equal(-4m, D(fila["Text39"]));          // 14 - 18, the minimums of each warehouse
             Assert.Equal("21,000", fila["Text40"]);          // 35 - 14
             Assert.Equal("Página 1 de 1", impresos.Single(t => t.Name == "Text21").TextValue);
             // SoloSaldo is appended to the command as bare digits.
