@@ -699,6 +699,9 @@ Module MdlVariables
                 Case 25
                     sFile = "InvMatrizProveedores.dll"
                     titulo_inf = "Informe Matriz de Proveedores"
+                Case 26
+                    sFile = "InvListadePrecios.dll"
+                    titulo_inf = "Lista de Precios"
             End Select
 
             sFile = IO.Path.Combine(path, sFile)
@@ -1094,6 +1097,9 @@ fin:
                     report("tipostock") = IIf(FrmStockCritico.chkConsolida.Checked = True, 2, 1)
                     report("SoloSaldo") = FrmStockCritico.ComboBox1.SelectedIndex
 
+                Case 26
+                    ' origen is the price list screen; the report prints the list shown there.
+                    report("codlist") = CInt(CType(origen, FrmListaPrecios).txtCodlis.Text)
                 Case 15
                     report("codToma") = codToma
                     report("bodega") = bodegaToma
