@@ -1177,9 +1177,8 @@ CREATE TABLE VenListaDetalle (
 GO
 
 CREATE TABLE VenLocales (
-    codloc VARCHAR(50) NOT NULL,
+    codloc INT NOT NULL,
     nomloc VARCHAR(100) NULL DEFAULT '',
-    encargado VARCHAR(100) NULL DEFAULT '',
     emaloc VARCHAR(100) NULL DEFAULT '',
     CONSTRAINT PK_VenLocales PRIMARY KEY (codloc)
 )
@@ -1189,7 +1188,7 @@ CREATE TABLE VenVendedores (
     codven INT NOT NULL,
     nomven VARCHAR(100) NULL DEFAULT '',
     comision DECIMAL(18,4) NULL DEFAULT 0,
-    codloc VARCHAR(50) NULL DEFAULT '',
+    codloc INT NULL DEFAULT 0,
     cargo VARCHAR(100) NULL DEFAULT '',
     fono1 VARCHAR(50) NULL DEFAULT '',
     fono2 VARCHAR(50) NULL DEFAULT '',
@@ -1465,11 +1464,8 @@ CREATE TABLE conBancos (
 )
 GO
 
-CREATE TABLE Bancos (
-    codban VARCHAR(50) NOT NULL,
-    nomban VARCHAR(100) NULL DEFAULT '',
-    CONSTRAINT PK_Bancos PRIMARY KEY (codban)
-)
+-- The bank lookup reads the banks under this name.
+CREATE VIEW Bancos AS SELECT codban, nomban FROM conBancos
 GO
 
 CREATE TABLE ConItem (

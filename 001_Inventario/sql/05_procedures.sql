@@ -691,32 +691,32 @@ END
 GO
 
 CREATE PROCEDURE sp_VenLocal_Sel
-    @codloc VARCHAR(50)
+    @codloc INT
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT codloc, nomloc, encargado, emaloc FROM VenLocales WHERE codloc = @codloc
+    SELECT codloc, nomloc, emaloc FROM VenLocales WHERE codloc = @codloc
 END
 GO
 
 CREATE PROCEDURE sp_Local_Ins
-    @codloc VARCHAR(50), @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
+    @codloc INT, @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
 AS
 BEGIN
-    INSERT INTO VenLocales (codloc, nomloc, encargado) VALUES (@codloc, @nomloc, @encargado)
+    INSERT INTO VenLocales (codloc, nomloc, emaloc) VALUES (@codloc, @nomloc, @encargado)
 END
 GO
 
 CREATE PROCEDURE sp_Local_Up
-    @codloc VARCHAR(50), @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
+    @codloc INT, @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
 AS
 BEGIN
-    UPDATE VenLocales SET nomloc = @nomloc, encargado = @encargado WHERE codloc = @codloc
+    UPDATE VenLocales SET nomloc = @nomloc, emaloc = @encargado WHERE codloc = @codloc
 END
 GO
 
 CREATE PROCEDURE sp_Local_Del
-    @codloc VARCHAR(50)
+    @codloc INT
 AS
 BEGIN
     DELETE VenLocales WHERE codloc = @codloc
@@ -724,23 +724,23 @@ END
 GO
 
 CREATE PROCEDURE sp_venLocal_Ins
-    @codloc VARCHAR(50), @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
+    @codloc INT, @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
 AS
 BEGIN
-    INSERT INTO VenLocales (codloc, nomloc, encargado) VALUES (@codloc, @nomloc, @encargado)
+    INSERT INTO VenLocales (codloc, nomloc, emaloc) VALUES (@codloc, @nomloc, @encargado)
 END
 GO
 
 CREATE PROCEDURE sp_venLocal_Up
-    @codloc VARCHAR(50), @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
+    @codloc INT, @nomloc VARCHAR(100), @encargado VARCHAR(100) = ''
 AS
 BEGIN
-    UPDATE VenLocales SET nomloc = @nomloc, encargado = @encargado WHERE codloc = @codloc
+    UPDATE VenLocales SET nomloc = @nomloc, emaloc = @encargado WHERE codloc = @codloc
 END
 GO
 
 CREATE PROCEDURE sp_venLocal_Del
-    @codloc VARCHAR(50)
+    @codloc INT
 AS
 BEGIN
     DELETE VenLocales WHERE codloc = @codloc
@@ -759,7 +759,7 @@ END
 GO
 
 CREATE PROCEDURE sp_Vendedores_Ins
-    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc VARCHAR(50) = '',
+    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc INT = 0,
     @cargo VARCHAR(100) = '', @fono1 VARCHAR(50) = '', @fono2 VARCHAR(50) = '', @celu VARCHAR(50) = '',
     @fax VARCHAR(50) = '', @email VARCHAR(100) = ''
 AS
@@ -770,7 +770,7 @@ END
 GO
 
 CREATE PROCEDURE sp_Vendedores_Up
-    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc VARCHAR(50) = NULL,
+    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc INT = NULL,
     @cargo VARCHAR(100) = NULL, @fono1 VARCHAR(50) = NULL, @fono2 VARCHAR(50) = NULL, @celu VARCHAR(50) = NULL,
     @fax VARCHAR(50) = NULL, @email VARCHAR(100) = NULL
 AS
@@ -801,7 +801,7 @@ END
 GO
 
 CREATE PROCEDURE sp_venVendedores_Ins
-    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc VARCHAR(50) = ''
+    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc INT = 0
 AS
 BEGIN
     INSERT INTO VenVendedores (codven, nomven, comision, codloc) VALUES (@codven, @nomven, @comision, @codloc)
@@ -809,7 +809,7 @@ END
 GO
 
 CREATE PROCEDURE sp_venVendedores_Up
-    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc VARCHAR(50) = ''
+    @codven INT, @nomven VARCHAR(100), @comision DECIMAL(18,4) = 0, @codloc INT = 0
 AS
 BEGIN
     UPDATE VenVendedores SET nomven = @nomven, comision = @comision, codloc = @codloc WHERE codven = @codven

@@ -150,8 +150,8 @@ Public Class BD
     End Function
 
     ''' <summary>
-    ''' The returned reader keeps the connection open, and the caller must close the reader. The
-    ''' result is Nothing on failure.
+    ''' The returned reader holds the connection open until the caller closes the reader, which
+    ''' closes the connection too. The result is Nothing on failure.
     ''' </summary>
     Function obtenerDatos(ByVal sql) As SqlDataReader
         obtenerDatos = Nothing
@@ -159,7 +159,7 @@ Public Class BD
         Try
             AbrirBD()
             Dim cmd As New SqlCommand(sql, conBD)
-            obtenerDatos = cmd.ExecuteReader
+            obtenerDatos = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch e As SqlException
             ' 10053 and 10054 are aborted or reset socket connections. The query is retried once,
             ' and a failure in the retry is not caught here.
@@ -167,7 +167,7 @@ Public Class BD
                 Log(dirdellog, $"ERROR – ‘{"Error al Obtener Datos " & e.Message.Trim}’", sql, True, MessageBoxIcon.Warning, "Error al Obtener Datos", True)
                 AbrirBD()
                 Dim cmd2 As New SqlCommand(sql, conBD)
-                obtenerDatos = cmd2.ExecuteReader
+                obtenerDatos = cmd2.ExecuteReader(CommandBehavior.CloseConnection)
                 Log(dirdellog, $"INFO  – ‘{"Recuperación Conexión Exitosa" & e.Message.Trim}’", sql, True, MessageBoxIcon.Warning, "Error al Obtener Datos", True)
             Else
                 ' The exception is rethrown only so it can be logged under a general handler. The

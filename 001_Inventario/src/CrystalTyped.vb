@@ -91,14 +91,32 @@ End Class
 
 Public Class CrpListaCentroCosto
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT idunineg AS Código, descripcion AS Nombre, ctacontable AS Cuenta, CASE WHEN activo = 1 THEN 'SI' ELSE 'NO' END AS Activa FROM conUnidadNegocio ORDER BY idunineg"
+        End Get
+    End Property
 End Class
 
 Public Class crpListadoBancos
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT codban AS Código, nomban AS Nombre, codsbif AS SBIF FROM conBancos ORDER BY codban"
+        End Get
+    End Property
 End Class
 
 Public Class crpListadoMonedas
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT codmon AS Código, nommon AS Nombre, sigmon AS Símbolo, mandec AS Decimales FROM ConMonedas ORDER BY codmon"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListadoUnidadesMed
@@ -113,6 +131,12 @@ End Class
 
 Public Class CrpListaFormasPago
     Inherits InformeCrystal
+
+    Protected Overrides ReadOnly Property Consulta As String
+        Get
+            Return "SELECT codpag AS Código, nompag AS Nombre, candia AS Días, coment AS Comentario FROM VenCondicionPago ORDER BY codpag"
+        End Get
+    End Property
 End Class
 
 Public Class CrpListaProveedores

@@ -503,7 +503,12 @@ namespace SqlServer
                 while (p < t.Count) { int q = p; var n = Name(ref q); p = q + 1; if (n.StartsWith("[#")) n = "temp." + n; Run($"DROP {what} {(ifx ? "IF EXISTS " : "")}{n}"); }
                 return;
             }
-            if (what == "VIEW") return; // views are kept as modules elsewhere; not used
+            if (what == "VIEW")
+            {   // a view is an SQLite view over its rewritten SELECT
+                int q = p + 1; var n = Name(ref q); int a = Rewriter.FindTop(t, q, t.Count, "AS");
+                if (create) Run($"CREATE VIEW {n} AS " + rw.Rewrite(t.GetRange(a + 1, t.Count - a - 1)));
+                return;
+            }
             bool unique = false;
             while (t[p].IsAny("UNIQUE", "CLUSTERED", "NONCLUSTERED")) { unique |= t[p].Is("UNIQUE"); p++; what = t[p].S.ToUpperInvariant(); }
             if (what == "INDEX")
