@@ -27,6 +27,7 @@ Public Class AyuTabla
         dgvAyuda.DataSource = _filas
         AddHandler txtBuscar.TextChanged, AddressOf Filtrar
         AddHandler dgvAyuda.CellDoubleClick, Sub() Elegir()
+        AddHandler Shown, Sub() txtBuscar.Focus()
     End Sub
 
     Private Sub Filtrar(sender As Object, e As EventArgs)
