@@ -61,16 +61,8 @@ Public Class FrmBancos
     End Sub
 
     Protected Overrides Sub Grabar()
-        If txtCodban.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el código del banco")
-            txtCodban.Focus()
-            Exit Sub
-        End If
-        If txtNomban.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre del banco")
-            txtNomban.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodban, "Debe ingresar el código del banco") Then Exit Sub
+        If Falta(txtNomban, "Debe ingresar el nombre del banco") Then Exit Sub
         Dim ban As New Bancos(StrCon)
         ban.codban = txtCodban.Text.Trim.ToUpper
         If ban.Leer() AndAlso esNuevo Then

@@ -83,16 +83,8 @@ Public Class FrmFormasPago
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCodpag.Text) OrElse CLng(txtCodpag.Text) <= 0 Then
-            Alerta_Msgbox("El código de la forma de pago debe ser un número mayor que cero")
-            txtCodpag.Focus()
-            Exit Sub
-        End If
-        If txtNompag.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre de la forma de pago")
-            txtNompag.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodpag, "El código de la forma de pago debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNompag, "Debe ingresar el nombre de la forma de pago") Then Exit Sub
         If Not IsNumeric(txtCandia.Text) Then
             Alerta_Msgbox("Debe ingresar la cantidad de días")
             txtCandia.Focus()

@@ -92,16 +92,8 @@ Public Class FrmItemsGasto
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCoditem.Text) OrElse CLng(txtCoditem.Text) <= 0 Then
-            Alerta_Msgbox("El código del ítem debe ser un número mayor que cero")
-            txtCoditem.Focus()
-            Exit Sub
-        End If
-        If txtNomitem.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre del ítem")
-            txtNomitem.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCoditem, "El código del ítem debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNomitem, "Debe ingresar el nombre del ítem") Then Exit Sub
         Dim it As New ClsItem(StrCon)
         it.coditem = CLng(txtCoditem.Text).ToString
         If it.Leer() AndAlso esNuevo Then

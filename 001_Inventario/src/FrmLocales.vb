@@ -64,16 +64,8 @@ Public Class FrmLocales
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCodloc.Text) OrElse CLng(txtCodloc.Text) <= 0 Then
-            Alerta_Msgbox("El código del local debe ser un número mayor que cero")
-            txtCodloc.Focus()
-            Exit Sub
-        End If
-        If txtNomloc.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre del local")
-            txtNomloc.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodloc, "El código del local debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNomloc, "Debe ingresar el nombre del local") Then Exit Sub
         Dim loc As New ClsLocales(StrCon)
         loc.codloc = CLng(txtCodloc.Text).ToString
         If loc.Leer() AndAlso esNuevo Then

@@ -186,6 +186,19 @@ Public Class FrmMaestroBase
         Return New Button With {.Name = nombre, .Text = "...", .Size = New Size(30, 23)}
     End Function
 
+    ''' <summary>
+    ''' True, after the message and with the focus on the box, when the box is empty or, with numero,
+    ''' not a number above zero.
+    ''' </summary>
+    Protected Shared Function Falta(caja As TextBox, mensaje As String, Optional numero As Boolean = False) As Boolean
+        Dim mal As Boolean = If(numero, Not IsNumeric(caja.Text) OrElse CDec(caja.Text) <= 0, caja.Text.Trim = "")
+        If mal Then
+            Alerta_Msgbox(mensaje)
+            caja.Focus()
+        End If
+        Return mal
+    End Function
+
     ''' <summary>Empties every text box of the fields panel (also inside tabs).</summary>
     Protected Sub LimpiarTextos(Optional contenedor As Control = Nothing)
         If contenedor Is Nothing Then contenedor = PanelCampos

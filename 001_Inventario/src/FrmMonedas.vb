@@ -110,16 +110,8 @@ Public Class FrmMonedas
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCodmon.Text) OrElse CLng(txtCodmon.Text) <= 0 Then
-            Alerta_Msgbox("El código de la moneda debe ser un número mayor que cero")
-            txtCodmon.Focus()
-            Exit Sub
-        End If
-        If txtNommon.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre de la moneda")
-            txtNommon.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodmon, "El código de la moneda debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNommon, "Debe ingresar el nombre de la moneda") Then Exit Sub
         If Not IsNumeric(txtMandec.Text) Then
             Alerta_Msgbox("Debe ingresar la cantidad de decimales de la moneda")
             txtMandec.Focus()

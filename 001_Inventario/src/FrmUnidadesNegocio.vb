@@ -81,16 +81,8 @@ Public Class FrmUnidadesNegocio
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCodcen.Text) OrElse CLng(txtCodcen.Text) <= 0 Then
-            Alerta_Msgbox("El código de la unidad de negocio debe ser un número mayor que cero")
-            txtCodcen.Focus()
-            Exit Sub
-        End If
-        If txtNomcen.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre de la unidad de negocio")
-            txtNomcen.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodcen, "El código de la unidad de negocio debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNomcen, "Debe ingresar el nombre de la unidad de negocio") Then Exit Sub
         Dim un As New UniNeg(StrCon)
         un.codcen = CLng(txtCodcen.Text).ToString
         If un.Leer() AndAlso esNuevo Then

@@ -88,16 +88,8 @@ Public Class FrmVendedores
     End Sub
 
     Protected Overrides Sub Grabar()
-        If Not IsNumeric(txtCodven.Text) OrElse CLng(txtCodven.Text) <= 0 Then
-            Alerta_Msgbox("El código del vendedor debe ser un número mayor que cero")
-            txtCodven.Focus()
-            Exit Sub
-        End If
-        If txtNomven.Text.Trim = "" Then
-            Alerta_Msgbox("Debe ingresar el nombre del vendedor")
-            txtNomven.Focus()
-            Exit Sub
-        End If
+        If Falta(txtCodven, "El código del vendedor debe ser un número mayor que cero", True) Then Exit Sub
+        If Falta(txtNomven, "Debe ingresar el nombre del vendedor") Then Exit Sub
         Dim ven As New ClsLocales(StrCon)
         ven.codven = CLng(txtCodven.Text).ToString
         If ven.LeerVen() AndAlso esNuevo Then
