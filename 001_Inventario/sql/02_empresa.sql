@@ -285,6 +285,8 @@ CREATE TABLE invEncabezado (
 )
 GO
 
+-- The document a line fills (coddocorden, numorden, numlinorden) is named apart from the header's
+-- reference (invEncabezado.tipref1/docref1), so queries over both tables can name those bare.
 CREATE TABLE invDetalle (
     coddoc INT NOT NULL,
     numinv BIGINT NOT NULL,
@@ -298,15 +300,17 @@ CREATE TABLE invDetalle (
     codcen INT NULL DEFAULT 0,
     item INT NULL DEFAULT 0,
     motivo INT NULL DEFAULT 0,
-    tipref1 INT NULL DEFAULT 0,
+    coddocorden INT NULL DEFAULT 0,
     numlinorden INT NULL DEFAULT 0,
-    docref1 BIGINT NULL DEFAULT 0,
+    numorden BIGINT NULL DEFAULT 0,
     cantidad DECIMAL(18,4) NULL DEFAULT 0,
     salcan DECIMAL(18,4) NULL DEFAULT 0,
     preuni DECIMAL(18,4) NULL DEFAULT 0,
     pretot DECIMAL(18,4) NULL DEFAULT 0,
     costo DECIMAL(18,4) NULL DEFAULT 0,
     cantidadalt DECIMAL(18,4) NULL DEFAULT 0,
+    lote VARCHAR(50) NULL DEFAULT '',
+    fechaVencimiento DATETIME NULL,
     glosa VARCHAR(255) NULL DEFAULT '',
     loging VARCHAR(20) NULL DEFAULT '',
     logmod VARCHAR(20) NULL DEFAULT '',

@@ -241,6 +241,8 @@ BEGIN
 END
 GO
 
+-- Lots and series of an article (ClsLotesSeries): with no document, each received lot that still
+-- has a balance, its balance in cantidad; with a document, that document's rows.
 CREATE PROCEDURE sp_invLotesSeries
     @codbus VARCHAR(30),
     @coddoc INT = 0,
@@ -248,15 +250,17 @@ CREATE PROCEDURE sp_invLotesSeries
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT codbus, cantidad, serie, lote, fechaVencimiento, idlinea, numlinDoc
+    SELECT codbus, CASE WHEN @numinv = 0 THEN saldo ELSE cantidad END AS cantidad, serie, lote, fechaVencimiento, idlinea, numlinDoc
     FROM invLotesSeries
     WHERE codbus = @codbus
-      AND (@coddoc = 0 OR coddoc = @coddoc)
-      AND (@numinv = 0 OR numinv = @numinv)
+      AND ((@numinv = 0 AND coddoc IN (1, 4) AND saldo > 0) OR (@numinv <> 0 AND coddoc = @coddoc AND numinv = @numinv))
     ORDER BY fechaVencimiento, idlinea
 END
 GO
 
+-- Lots of an article in a count's warehouse: @consaldo 0 each received lot with its balance
+-- (cantidad); @consaldo 1 the lots the count's closing took (consumption @numdocconsumo) or added
+-- (internal receipt @numdocdevolucion), with the document as text.
 CREATE PROCEDURE sp_invCierreTomaLotes_Sel
     @codbus VARCHAR(30),
     @numlindoc INT = 0,
@@ -268,13 +272,14 @@ CREATE PROCEDURE sp_invCierreTomaLotes_Sel
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT codbus, cantidad, saldo, serie, lote, fechaVencimiento, idlinea, numlinDoc, coddoc AS codDoc, numinv AS numDoc
+    SELECT codbus, CASE WHEN @consaldo = 0 THEN saldo ELSE cantidad END AS cantidad, saldo, serie, lote, fechaVencimiento,
+           idlinea, numlinDoc, CONVERT(VARCHAR(10), coddoc) AS codDoc, numinv AS numDoc
     FROM invLotesSeries
     WHERE codbus = @codbus
       AND (@codbod = 0 OR codbod = @codbod)
       AND (@numlindoc = 0 OR numlinDoc = @numlindoc)
-      AND (@consaldo = 0 OR saldo > 0)
-      AND (@numdoc = 0 OR numinv = @numdoc OR (coddoc = 2 AND numinv = @numdocconsumo) OR (coddoc = 4 AND numinv = @numdocdevolucion))
+      AND ((@consaldo = 0 AND coddoc IN (1, 4) AND saldo > 0)
+        OR (@consaldo <> 0 AND ((coddoc = 2 AND numinv = @numdocconsumo) OR (coddoc = 4 AND numinv = @numdocdevolucion))))
     ORDER BY fechaVencimiento, idlinea
 END
 GO
@@ -1281,7 +1286,7 @@ BEGIN
     FROM invDetalle s
     INNER JOIN invEncabezado e ON e.coddoc = s.coddoc AND e.numinv = s.numinv
     INNER JOIN InvArticulos a ON a.codbus = s.codbus
-    LEFT JOIN invDetalle c ON c.coddoc = 2 AND c.docref1 = s.numinv AND c.numlinorden = s.numlin
+    LEFT JOIN invDetalle c ON c.coddoc = 2 AND c.numorden = s.numinv AND c.numlinorden = s.numlin
     LEFT JOIN conUnidadNegocio n ON n.idunineg = e.codcen
     WHERE s.coddoc = 8
       AND s.numinv BETWEEN @numdoci AND @numdocf
@@ -1319,7 +1324,7 @@ END
 GO
 
 -- Lines of the purchase receptions (coddoc 1), each with the quantity of the purchase-order line it
--- refers to (tipref1 6, docref1, numlinorden); a line with no order counts as received as ordered.
+-- refers to (coddocorden 6, numorden, numlinorden); a line with no order counts as received as ordered.
 -- @diferencias 1 keeps only the lines whose quantity differs from the order.
 CREATE PROCEDURE sp_invInformeDeRecepciones
     @fecini DATETIME, @fecfin DATETIME, @codbusdesde VARCHAR(100), @codbushasta VARCHAR(100),
@@ -1334,7 +1339,7 @@ BEGIN
     INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv
     INNER JOIN InvArticulos a ON a.codbus = d.codbus
     LEFT JOIN conCtacte c ON c.rutcte = e.rutcte
-    LEFT JOIN invDetalle o ON d.tipref1 = 6 AND o.coddoc = 6 AND o.numinv = d.docref1 AND o.numlin = d.numlinorden
+    LEFT JOIN invDetalle o ON d.coddocorden = 6 AND o.coddoc = 6 AND o.numinv = d.numorden AND o.numlin = d.numlinorden
     WHERE e.coddoc = 1
       AND e.fecdoc >= @fecini AND e.fecdoc < DATEADD(day, 1, @fecfin)
       AND d.codbus BETWEEN @codbusdesde AND @codbushasta
@@ -1378,7 +1383,7 @@ GO
 
 -- ===================== Reports TrazaOC_PE, TrazaOC_PE_Comparativo, InvRankProveedores, InvComprasMensuales, invOrdenCompra, InvToma =====================
 
--- Receipt lines (coddoc 1) against the purchase-order line they fill (tipref1 6, docref1, numlinorden;
+-- Receipt lines (coddoc 1) against the purchase-order line they fill (coddocorden 6, numorden, numlinorden;
 -- numlinorden 0 matches the order's lines of the same article). The filters apply to the order:
 -- 0 in @numdoc, @proveedor, @unineg or @item keeps every one. @tipo 1 compares quantities, any
 -- other value prices; @condif 1 keeps only the lines where they differ.
@@ -1395,7 +1400,7 @@ BEGIN
            CASE WHEN @tipo = 1 THEN o.cantidad - p.cantidad ELSE o.preuni - p.preuni END AS diferencia
     FROM invDetalle o
     INNER JOIN invEncabezado e ON e.coddoc = o.coddoc AND e.numinv = o.numinv
-    INNER JOIN invDetalle p ON p.coddoc = 1 AND p.tipref1 = 6 AND p.docref1 = o.numinv AND p.codbus = o.codbus
+    INNER JOIN invDetalle p ON p.coddoc = 1 AND p.coddocorden = 6 AND p.numorden = o.numinv AND p.codbus = o.codbus
                            AND (p.numlinorden = o.numlin OR ISNULL(p.numlinorden, 0) = 0)
     INNER JOIN InvArticulos a ON a.codbus = o.codbus
     LEFT JOIN conCtacte c ON c.rutcte = e.rutcte

@@ -97,7 +97,7 @@ Public Class ClsEncabezado
     ''' <summary>Empty table with the columns of the document forms' detail grid.</summary>
     Public Shared Function TablaDetalle() As DataTable
         Dim t As New DataTable("Detalle")
-        For Each c As String In "numlin:I codbus:S nomart:S abruni:S cantidad:D preuni:D pretot:D codbod:I fecent:S salcan:D coduni:I codcen:I item:I unialt:I cantidadalt:D tipref1:I docref1:L numlinorden:I codfam:S codsub:S codart:S exento:O glosa:S".Split(" "c)
+        For Each c As String In "numlin:I codbus:S nomart:S abruni:S cantidad:D preuni:D pretot:D codbod:I fecent:S salcan:D coduni:I codcen:I item:I unialt:I cantidadalt:D coddocorden:I numorden:L numlinorden:I codfam:S codsub:S codart:S exento:O glosa:S lote:S fechaVencimiento:S".Split(" "c)
             Dim p() As String = c.Split(":"c)
             Dim tipoCol As Type = GetType(String)
             Select Case p(1)
@@ -119,7 +119,7 @@ Public Class ClsEncabezado
             Dim n As DataRow = t.NewRow
             For Each c As DataColumn In t.Columns
                 If l.Columns.Contains(c.ColumnName) AndAlso Not IsDBNull(r(c.ColumnName)) Then
-                    n(c) = If(c.ColumnName = "fecent", CObj(Txt(r, "fecent")), r(c.ColumnName))
+                    n(c) = If(c.DataType Is GetType(String), CObj(Txt(r, c.ColumnName)), r(c.ColumnName))
                 End If
             Next
             t.Rows.Add(n)
@@ -132,8 +132,9 @@ Public Class ClsEncabezado
     ''' Writes the header and replaces the lines of coddoc/numinv. The effect of the lines stored
     ''' before is undone and the new one applied: stock (InvStock.saltot, InvArticulos.stogen and
     ''' s&lt;bodega&gt;) goes up on 1 and 4, down on 2, and moves from codbod to boddes on 3; 6 and 8
-    ''' keep their pending balance in salcan; a line that refers to an order or request (tipref1 6
-    ''' or 8, docref1, numlinorden) lowers that line's salcan.
+    ''' keep their pending balance in salcan; a line that refers to an order or request (coddocorden
+    ''' 6 or 8, numorden, numlinorden) lowers that line's salcan. A request without a reference is for
+    ''' internal consumption (tipref1 1). The lots of the lines go to invLotesSeries (ClsLotesSeries).
     ''' </summary>
     Public Function Grabar(detalle As DataTable) As Boolean
         Try
@@ -155,6 +156,7 @@ Public Class ClsEncabezado
                 suma += Math.Round(Num(r("cantidad")) * Num(r("preuni")), 2)
             Next
 
+            If Doc = 8 AndAlso Num(tipref1) = 0 Then tipref1 = "1"
             Dim pares() As Object = {"@coddoc", Doc, "@numinv", Numero, "@fecdoc", FechaONula(If(fecdoc = "", CObj(Today), fecdoc)), "@fecven", FechaONula(fecven),
                 "@rutcte", CInt(Num(rutcte)), "@codbod", CInt(Num(codbod)), "@boddes", CInt(Num(boddes)), "@codcen", CInt(Num(codcen)),
                 "@tipo", CInt(Num(tipo)), "@aprobacion", CInt(Num(aprobacion)), "@tipref1", CInt(Num(tipref1)), "@docref1", CLng(Num(docref1)),
@@ -171,6 +173,7 @@ Public Class ClsEncabezado
             For Each r As DataRow In anteriores.Rows
                 usado(r("numlin").ToString & "|" & r("codbus").ToString) = Num(r("cantidad")) - Num(r("salcan"))
             Next
+            Dim usadosLote As Dictionary(Of String, Decimal) = ClsLotesSeries.Deshacer(_con, Doc, Numero)
             SqlEjecutar(_con, "DELETE FROM invDetalle WHERE coddoc = @coddoc AND numinv = @numinv", "@coddoc", Doc, "@numinv", Numero)
 
             Dim n As Integer = 0
@@ -188,18 +191,18 @@ Public Class ClsEncabezado
                 If bod = 0 OrElse Doc = 3 Then bod = CInt(Num(codbod))
                 r("codbod") = bod
                 r("salcan") = saldo
-                Dim tref As Integer = CInt(Num(r("tipref1")))
-                Dim dref As Long = CLng(Num(r("docref1")))
+                Dim tref As Integer = CInt(Num(r("coddocorden")))
+                Dim dref As Long = CLng(Num(r("numorden")))
                 If dref = 0 AndAlso CLng(Num(docref1)) > 0 Then tref = CInt(Num(tipref1)) : dref = CLng(Num(docref1))
-                If tref = 0 AndAlso Doc = 8 Then tref = 1
-                r("tipref1") = tref : r("docref1") = dref
-                SqlEjecutar(_con, "INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, fecent, codbus, nomart, coduni, codbod, codcen, item, tipref1, numlinorden, docref1, cantidad, salcan, preuni, pretot, cantidadalt, glosa, loging, fecing) VALUES (@coddoc, @numinv, @numlin, @fecdoc, @fecent, @codbus, @nomart, @coduni, @codbod, @codcen, @item, @tipref1, @numlinorden, @docref1, @cantidad, @salcan, @preuni, @pretot, @cantidadalt, @glosa, @login, GETDATE())",
+                r("coddocorden") = tref : r("numorden") = dref
+                SqlEjecutar(_con, "INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, fecent, codbus, nomart, coduni, codbod, codcen, item, coddocorden, numlinorden, numorden, cantidad, salcan, preuni, pretot, cantidadalt, lote, fechaVencimiento, glosa, loging, fecing) VALUES (@coddoc, @numinv, @numlin, @fecdoc, @fecent, @codbus, @nomart, @coduni, @codbod, @codcen, @item, @coddocorden, @numlinorden, @numorden, @cantidad, @salcan, @preuni, @pretot, @cantidadalt, @lote, @vence, @glosa, @login, GETDATE())",
                     "@coddoc", Doc, "@numinv", Numero, "@numlin", n, "@fecdoc", FechaONula(If(fecdoc = "", CObj(Today), fecdoc)), "@fecent", FechaONula(r("fecent")),
                     "@codbus", CStr(r("codbus")).Trim, "@nomart", Txt(r, "nomart"), "@coduni", CInt(Num(r("coduni"))), "@codbod", bod,
-                    "@codcen", CInt(If(Num(r("codcen")) = 0, Num(codcen), Num(r("codcen")))), "@item", CInt(Num(r("item"))), "@tipref1", tref,
-                    "@numlinorden", CInt(Num(r("numlinorden"))), "@docref1", dref, "@cantidad", cant, "@salcan", saldo,
+                    "@codcen", CInt(If(Num(r("codcen")) = 0, Num(codcen), Num(r("codcen")))), "@item", CInt(Num(r("item"))), "@coddocorden", tref,
+                    "@numlinorden", CInt(Num(r("numlinorden"))), "@numorden", dref, "@cantidad", cant, "@salcan", saldo,
                     "@preuni", Num(r("preuni")), "@pretot", Math.Round(cant * Num(r("preuni")), 2), "@cantidadalt", Num(r("cantidadalt")),
-                    "@glosa", Txt(r, "glosa"), "@login", If(login_id, ""))
+                    "@lote", Txt(r, "lote"), "@vence", FechaONula(r("fechaVencimiento")), "@glosa", Txt(r, "glosa"), "@login", If(login_id, ""))
+                ClsLotesSeries.Registrar(_con, Doc, Numero, n, bod, CStr(r("codbus")).Trim, cant, Txt(r, "lote"), r("fechaVencimiento"), usadosLote)
             Next
             Dim nuevas As DataTable = detalle.Clone
             For Each r As DataRow In lineas
@@ -224,8 +227,8 @@ Public Class ClsEncabezado
                 Case 2 : Stock(codbus, bodLinea, -cant)
                 Case 3 : Stock(codbus, bod, -cant) : Stock(codbus, bodDestino, cant)
             End Select
-            Dim tref As Integer = CInt(Num(r("tipref1")))
-            Dim dref As Long = CLng(Num(r("docref1")))
+            Dim tref As Integer = CInt(Num(r("coddocorden")))
+            Dim dref As Long = CLng(Num(r("numorden")))
             If (tref = 6 OrElse tref = 8) AndAlso dref > 0 AndAlso Doc <> 8 Then
                 Dim linea As Integer = CInt(Num(r("numlinorden")))
                 SqlEjecutar(_con, "UPDATE invDetalle SET salcan = ISNULL(salcan, 0) - @cantidad WHERE coddoc = @ref AND numinv = @docref AND codbus = @codbus AND (numlin = @numlin OR @numlin = 0)",

@@ -263,6 +263,16 @@ Public Class FrmDiseñadorDocumentos
         End If
     End Sub
 
+    ''' <summary>
+    ''' The global events reach every designer that added its handlers, so a closed one takes them
+    ''' away; otherwise later designers would run this one's open, save and close handlers too.
+    ''' </summary>
+    Private Sub FrmDiseñadorDocumentos_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler StiOptions.Engine.GlobalEvents.SavingReportInDesigner, AddressOf GlobalEvents_SavingReportInDesigner
+        RemoveHandler StiOptions.Engine.GlobalEvents.LoadingReportInDesigner, AddressOf GlobalEvents_LoadingReportInDesigner
+        RemoveHandler StiOptions.Engine.GlobalEvents.ClosingDesigner, AddressOf GlobalEvents_ClosingReportInDesigner
+    End Sub
+
     Private Sub ButtonItem16_Click(sender As Object, e As EventArgs)
         Dim dlg As New SaveFileDialog()
         Dim result As DialogResult = dlg.ShowDialog()

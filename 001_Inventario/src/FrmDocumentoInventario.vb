@@ -9,6 +9,8 @@ Public Class FrmDocumentoInventario
 
     Protected ReadOnly coddoc As Integer
     Private existe As Boolean
+    ''' <summary>Set by the omit box of FrmLoteNoExiste: no more missing-lot questions in this document.</summary>
+    Private omitirLote As Boolean
 
     Friend WithEvents txtNuminv As TextBox
     Friend dtpFecDoc, dtpFecVen As DateTimePicker
@@ -117,6 +119,7 @@ Public Class FrmDocumentoInventario
 
     Private Sub Limpiar()
         existe = False
+        omitirLote = False
         txtNuminv.Text = "" : txtRutcte.Text = "" : lblNomcte.Text = "" : txtDocref.Text = "" : txtGlosa.Text = ""
         dtpFecDoc.Value = Today : dtpFecVen.Value = Today
         If CmbCodcen.Items.Count > 0 Then CmbCodcen.SelectedIndex = 0
@@ -217,11 +220,13 @@ Public Class FrmDocumentoInventario
         Dim titulos As New Dictionary(Of String, String) From {{"numlin", "N°"}, {"codbus", "Código"}, {"nomart", "Descripción"}, {"abruni", "Unidad"}, {"cantidad", "Cantidad"}, {"preuni", "Precio Unit."}, {"pretot", "Total"}}
         If coddoc = 6 Then titulos.Add("fecent", "Entrega")
         If coddoc = 6 OrElse coddoc = 8 Then titulos.Add("salcan", "Saldo")
-        If coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 6 Then titulos.Add("docref1", "Referencia")
+        If coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 6 Then titulos.Add("numorden", "Referencia")
+        If coddoc = 1 OrElse coddoc = 2 OrElse coddoc = 4 Then titulos.Add("lote", "Lote / Serie")
+        If coddoc = 1 OrElse coddoc = 4 Then titulos.Add("fechaVencimiento", "Vencimiento")
         For Each c As DataGridViewColumn In dgvDetalle.Columns
             c.Visible = titulos.ContainsKey(c.Name)
             If c.Visible Then c.HeaderText = titulos(c.Name)
-            c.ReadOnly = Not {"codbus", "cantidad", "preuni", "fecent"}.Contains(c.Name)
+            c.ReadOnly = Not {"codbus", "cantidad", "preuni", "fecent", "lote", "fechaVencimiento"}.Contains(c.Name)
             c.Width = If(c.Name = "nomart", 330, 95)
             If c.ValueType Is GetType(Decimal) Then c.DefaultCellStyle.Format = "#,##0.####"
         Next
@@ -234,7 +239,21 @@ Public Class FrmDocumentoInventario
     Private Sub dgvDetalle_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellEndEdit
         Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
         If dgvDetalle.Columns(e.ColumnIndex).Name = "codbus" Then DatosArticulo(r, r("codbus").ToString.Trim)
+        If dgvDetalle.Columns(e.ColumnIndex).Name = "lote" Then RevisaLote(r)
         BeginInvoke(New MethodInvoker(AddressOf TotalesdedeLookup))
+    End Sub
+
+    ''' <summary>
+    ''' A consumption takes the lot typed on a line of an article managed by lot or series; a lot
+    ''' without balance in the line's warehouse shows FrmLoteNoExiste, until its omit box is checked.
+    ''' </summary>
+    Private Sub RevisaLote(r As DataRow)
+        If coddoc <> 2 OrElse omitirLote OrElse Txt(r, "lote") = "" OrElse ClsLotesSeries.Sistema(StrCon, Txt(r, "codbus")) = "" Then Exit Sub
+        If ClsLotesSeries.Existe(StrCon, Txt(r, "codbus"), CInt(If(Num(r("codbod")) > 0, Num(r("codbod")), Valor(CmbCodbod))), Txt(r, "lote")) Then Exit Sub
+        Using f As New FrmLoteNoExiste
+            f.ShowDialog(Me)
+            omitirLote = f.checkOmitir
+        End Using
     End Sub
 
     Private Sub dgvDetalle_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgvDetalle.DataError
@@ -311,10 +330,14 @@ Public Class FrmDocumentoInventario
                     r(c) = l(c)
                 Next
                 r("cantidad") = l("salcan") : r("fecent") = Txt(l, "fecent")
-                r("codbod") = Valor(CmbCodbod) : r("tipref1") = refdoc
-                r("docref1") = CLng(txtDocref.Text) : r("numlinorden") = l("numlin")
+                r("codbod") = Valor(CmbCodbod) : r("coddocorden") = refdoc
+                r("numorden") = CLng(txtDocref.Text) : r("numlinorden") = l("numlin")
                 det.Rows.Add(r)
             Next
+            If coddoc = 1 Then
+                txtRutcte.Text = Num(SqlValor(StrCon, "SELECT rutcte FROM invEncabezado WHERE coddoc = 6 AND numinv = @numinv", "@numinv", CLng(txtDocref.Text))).ToString("0")
+                MuestraProveedor()
+            End If
             If coddoc = 6 Then ElegirOferta(CLng(txtDocref.Text))
             TotalesdedeLookup()
         Catch ex As Exception
@@ -335,7 +358,7 @@ Public Class FrmDocumentoInventario
         If retornoInteger = 0 Then Exit Sub
         txtRutcte.Text = retornoString : MuestraProveedor()
         For Each r As DataRow In Detalle().Rows
-            If CLng(Num(r("docref1"))) <> solicitud Then Continue For
+            If CLng(Num(r("numorden"))) <> solicitud Then Continue For
             ' Only lines offered by the supplier picked (a line without offers keeps its price).
             If lineas.Select("numlin = " & CInt(Num(r("numlinorden"))) & " AND rutProveedor" & retornoInteger & " = " & CLng(Num(retornoString))).Length = 0 Then Continue For
             Dim ofertas As DataTable = New ClsOfertas(StrCon) With {.Numinv = CStr(solicitud), .Numlin = CStr(r("numlinorden"))}.ObtenerOfertas(retornoInteger)
@@ -376,6 +399,11 @@ Public Class FrmDocumentoInventario
             Alerta_Msgbox("La bodega de destino debe ser distinta de la de origen", "Alerta") : Exit Sub
         End If
         If (coddoc = 1 OrElse coddoc = 6) AndAlso Num(txtRutcte.Text) = 0 Then Alerta_Msgbox("Debe indicar el proveedor", "Alerta") : Exit Sub
+        For Each r As DataRow In Detalle().Rows
+            If coddoc = 1 AndAlso r.RowState <> DataRowState.Deleted AndAlso Txt(r, "lote") = "" AndAlso ClsLotesSeries.Sistema(StrCon, Txt(r, "codbus")) <> "" Then
+                Alerta_Msgbox("Debe indicar el lote o serie del artículo " & Txt(r, "codbus"), "Alerta") : Exit Sub
+            End If
+        Next
         If txtNuminv.Text.Trim = "" AndAlso Not PideNumero() Then Exit Sub
         Dim enc As New ClsEncabezado(StrCon) With {.coddoc = CStr(coddoc), .numinv = txtNuminv.Text.Trim,
             .fecdoc = dtpFecDoc.Value.ToShortDateString, .rutcte = CStr(Num(txtRutcte.Text)), .codbod = CStr(Valor(CmbCodbod)),

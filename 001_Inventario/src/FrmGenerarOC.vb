@@ -97,7 +97,7 @@ Public Class FrmGenerarOC
     End Sub
 
     ''' <summary>
-    ''' One order line per pending request line of the checked articles (tipref1 8, docref1 the
+    ''' One order line per pending request line of the checked articles (coddocorden 8, numorden the
     ''' request, numlinorden its line), so saving lowers those balances. The order opens after.
     ''' </summary>
     Private Sub btnGenerar_Click(sender As Object, e As EventArgs) Handles btnGenerar.Click
@@ -115,8 +115,8 @@ Public Class FrmGenerarOC
                     For Each c As String In {"codbus", "nomart", "coduni", "preuni", "codcen", "item"}
                         r(c) = l(c)
                     Next
-                    r("cantidad") = l("salcan") : r("fecent") = Txt(l, "fecent") : r("tipref1") = 8
-                    r("docref1") = l("numinv") : r("numlinorden") = l("numlin") : r("codbod") = CmbCodbod.SelectedValue
+                    r("cantidad") = l("salcan") : r("fecent") = Txt(l, "fecent") : r("coddocorden") = 8
+                    r("numorden") = l("numinv") : r("numlinorden") = l("numlin") : r("codbod") = CmbCodbod.SelectedValue
                     det.Rows.Add(r)
                     solicitudes.Add(CLng(l("numinv")))
                 Next

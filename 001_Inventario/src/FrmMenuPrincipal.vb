@@ -27,6 +27,7 @@ Public Class FrmMenuPrincipal
         Opcion(abastecimiento, "Orden de Compra", "nodo008", Sub() Abrir(New FrmOrdendeCompra))
         Opcion(abastecimiento, "Generar Orden de Compra", "nodo010", Sub() Abrir(FrmGenerarOC))
         Opcion(abastecimiento, "Requisición de Materiales", "nodo014", Sub() Abrir(New FrmSolicitud))
+        Opcion(abastecimiento, "Importaciones", "nodo008", Sub() Abrir(New FrmImportaciones))
 
         Dim inventario = Grupo("Inventario", "nodo020")
         Opcion(inventario, "Artículos", "nodo021", Sub() Abrir(FrmMaestroArticulos))

@@ -382,7 +382,11 @@ Public Class FrmTomaInventario
         Return (consumo, devolucion)
     End Function
 
-    ''' <summary>One inventory document of the given type with the lines; returns its number, 0 when no lines.</summary>
+    ''' <summary>
+    ''' One inventory document of the given type with the lines; returns its number, 0 when no lines.
+    ''' Lots settle as ClsLotesSeries records them: a shortage is taken from the lots, earliest expiry
+    ''' first, a surplus goes to the article's last lot.
+    ''' </summary>
     Private Function Ajuste(coddoc As Integer, lineas As List(Of DataGridViewRow)) As Integer
         If lineas.Count = 0 Then Return 0
         Dim max As Object = Valor("SELECT MAX(numinv) FROM invEncabezado WHERE coddoc = @coddoc", "@coddoc", coddoc)
@@ -399,7 +403,7 @@ Public Class FrmTomaInventario
             Dim cantidad As Decimal = Math.Abs(Dec(r.Cells("diferencia").Value))
             Dim costo As Decimal = Numero(CStr(If(art.costo, "0")))
             total += Math.Round(cantidad * costo, 0)
-            Ejecutar("INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, nomart, coduni, codbod, tipref1, docref1," &
+            Ejecutar("INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, nomart, coduni, codbod, coddocorden, numorden," &
                      " cantidad, salcan, preuni, pretot, costo, glosa, loging, fecing, logmod, fecmod)" &
                      " VALUES (@coddoc, @numinv, @numlin, @fecdoc, @codbus, @nomart, @coduni, @codbod, 0, @codtoma," &
                      " @cantidad, 0, @costo, @pretot, @costo, @glosa, @login, GETDATE(), @login, GETDATE())",
@@ -407,6 +411,7 @@ Public Class FrmTomaInventario
                      "@nomart", If(art.nomart, ""), "@coduni", art.coduni, "@codbod", CodBodega, "@codtoma", NumeroToma,
                      "@cantidad", cantidad, "@costo", costo, "@pretot", Math.Round(cantidad * costo, 0), "@glosa", glosa,
                      "@login", If(login_id, ""))
+            ClsLotesSeries.Registrar(StrCon, coddoc, folio, numlin, CodBodega, art.codbus, cantidad, "", Nothing)
         Next
         Ejecutar("INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codbod, docref1, neto, total, glosa, loging, fecing, logmod, fecmod)" &
                  " VALUES (@coddoc, @numinv, @fecdoc, @codbod, @codtoma, @total, @total, @glosa, @login, GETDATE(), @login, GETDATE())",

@@ -43,7 +43,7 @@ Public Class DocumentosTests
     Private Shared Sub Linea(t As DataTable, codbus As String, cantidad As Decimal, precio As Decimal, Optional tipref As Integer = 0, Optional docref As Long = 0, Optional numlin As Integer = 0)
         Dim r As DataRow = t.NewRow
         r("codbus") = codbus : r("cantidad") = cantidad : r("preuni") = precio
-        r("tipref1") = tipref : r("docref1") = docref : r("numlinorden") = numlin
+        r("coddocorden") = tipref : r("numorden") = docref : r("numlinorden") = numlin
         t.Rows.Add(r)
     End Sub
 

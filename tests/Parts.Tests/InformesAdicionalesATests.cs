@@ -40,8 +40,8 @@ INSERT INTO invEncabezado (coddoc, numinv, fecdoc, rutcte) VALUES (6, 961001, CO
 INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, salcan, preuni) VALUES (6, 961001, 1, CONVERT(DATETIME, '05-03-2037', 105), 'ZZA01A', 10, " + salcanA + @", 100)
 INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, salcan, preuni) VALUES (6, 961001, 2, CONVERT(DATETIME, '05-03-2037', 105), 'ZZA01B', 5, " + salcanB + @", 50)
 INSERT INTO invEncabezado (coddoc, numinv, fecdoc, rutcte, tipref1, docref1) VALUES (1, 961011, CONVERT(DATETIME, '10-03-2037', 105), 77100001, 6, 961001)
-INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, preuni, tipref1, docref1, numlinorden) VALUES (1, 961011, 1, CONVERT(DATETIME, '10-03-2037', 105), 'ZZA01A', 8, 100, 6, 961001, 1)
-INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, preuni, tipref1, docref1, numlinorden) VALUES (1, 961011, 2, CONVERT(DATETIME, '10-03-2037', 105), 'ZZA01B', 5, 55, 6, 961001, 2)");
+INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, preuni, coddocorden, numorden, numlinorden) VALUES (1, 961011, 1, CONVERT(DATETIME, '10-03-2037', 105), 'ZZA01A', 8, 100, 6, 961001, 1)
+INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, cantidad, preuni, coddocorden, numorden, numlinorden) VALUES (1, 961011, 2, CONVERT(DATETIME, '10-03-2037', 105), 'ZZA01B', 5, 55, 6, 961001, 2)");
         }
 
         /// <summary>The values MdlVariables.Informe sets for reports 1 and 2 from FrmEntradasCompra.</summary>

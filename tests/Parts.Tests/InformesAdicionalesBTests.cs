@@ -117,7 +117,7 @@ namespace Parts.Tests
             Documento(6, 972001, "");
             Linea(6, 972001, 1, "ZZB18A", "10", "100");
             Documento(1, 972101, "");
-            Linea(1, 972101, 1, "ZZB18A", "8", "100", ", tipref1, docref1, numlinorden", ", 6, 972001, 1");
+            Linea(1, 972101, 1, "ZZB18A", "8", "100", ", coddocorden, numorden, numlinorden", ", 6, 972001, 1");
             Linea(1, 972101, 2, "ZZB18B", "5", "50");
             var report = Informes.Cargar("InvInformeDeRecepciones");
             Assert.Equal("Report", report.ReportName);

@@ -74,8 +74,8 @@ INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, loging) VALUES (8, 91
 INSERT INTO invEncabezado (coddoc, numinv, fecdoc, codcen, loging) VALUES (8, 91402, CONVERT(DATETIME, '11-06-2032', 105), 914, 'usr014')
 INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, fecent, codbus, cantidad, salcan) VALUES (8, 91401, 1, CONVERT(DATETIME, '10-06-2032', 105), CONVERT(DATETIME, '20-06-2032', 105), 'T014A1', 10, 4)
 INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, fecent, codbus, cantidad, salcan) VALUES (8, 91402, 1, CONVERT(DATETIME, '11-06-2032', 105), CONVERT(DATETIME, '21-06-2032', 105), 'T014A1', 15, 0)
-INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, docref1, numlinorden, cantidad) VALUES (2, 91411, 1, 'T014A1', 91401, 1, 6)
-INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, docref1, numlinorden, cantidad) VALUES (2, 91412, 1, 'T014A1', 91402, 1, 15)");
+INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, numorden, numlinorden, cantidad) VALUES (2, 91411, 1, 'T014A1', 91401, 1, 6)
+INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, numorden, numlinorden, cantidad) VALUES (2, 91412, 1, 'T014A1', 91402, 1, 15)");
             var r = Informes.Cargar("TrazaSOL_CON");
             r["FecIni"] = new DateTime(2032, 6, 1);
             r["FecFin"] = new DateTime(2032, 6, 30);

@@ -1,0 +1,152 @@
+Imports Inventario
+
+''' <summary>
+''' Requests of an article in Generar OC, a receipt loaded from its order, lots from receipt to
+''' count closing, an import from creation to payment, and designers opened one after another.
+''' </summary>
+Public Class LotesImportacionesTests
+
+    Public Sub New()
+        BaseDeDatos.Preparar()
+        SqlEjecutar(StrCon, "DELETE FROM InvArticulos WHERE codbus IN ('LIT-01', 'LIT-02')")
+        SqlEjecutar(StrCon, "INSERT INTO InvArticulos (codbus, codfam, codart, nomart, coduni, activo, sistema) VALUES ('LIT-01', '91', '1', 'REACTIVO', 1, 1, 'LOTE'), ('LIT-02', '91', '2', 'VALVULA', 1, 1, '')")
+    End Sub
+
+    ''' <summary>Saves document coddoc/numinv of warehouse bod (any earlier one is removed); lines are (codbus, cantidad, lote, vencimiento).</summary>
+    Private Shared Function Documento(coddoc As Integer, numinv As Long, bod As Integer, ParamArray lineas()() As Object) As ClsEncabezado
+        SqlEjecutar(StrCon, "DELETE FROM invEncabezado WHERE coddoc = @c AND numinv = @n", "@c", coddoc, "@n", numinv)
+        SqlEjecutar(StrCon, "DELETE FROM invDetalle WHERE coddoc = @c AND numinv = @n", "@c", coddoc, "@n", numinv)
+        SqlEjecutar(StrCon, "DELETE FROM invLotesSeries WHERE coddoc = @c AND numinv = @n", "@c", coddoc, "@n", numinv)
+        Dim enc As New ClsEncabezado(StrCon) With {.coddoc = CStr(coddoc), .numinv = CStr(numinv), .fecdoc = Today.ToShortDateString, .codbod = CStr(bod), .rutcte = "76555444", .tipo = "2", .aprobacion = "1"}
+        Dim t As DataTable = ClsEncabezado.TablaDetalle()
+        For Each l As Object() In lineas
+            t.Rows.Add(t.NewRow)
+            t.Rows(t.Rows.Count - 1).ItemArray = New Object() {Nothing, l(0), Nothing, Nothing, l(1), 1000D}
+            If l.Length > 2 Then t.Rows(t.Rows.Count - 1)("lote") = l(2) : t.Rows(t.Rows.Count - 1)("fechaVencimiento") = l(3)
+        Next
+        Assert.True(enc.Grabar(t))
+        Return enc
+    End Function
+
+    Private Shared Function Saldo(lote As String) As Decimal
+        Return CDec(SqlValor(StrCon, "SELECT SUM(saldo) FROM invLotesSeries WHERE codbus = 'LIT-01' AND coddoc IN (1, 4) AND lote = @l", "@l", lote))
+    End Function
+
+    <Fact>
+    Public Sub Generar_OC_lista_las_solicitudes_del_articulo()
+        Documento(8, 930001, 1, New Object() {"LIT-02", 7D})
+        Dim generar As FrmGenerarOC = Global.Inventario.My.MyProject.Forms.FrmGenerarOC
+        generar.Show()
+        codigoart = "LIT-02"
+        Using ayu As New ayuSolicitudesOC
+            ayu.Show()
+            Assert.Equal(1, ayu.dgvAyuda.Rows.Count)
+            Assert.Equal("CONSUMO INTERNO", ayu.dgvAyuda.Rows(0).Cells("tipo").Value)
+            Assert.Equal(7D, CDec(ayu.dgvAyuda.Rows(0).Cells("salcan").Value))
+        End Using
+        generar.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Recepcion_cargada_desde_la_orden_toma_su_proveedor()
+        Documento(6, 930002, 1, New Object() {"LIT-02", 4D})
+        Using f As New FrmEntrada
+            f.Show()
+            f.txtDocref.Text = "930002"
+            f.btnReferencia.PerformClick()
+            Assert.Equal("76555444", f.txtRutcte.Text)
+            Assert.Equal(1, CType(f.dgvDetalle.DataSource, DataTable).Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Lotes_se_reciben_se_consumen_y_se_cierran_en_la_toma()
+        Const bod As Integer = 931
+        SqlEjecutar(StrCon, "DELETE FROM InvBodega WHERE codbod = @b", "@b", bod)
+        SqlEjecutar(StrCon, "INSERT INTO InvBodega (codbod, nombod) VALUES (@b, 'BODEGA LOTES')", "@b", bod)
+        SqlEjecutar(StrCon, "DELETE FROM InvStock WHERE codbus = 'LIT-01'")
+        SqlEjecutar(StrCon, "DELETE FROM invLotesSeries WHERE codbus = 'LIT-01'")
+        Documento(1, 930003, bod, New Object() {"LIT-01", 10D, "L-A", "31-12-2031"}, New Object() {"LIT-01", 5D, "L-B", "30-06-2030"})
+        Dim consumo As ClsEncabezado = Documento(2, 930004, bod, New Object() {"LIT-01", 4D, "L-A", ""})
+        Assert.Equal(6D, Saldo("L-A"))
+        ' Saving the consumption again takes the lot once, not twice.
+        consumo.Grabar(consumo.LeerDetalle())
+        Assert.Equal(6D, Saldo("L-A"))
+        Assert.False(ClsLotesSeries.Existe(StrCon, "LIT-01", bod, "L-Z"))
+        Using ayu As New AyuConsultaSeriesLotes With {.CODBUS = "LIT-01"}
+            ayu.Show()
+            Assert.Equal(2, ayu.dgvAyuda.Rows.Count)
+        End Using
+
+        ' The count finds 8 of 11: the shortage of 3 is taken from the lot that expires first.
+        Using toma As New FrmTomaInventario
+            toma.Show()
+            toma.CmbCodbod.SelectedValue = bod
+            toma.AgregarLinea("LIT-01", 8D)
+            Dim docs = toma.CerrarToma()
+            Assert.Equal(2D, Saldo("L-B"))
+            Using lotes As New ayuCierreToma_Lotes With {.CODBUS = "LIT-01", .NUMDOC = CInt(toma.txtCodtoma.Text), .CODBOD = bod, .CONSALDO = 1}
+                lotes.Show()
+                Assert.Equal(1, lotes.dgvAyuda.Rows.Count)
+                Assert.Equal("CONS", lotes.dgvAyuda.Rows(0).Cells("codDoc").Value)
+                Assert.Equal("L-B", lotes.dgvAyuda.Rows(0).Cells("lote").Value)
+                Assert.Equal(docs.Item1, CInt(lotes.dgvAyuda.Rows(0).Cells("numDoc").Value))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Importacion_se_crea_se_busca_se_asocia_a_orden_y_recepcion_y_se_paga()
+        For Each t As String In {"invImportEnc", "invImportDet", "InvImportAnexos"}
+            SqlEjecutar(StrCon, "DELETE FROM " & t & " WHERE nimport IN (9301, 9302)")
+        Next
+        Documento(6, 930005, 1, New Object() {"LIT-02", 15D})
+        Using f As New FrmImportaciones
+            f.Show()
+            For Each n As Integer In {9302, 9301}
+                f.btnNuevo.PerformClick()
+                f.txtNimport.Text = n.ToString : f.txtRut.Text = "76555444" : f.txtParidad.Text = "800"
+                f.Detalle().Rows.Add("LIT-02", Nothing, 1, 10D, 5D) : f.Detalle().Rows.Add("LIT-01", Nothing, 1, 5D, 10D)
+                f.Anexos().Rows.Add(1, 55, 76555444, 20000D, Today)
+                Assert.Equal("", f.Grabar())
+            Next
+            Assert.Equal(5000D, CDec(SqlValor(StrCon, "SELECT costoUniFin FROM invImportDet WHERE nimport = 9301 AND numlinea = 1")))
+            Assert.Equal(1, f.Detalle().Select("codigo = 'LIT-01' AND asigGastoAnex = 10000").Length)
+            Assert.Equal(1, FrmImportaciones.Lista(Today, Today, "76555444", "", -1).Select("nimport = 9301").Length)
+
+            Assert.Equal("Debe asociar la Orden de Compra de la importación", f.AsociarRecepcion(930006))
+            Assert.Equal("", f.AsociarOC(930005))
+            Assert.True(f.Abrir(9302))
+            Assert.Equal("La Orden de Compra N° 930005 ya es de la importación N° 9301", f.AsociarOC(930005))
+            Assert.True(f.Abrir(9301))
+            Documento(1, 930006, 1, New Object() {"LIT-02", 15D})
+            Assert.Equal("La Recepción N° 930006 no es de la Orden de Compra N° 930005", f.AsociarRecepcion(930006))
+            SqlEjecutar(StrCon, "UPDATE invEncabezado SET tipref1 = 6, docref1 = 930005 WHERE coddoc = 1 AND numinv = 930006")
+            Assert.Equal("", f.AsociarRecepcion(930006))
+            Assert.Equal("", f.Pagar())
+            Assert.Equal("La importación N° 9301 ya está pagada", f.Pagar())
+            Assert.Equal(1, FrmImportaciones.Lista(Today, Today, "", "", 2).Select("nimport = 9301 AND numrecepcion = 930006 AND pagado = 1").Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Disenadores_abiertos_uno_tras_otro_guardan_solo_su_plantilla()
+        Dim plantilla() As Byte = New Stimulsoft.Report.StiReport().SaveToByteArray()
+        For Each nombre As String In {"plantillaPE", "plantillaCON"}
+            SqlEjecutar(StrCon, "DELETE FROM VenFormatos WHERE nombre_archivo = @n", "@n", nombre)
+            SqlEjecutar(StrCon, "INSERT INTO VenFormatos (nombre_archivo, archivo) VALUES (@n, @a)", "@n", nombre, "@a", plantilla)
+        Next
+        Dim primero As New FrmDiseñadorDocumentos With {.Tag = 1}
+        primero.Show()
+        primero.Close()
+        SqlEjecutar(StrCon, "UPDATE VenFormatos SET archivo = @a WHERE nombre_archivo = 'plantillaPE'", "@a", New Byte() {1, 2, 3})
+        Using segundo As New FrmDiseñadorDocumentos With {.Tag = 2}
+            segundo.Show()
+            Dim barra = segundo.designerControl1.Controls.OfType(Of Windows.Forms.ToolStrip)().First()
+            barra.Items.Cast(Of Windows.Forms.ToolStripItem)().First(Function(i) i.Text = "Guardar").PerformClick()
+            Assert.Equal(3, CType(SqlValor(StrCon, "SELECT archivo FROM VenFormatos WHERE nombre_archivo = 'plantillaPE'"), Byte()).Length)
+            segundo.Close()
+        End Using
+    End Sub
+
+End Class
