@@ -18,18 +18,20 @@ Public Class FrmImportaciones
     Friend CmbMoneda, CmbCpago As ComboBox
     Friend lblNomcte, lblEstado As Label
     Friend WithEvents dgvDetalle, dgvAnexos As DataGridView
-    Friend WithEvents btnNuevo, btnGrabar, btnBuscar, btnOrden, btnRecepcion, btnPagar, btnSalir As Button
+    Friend WithEvents btnNuevo, btnGrabar, btnBuscar, btnAgregar, btnAnexo, btnQuitar, btnOrden, btnRecepcion, btnPagar, btnSalir As Button
+    Private tabs As TabControl
     Private estado As Integer
 
     Public Sub New()
         SuspendLayout()
         Name = "FrmImportaciones"
         Text = "IMPORTACIONES"
-        Size = New Size(940, 620)
+        Size = New Size(1000, 620)
         StartPosition = FormStartPosition.CenterScreen
         Dim barra As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}
         btnNuevo = Boton(barra, "Nuevo") : btnGrabar = Boton(barra, "Grabar") : btnBuscar = Boton(barra, "Buscar")
-        btnOrden = Boton(barra, "Asociar Orden de Compra") : btnRecepcion = Boton(barra, "Asociar Recepción")
+        btnAgregar = Boton(barra, "Agregar Artículo") : btnAnexo = Boton(barra, "Agregar Anexo") : btnQuitar = Boton(barra, "Quitar Línea")
+        btnOrden = Boton(barra, "Asociar OC") : btnRecepcion = Boton(barra, "Asociar Recepción")
         btnPagar = Boton(barra, "Pagar") : btnSalir = Boton(barra, "Salir")
         Dim cab As New Panel With {.Dock = DockStyle.Top, .Height = 160}
         txtNimport = New TextBox : Campo(cab, "N° Importación", txtNimport, 0, 0)
@@ -50,7 +52,7 @@ Public Class FrmImportaciones
         txtOC = New TextBox : Campo(cab, "Orden Compra", txtOC, 0, 4)
         txtRecepcion = New TextBox : Campo(cab, "Recepción N°", txtRecepcion, 1, 4)
         txtComentarioPago = New TextBox With {.Width = 330} : Campo(cab, "Coment. Pago", txtComentarioPago, 2, 4)
-        Dim tabs As New TabControl With {.Dock = DockStyle.Fill}
+        tabs = New TabControl With {.Dock = DockStyle.Fill}
         dgvDetalle = Grilla() : dgvAnexos = Grilla()
         tabs.TabPages.Add("Detalle") : tabs.TabPages(0).Controls.Add(dgvDetalle)
         tabs.TabPages.Add("Anexos") : tabs.TabPages(1).Controls.Add(dgvAnexos)
@@ -59,9 +61,26 @@ Public Class FrmImportaciones
         ResumeLayout(False)
     End Sub
 
+    Private Shared ReadOnly Titulos As New Dictionary(Of String, String) From {{"codigo", "Código"}, {"nomart", "Descripción"}, {"unimed", "Unidad"},
+        {"cantidad", "Cantidad"}, {"ValorUni", "Valor Unit."}, {"valorUniPesos", "Valor Unit. $"}, {"TotalLinea", "Total"}, {"totalLineaPesos", "Total $"},
+        {"asigGastoAnex", "Gastos Anexos"}, {"costoUniFin", "Costo Unit. Final"}, {"tipo", "Tipo Doc."}, {"numero", "Número"}, {"rut", "RUT"},
+        {"valorneto", "Valor Neto $"}, {"femision", "Fecha Emisión"}, {"nimport", "N° Importación"}, {"din", "DIN"}, {"nomcte", "Proveedor"},
+        {"fechaemision", "Fecha Emisión"}, {"fechaentrega", "Fecha Entrega"}, {"moneda", "Moneda"}, {"paridad", "Paridad"}, {"estado", "Estado"},
+        {"numrecepcion", "Recepción N°"}, {"pagado", "Pagado"}, {"glosa", "Glosa"}}
+
+    ''' <summary>A grid whose columns take their titles when bound; only quantities, unit values and annexes are edited.</summary>
     Private Shared Function Grilla() As DataGridView
-        Return New DataGridView With {.Dock = DockStyle.Fill, .RowHeadersVisible = False, .BackgroundColor = Color.White,
-            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Dim g As New DataGridView With {.Dock = DockStyle.Fill, .RowHeadersVisible = False, .BackgroundColor = Color.White,
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .AllowUserToAddRows = False}
+        AddHandler g.DataBindingComplete,
+            Sub(s, e)
+                For Each c As DataGridViewColumn In g.Columns
+                    If Titulos.ContainsKey(c.Name) Then c.HeaderText = Titulos(c.Name)
+                    If Array.IndexOf({"cantidad", "ValorUni", "tipo", "numero", "rut", "valorneto", "femision"}, c.Name) < 0 Then c.ReadOnly = True
+                    If c.ValueType Is GetType(Decimal) Then c.DefaultCellStyle.Format = "#,##0.##"
+                Next
+            End Sub
+        Return g
     End Function
 
     Private Sub FrmImportaciones_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -113,17 +132,6 @@ Public Class FrmImportaciones
     Private Sub Lineas(n As Integer)
         dgvDetalle.DataSource = SqlTabla(StrCon, "SELECT d.codigo, a.nomart, d.unimed, d.cantidad, d.ValorUni, d.valorUniPesos, d.TotalLinea, d.totalLineaPesos, d.asigGastoAnex, d.costoUniFin FROM invImportDet d LEFT JOIN InvArticulos a ON a.codbus = d.codigo WHERE d.nimport = @n ORDER BY d.numlinea", "@n", n)
         dgvAnexos.DataSource = SqlTabla(StrCon, "SELECT [tipo], numero, rut, valorneto, femision FROM InvImportAnexos WHERE nimport = @n ORDER BY numlinea", "@n", n)
-        Dim titulos As New Dictionary(Of String, String) From {{"codigo", "Código"}, {"nomart", "Descripción"}, {"unimed", "Unidad"}, {"cantidad", "Cantidad"},
-            {"ValorUni", "Valor Unit."}, {"valorUniPesos", "Valor Unit. $"}, {"TotalLinea", "Total"}, {"totalLineaPesos", "Total $"},
-            {"asigGastoAnex", "Gastos Anexos"}, {"costoUniFin", "Costo Unit. Final"}, {"tipo", "Tipo Doc."}, {"numero", "Número"},
-            {"rut", "RUT"}, {"valorneto", "Valor Neto $"}, {"femision", "Fecha Emisión"}}
-        For Each g As DataGridView In {dgvDetalle, dgvAnexos}
-            For Each c As DataGridViewColumn In g.Columns
-                c.HeaderText = titulos(c.Name)
-                c.ReadOnly = g Is dgvDetalle AndAlso Not {"codigo", "cantidad", "ValorUni"}.Contains(c.Name)
-                If c.ValueType Is GetType(Decimal) Then c.DefaultCellStyle.Format = "#,##0.##"
-            Next
-        Next
     End Sub
 
     ''' <summary>Shows stored import n; False when it does not exist.</summary>
@@ -185,13 +193,32 @@ Public Class FrmImportaciones
     End Sub
 
     Private Sub Grillas_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellEndEdit, dgvAnexos.CellEndEdit
-        If sender Is dgvDetalle AndAlso dgvDetalle.Columns(e.ColumnIndex).Name = "codigo" Then
-            Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
-            Dim a As DataTable = SqlTabla(StrCon, "SELECT nomart, coduni FROM InvArticulos WHERE codbus = @codbus", "@codbus", Txt(r, "codigo"))
-            If a.Rows.Count = 0 Then Alerta_Msgbox("Artículo " & Txt(r, "codigo") & " no existe", "Alerta") : Exit Sub
-            r("nomart") = a.Rows(0)("nomart") : r("unimed") = CInt(Num(a.Rows(0)("coduni")))
-        End If
         BeginInvoke(New MethodInvoker(AddressOf Calcular))
+    End Sub
+
+    Private Sub btnAgregar_Click(sender As Object, e As EventArgs) Handles btnAgregar.Click
+        codigobus = ""
+        Using ayu As New AyuConsultaArticulos With {.lookup = True}
+            ayu.ShowDialog(Me)
+        End Using
+        Dim a As DataTable = SqlTabla(StrCon, "SELECT codbus, nomart, coduni FROM InvArticulos WHERE codbus = @codbus", "@codbus", If(codigobus, ""))
+        codigobus = ""
+        If a.Rows.Count = 0 Then Exit Sub
+        Detalle().Rows.Add(a.Rows(0)("codbus"), a.Rows(0)("nomart"), CInt(Num(a.Rows(0)("coduni"))), 1D, 0D)
+        tabs.SelectedIndex = 0
+        Calcular()
+    End Sub
+
+    Private Sub btnAnexo_Click(sender As Object, e As EventArgs) Handles btnAnexo.Click
+        Anexos().Rows.Add(0, 0, CInt(Num(txtRut.Text)), 0D, Today)
+        tabs.SelectedIndex = 1
+    End Sub
+
+    Private Sub btnQuitar_Click(sender As Object, e As EventArgs) Handles btnQuitar.Click
+        Dim g As DataGridView = If(tabs.SelectedIndex = 0, dgvDetalle, dgvAnexos)
+        If g.CurrentRow Is Nothing Then Exit Sub
+        CType(g.CurrentRow.DataBoundItem, DataRowView).Row.Delete()
+        Calcular()
     End Sub
 
     Private Sub Grillas_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgvDetalle.DataError, dgvAnexos.DataError
@@ -330,7 +357,7 @@ Public Class FrmImportaciones
         est.Items.Add("(TODOS)") : est.Items.AddRange(Estados) : est.SelectedIndex = 0
         Dim ir As New Button With {.Text = "Buscar", .AutoSize = True}
         Dim g As DataGridView = Grilla()
-        g.ReadOnly = True : g.AllowUserToAddRows = False
+        g.ReadOnly = True
         For Each c As Control In New Control() {New Label With {.Text = "Desde", .AutoSize = True}, desde, New Label With {.Text = "Hasta", .AutoSize = True}, hasta,
                                                  New Label With {.Text = "RUT", .AutoSize = True}, rut, New Label With {.Text = "DIN", .AutoSize = True}, din, est, ir}
             filtros.Controls.Add(c)
@@ -342,7 +369,7 @@ Public Class FrmImportaciones
                                           f.Close()
                                       End Sub
         f.Controls.Add(g) : f.Controls.Add(filtros)
-        ir.PerformClick()
+        AddHandler f.Shown, Sub() ir.PerformClick()
         f.ShowDialog(Me)
         If abrirImport Then Abrir(numeroImport)
         abrirImport = False
