@@ -278,7 +278,15 @@ Public Class FrmAdicional_LineaDetalle
     End Sub
 
     Private Sub DescImpAdi_Click(sender As Object, e As EventArgs) Handles DescImpAdi.Click
-
+        ' The additional tax of the line is picked in ayuImpAdicional, which returns its code in codigoadi.
+        codigoadi = ""
+        Using ayu As New ayuImpAdicional
+            ayu.ShowDialog(Me)
+        End Using
+        If String.IsNullOrEmpty(codigoadi) Then Exit Sub
+        adicional_detalle.Item("tip_impadi") = codigoadi
+        unImpAdi.codigo = CInt(codigoadi)
+        If unImpAdi.Leer Then DescImpAdi.Text = unImpAdi.descripcion
     End Sub
 
     Private Sub TxtMont_desc_ValueChanged(sender As Object, e As EventArgs) Handles TxtMont_desc.ValueChanged

@@ -60,7 +60,9 @@ Public Class FrmDocumentoInventario
     Private Sub FrmDocumentoInventario_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim titulos() As String = {"DOCUMENTO", "RECEPCIÓN DE COMPRA", "CONSUMO", "TRASPASO", "RECEPCIÓN INTERNA", "", "ORDEN DE COMPRA", "", "SOLICITUD"}
         Text = If(coddoc > 0 AndAlso coddoc < titulos.Length, titulos(coddoc), titulos(0))
-        txtRutcte.Parent.Visible = (coddoc = 1 OrElse coddoc = 6)
+        txtRutcte.Parent.Visible = (coddoc = 1 OrElse coddoc = 4 OrElse coddoc = 6)
+        ' A return comes from a customer or goes back to a supplier.
+        If coddoc = 4 Then txtRutcte.Parent.Controls(0).Text = "RUT Cli./Prov."
         CmbBoddes.Parent.Visible = (coddoc = 3)
         dtpFecVen.Parent.Visible = (coddoc = 6 OrElse coddoc = 8)
         CmbTipo.Parent.Visible = (coddoc = 8)
@@ -176,6 +178,22 @@ Public Class FrmDocumentoInventario
     End Function
 
     Private Sub txtRutcte_Leave(sender As Object, e As EventArgs) Handles txtRutcte.Leave
+        MuestraProveedor()
+    End Sub
+
+    ''' <summary>
+    ''' F2 on the RUT lists the suppliers (ayuClientes) of a receipt or order, and customers and
+    ''' suppliers (ayuClientesProv) of a return; the chosen RUT comes back in codigocte.
+    ''' </summary>
+    Private Sub txtRutcte_KeyDown(sender As Object, e As KeyEventArgs) Handles txtRutcte.KeyDown
+        If e.KeyCode <> Keys.F2 Then Exit Sub
+        e.Handled = True
+        codigocte = "" : rutProveedorOrden = True
+        Using ayu As Form = If(coddoc = 4, CType(New ayuClientesProv, Form), New ayuClientes)
+            ayu.ShowDialog(Me)
+        End Using
+        If String.IsNullOrEmpty(codigocte) Then Exit Sub
+        txtRutcte.Text = codigocte
         MuestraProveedor()
     End Sub
 
@@ -390,7 +408,12 @@ Public Class FrmDocumentoInventario
             enc.docref1 = CStr(CLng(Num(txtDocref.Text)))
             enc.tipref1 = If(coddoc = 1, "6", "8")
         End If
-        If enc.Grabar(Detalle()) Then
+        ' The save with its stock effect runs while FrmWait ("Espere un momento...") is up.
+        Dim espera As New FrmWait
+        espera.Show() : espera.Refresh()
+        Dim grabado As Boolean = enc.Grabar(Detalle())
+        espera.Close()
+        If grabado Then
             If coddoc = 8 Then GrabarOfertas(enc.numinv, Detalle())
             existe = True
             Abrir(enc.numinv)

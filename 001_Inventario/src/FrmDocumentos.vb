@@ -23,12 +23,11 @@ Public Class FrmDocumentos
 
     Public WithEvents Cmb_TipoDocto As ComboBox
     Public WithEvents CmbCodlis As ComboBox
-    Public CmbCodpag As ComboBox
     Public WithEvents txtNuminv As TextBox
-    Public WithEvents txtRutcte As TextBox
+    Public WithEvents txtRutcte, txtCodpag, txtCodsuc As TextBox
     Public dtpFecDoc, dtpFecVen As DateTimePicker
     Public txtDocref, txtDocref2, txtCodmot, txtMotivo, txtComent As TextBox
-    Public lblNomcte, lblTotal As Label
+    Public lblNomcte, lblNompag, lblTotal As Label
     Public WithEvents dgvDetalle As DataGridView
     Friend WithEvents btnNuevo, btnGrabar, btnAgregar, btnQuitar, btnListas, btnGuias, btnNotas, btnSalir As Button
 
@@ -52,13 +51,15 @@ Public Class FrmDocumentos
         dtpFecDoc = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Fecha", dtpFecDoc, 2, 0, 240)
         dtpFecVen = New DateTimePicker With {.Format = DateTimePickerFormat.Short} : Campo(cab, "Vencimiento", dtpFecVen, 3, 0, 240)
         txtRutcte = New TextBox : Campo(cab, "RUT Cliente", txtRutcte, 0, 1, 240)
-        CmbCodpag = Combo() : Campo(cab, "Cond. Pago", CmbCodpag, 2, 1, 240)
+        txtCodpag = New TextBox : Campo(cab, "Cond. Pago", txtCodpag, 2, 1, 240)
+        txtCodpag.Width = 40 : lblNompag = New Label With {.Location = New Point(138, 4), .AutoSize = True} : txtCodpag.Parent.Controls.Add(lblNompag)
         CmbCodlis = Combo() : Campo(cab, "Lista Precios", CmbCodlis, 3, 1, 240)
         txtDocref = New TextBox : Campo(cab, "Referencia N°", txtDocref, 0, 2, 240)
         txtDocref2 = New TextBox : Campo(cab, "Nota Pedido", txtDocref2, 1, 2, 240)
         txtCodmot = New TextBox : Campo(cab, "Cód. Motivo", txtCodmot, 2, 2, 240)
         txtMotivo = New TextBox : Campo(cab, "Motivo", txtMotivo, 3, 2, 240)
         txtComent = New TextBox With {.Width = 330} : Campo(cab, "Comentario", txtComent, 0, 3, 240)
+        txtCodsuc = New TextBox : Campo(cab, "Sucursal", txtCodsuc, 2, 3, 240)
         lblNomcte = New Label With {.Location = New Point(225 + 8, 34), .AutoSize = True}
         cab.Controls.Add(lblNomcte)
         dgvDetalle = New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersVisible = False,
@@ -100,14 +101,13 @@ Public Class FrmDocumentos
         abrirdoc = False
     End Sub
 
-    ''' <summary>Loads the lists (types, payment conditions, price lists) and clears the screen; once.</summary>
+    ''' <summary>Loads the lists (types, price lists) and clears the screen; once.</summary>
     Public Sub Cargar()
         If Cmb_TipoDocto.DataSource IsNot Nothing Then Exit Sub
         oConexion.BDD_("ventas")
         Try
             tipos = SqlTabla(StrCon, "SELECT grudoc, coddoc, nombre, codsii FROM VenDocumentos ORDER BY grudoc, coddoc")
             Enlaza(Cmb_TipoDocto, tipos, "coddoc", "nombre")
-            Enlaza(CmbCodpag, SqlTabla(StrCon, "SELECT codpag, nompag FROM VenCondicionPago ORDER BY codpag"), "codpag", "nompag")
             Dim listas As DataTable = SqlTabla(StrCon, "SELECT codlis, nomlis FROM VenListaEncabezado ORDER BY nomlis")
             Dim ninguna As DataRow = listas.NewRow
             ninguna("codlis") = 0 : ninguna("nomlis") = "(SIN LISTA)"
@@ -171,6 +171,7 @@ Public Class FrmDocumentos
         existe = False
         txtNuminv.Text = "" : txtRutcte.Text = "" : lblNomcte.Text = ""
         txtDocref.Text = "" : txtDocref2.Text = "" : txtCodmot.Text = "" : txtMotivo.Text = "" : txtComent.Text = ""
+        txtCodpag.Text = "" : lblNompag.Text = "" : txtCodsuc.Text = codigosuc
         dtpFecDoc.Value = Today : dtpFecVen.Value = Today
         If CmbCodlis.Items.Count > 0 Then CmbCodlis.SelectedIndex = 0
         dgvDetalle.DataSource = TablaDetalle()
@@ -199,7 +200,8 @@ Public Class FrmDocumentos
         MuestraCliente()
         If IsDate(Txt(r, "fecdoc")) Then dtpFecDoc.Value = CDate(Txt(r, "fecdoc"))
         If IsDate(Txt(r, "fecven")) Then dtpFecVen.Value = CDate(Txt(r, "fecven"))
-        Selecciona(CmbCodpag, Txt(r, "codpag", "0")) : Selecciona(CmbCodlis, Txt(r, "codlis", "0"))
+        MuestraPago(Txt(r, "codpag", "0")) : Selecciona(CmbCodlis, Txt(r, "codlis", "0"))
+        txtCodsuc.Text = Txt(r, "codsuc", "0")
         txtDocref.Text = Cero(Txt(r, "docref1")) : txtDocref2.Text = Cero(Txt(r, "docref2"))
         txtCodmot.Text = Cero(Txt(r, "codmot")) : txtMotivo.Text = Txt(r, "motivo") : txtComent.Text = Txt(r, "coment1")
         Dim det As DataTable = TablaDetalle()
@@ -237,8 +239,52 @@ Public Class FrmDocumentos
     Private Sub txtRutcte_Leave(sender As Object, e As EventArgs) Handles txtRutcte.Leave
         Dim cli As Clientes = MuestraCliente()
         If cli Is Nothing OrElse existe Then Exit Sub
-        Selecciona(CmbCodpag, CStr(cli.codpag))
+        MuestraPago(CStr(cli.codpag))
         If Num(cli.codlis) > 0 Then Selecciona(CmbCodlis, CStr(cli.codlis))
+    End Sub
+
+    ''' <summary>Payment condition codpag with its name from VenCondicionPago ("" when it has none).</summary>
+    Private Sub MuestraPago(codpag As String)
+        Dim pago As New FormaPago(StrCon) With {.codpag = CStr(CInt(Num(codpag)))}
+        txtCodpag.Text = If(pago.codpag = "0", "", pago.codpag)
+        lblNompag.Text = If(pago.codpag <> "0" AndAlso pago.Leer(), If(pago.nompag, "").Trim, "")
+    End Sub
+
+    ''' <summary>
+    ''' F2 lists the customers (ayuClientes), payment conditions (AyuFormaPago) or branches
+    ''' (ayuSucursales); the chosen code comes back in codigocte, codigopag or codigosuc.
+    ''' </summary>
+    Private Sub Ayuda_KeyDown(sender As Object, e As KeyEventArgs) Handles txtRutcte.KeyDown, txtCodpag.KeyDown, txtCodsuc.KeyDown
+        If e.KeyCode <> Keys.F2 Then Exit Sub
+        e.Handled = True
+        If sender Is txtRutcte Then
+            codigocte = "" : rutProveedorOrden = False
+            Using ayu As New ayuClientes
+                ayu.ShowDialog(Me)
+            End Using
+            If Not String.IsNullOrEmpty(codigocte) Then txtRutcte.Text = codigocte : txtRutcte_Leave(sender, e)
+        ElseIf sender Is txtCodpag Then
+            codigopag = ""
+            Using ayu As New AyuFormaPago
+                ayu.ShowDialog(Me)
+            End Using
+            If Not String.IsNullOrEmpty(codigopag) Then MuestraPago(codigopag)
+        Else
+            codigosuc = ""
+            Using ayu As New ayuSucursales
+                ayu.ShowDialog(Me)
+            End Using
+            If String.IsNullOrEmpty(codigosuc) Then codigosuc = txtCodsuc.Text.Trim Else txtCodsuc.Text = codigosuc
+        End If
+    End Sub
+
+    Private Sub txtCodpag_Leave(sender As Object, e As EventArgs) Handles txtCodpag.Leave
+        MuestraPago(txtCodpag.Text)
+    End Sub
+
+    ''' <summary>The branch shown is the one the numbering of new documents uses (codigosuc).</summary>
+    Private Sub txtCodsuc_TextChanged(sender As Object, e As EventArgs) Handles txtCodsuc.TextChanged
+        codigosuc = txtCodsuc.Text.Trim
     End Sub
 
     Private Sub txtNuminv_KeyDown(sender As Object, e As KeyEventArgs) Handles txtNuminv.KeyDown
@@ -279,7 +325,7 @@ Public Class FrmDocumentos
         Dim i As Integer = CInt(Num(adicional_detalle("row")))
         If i < 0 OrElse i >= dgvDetalle.Rows.Count Then Exit Sub
         Dim r As DataRow = CType(dgvDetalle.Rows(i).DataBoundItem, DataRowView).Row
-        For Each c As String In {"porcdescuento", "descuento", "canalt", "codcen", "codana"}
+        For Each c As String In {"porcdescuento", "descuento", "canalt", "codcen", "codana", "tip_impadi"}
             If adicional_detalle.ContainsKey(c) Then r(c) = Num(adicional_detalle(c))
         Next
         TotalesdedeLookup()
@@ -315,7 +361,7 @@ Public Class FrmDocumentos
     ''' chosen list (the article price when the list has none). False when the code is unknown.
     ''' </summary>
     Public Function DatosArticulo(r As DataRow, codbus As String) As Boolean
-        Dim t As DataTable = SqlTabla(StrCon, "SELECT a.codbus, a.nomart, a.exento, a.precio, u.abruni, l.prelis FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni LEFT JOIN VenListaDetalle l ON l.codbus = a.codbus AND l.codlis = @codlis WHERE a.codbus = @codbus OR a.codalt = @codbus",
+        Dim t As DataTable = SqlTabla(StrCon, "SELECT a.codbus, a.nomart, a.exento, a.precio, a.imp_adi, u.abruni, l.prelis FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni LEFT JOIN VenListaDetalle l ON l.codbus = a.codbus AND l.codlis = @codlis WHERE a.codbus = @codbus OR a.codalt = @codbus",
             "@codbus", codbus, "@codlis", CInt(Num(CmbCodlis.SelectedValue)))
         If t.Rows.Count = 0 Then
             Alerta_Msgbox("Artículo " & codbus & " no existe", "Alerta")
@@ -323,7 +369,7 @@ Public Class FrmDocumentos
         End If
         Dim a As DataRow = t.Rows(0)
         r("codbus") = a("codbus") : r("nomart") = Txt(a, "nomart") : r("abruni") = a("abruni")
-        r("exento") = CInt(Num(a("exento")))
+        r("exento") = CInt(Num(a("exento"))) : r("tip_impadi") = CInt(Num(a("imp_adi")))
         If Num(r("cantidad")) = 0 Then r("cantidad") = 1
         If Num(r("preuni")) = 0 Then r("preuni") = If(IsDBNull(a("prelis")), Num(a("precio")), Num(a("prelis")))
         Return True
@@ -431,7 +477,7 @@ Public Class FrmDocumentos
         If Num(numerodoc) > 0 Then txtDocref2.Text = numerodoc
     End Sub
 
-    ''' <summary>Line extras (discount, alternate quantity, business unit, analysis) in FrmAdicional_LineaDetalle.</summary>
+    ''' <summary>Line extras (discount, alternate quantity, business unit, analysis, additional tax) in FrmAdicional_LineaDetalle.</summary>
     Private Sub dgvDetalle_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellDoubleClick
         If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse Not dgvDetalle.Columns(e.ColumnIndex).ReadOnly Then Exit Sub
         Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
@@ -471,6 +517,8 @@ Public Class FrmDocumentos
         If txtNuminv.Text.Trim = "" AndAlso Not PideNumero() Then Return False
         Dim grudoc As Integer = CInt(Num(r("grudoc"))), coddoc As Integer = CInt(Num(r("coddoc")))
         Dim numinv As Long = CLng(Num(txtNuminv.Text))
+        ' Grabando shows the lines saved so far and closes itself on the last one.
+        Dim barra As New Grabando
         Try
             Using cn As New SqlConnection(StrCon)
                 cn.Open()
@@ -485,17 +533,18 @@ Public Class FrmDocumentos
                     Dim cab As New List(Of Object)(llave)
                     cab.AddRange({"@codsii", CodSII, "@rutcte", CInt(Num(txtRutcte.Text)), "@codsuc", CInt(Num(codigosuc)),
                         "@fecdoc", dtpFecDoc.Value.Date, "@fecven", dtpFecVen.Value.Date, "@neto", neto, "@exento", exento, "@iva", iva, "@total", total,
-                        "@codpag", CInt(Num(CmbCodpag.SelectedValue)), "@codlis", CInt(Num(CmbCodlis.SelectedValue)),
+                        "@codpag", CInt(Num(txtCodpag.Text)), "@codlis", CInt(Num(CmbCodlis.SelectedValue)),
                         "@docref1", CLng(Num(txtDocref.Text)), "@docref2", CLng(Num(txtDocref2.Text)), "@codmot", CInt(Num(txtCodmot.Text)),
                         "@motivo", txtMotivo.Text.Trim, "@coment1", txtComent.Text.Trim, "@login", If(login_id, "")})
                     If hay Then
-                        Ejecuta(cn, tr, "UPDATE venEncabezado SET codsii = @codsii, rutcte = @rutcte, fecdoc = @fecdoc, fecven = @fecven, neto = @neto, exento = @exento, iva = @iva, total = @total, codpag = @codpag, codlis = @codlis, docref1 = @docref1, docref2 = @docref2, codmot = @codmot, motivo = @motivo, coment1 = @coment1, logmod = @login, fecmod = GETDATE() WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", cab.ToArray)
+                        Ejecuta(cn, tr, "UPDATE venEncabezado SET codsii = @codsii, rutcte = @rutcte, codsuc = @codsuc, fecdoc = @fecdoc, fecven = @fecven, neto = @neto, exento = @exento, iva = @iva, total = @total, codpag = @codpag, codlis = @codlis, docref1 = @docref1, docref2 = @docref2, codmot = @codmot, motivo = @motivo, coment1 = @coment1, logmod = @login, fecmod = GETDATE() WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", cab.ToArray)
                         Ejecuta(cn, tr, "DELETE FROM venDetalle WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", llave)
                     Else
                         Ejecuta(cn, tr, "INSERT INTO venEncabezado (grudoc, coddoc, numinv, codsii, rutcte, codsuc, flgimp, fecdoc, fecven, neto, exento, iva, total, codpag, codlis, docref1, docref2, codmot, motivo, coment1, loging, logmod, fecing, fecmod) VALUES (@grudoc, @coddoc, @numinv, @codsii, @rutcte, @codsuc, 0, @fecdoc, @fecven, @neto, @exento, @iva, @total, @codpag, @codlis, @docref1, @docref2, @codmot, @motivo, @coment1, @login, @login, GETDATE(), GETDATE())", cab.ToArray)
                     End If
                     For Each l As DataRow In Detalle().Rows
                         If l.RowState = DataRowState.Deleted Then Continue For
+                        barra.Estado_Grabacion(Detalle().Rows.Count, Detalle().Rows.IndexOf(l))
                         Dim p As New List(Of Object)(llave)
                         For Each c As DataColumn In l.Table.Columns
                             If c.ColumnName <> "abruni" Then p.AddRange({"@" & c.ColumnName, If(IsDBNull(l(c)), If(c.DataType Is GetType(String), CObj(""), CObj(0)), l(c))})
@@ -508,6 +557,8 @@ Public Class FrmDocumentos
         Catch ex As Exception
             Log(dirdellog, "ERROR – Al Grabar Documento de Venta " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error)
             Return False
+        Finally
+            barra.Dispose()
         End Try
         existe = True
         GenerarArchivo()
@@ -581,9 +632,8 @@ Public Class FrmDocumentos
         dic_documento("DirFilial") = If(cli.dircte, "").Trim : dic_documento("ComFilial") = If(cli.nomcom, "").Trim
         dic_documento("CiuFilial") = If(cli.ciudad, "").Trim : dic_documento("Foncte") = If(cli.foncte1, "").Trim
         dic_documento("EmailCliente") = If(cli.emacte, "").Trim
-        Dim pago As DataRowView = TryCast(CmbCodpag.SelectedItem, DataRowView)
-        dic_documento("CodPag") = CStr(CInt(Num(CmbCodpag.SelectedValue)))
-        dic_documento("CodpagText") = If(pago Is Nothing, "", pago("nompag").ToString)
+        dic_documento("CodPag") = CStr(CInt(Num(txtCodpag.Text)))
+        dic_documento("CodpagText") = lblNompag.Text
         dic_documento("PlapagText") = CStr(CInt(Num(cli.plapag)))
         dic_documento("Neto") = neto.ToString("0") : dic_documento("Exento") = exento.ToString("0")
         dic_documento("PorIva") = CStr(PorIva) : dic_documento("Iva") = iva.ToString("0") : dic_documento("Total") = total.ToString("0")

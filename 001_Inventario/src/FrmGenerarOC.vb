@@ -2,7 +2,8 @@
 ''' Generates a purchase order (coddoc 6) from the pending lines (salcan &gt; 0) of approved
 ''' ABASTECIMIENTO requests (coddoc 8, tipo 2) dated between DTPInicial and DTPFinal, of business
 ''' unit cmbUniNeg (0 = all). A double-click on an article lists its requests (ayuSolicitudesOC,
-''' which reads these filters from the default instance).
+''' which reads these filters from the default instance); its pending purchase orders (ayuOC) and
+''' requests with balance (ayuSolicitudesSinSaldo) open from their buttons.
 ''' </summary>
 Public Class FrmGenerarOC
     Inherits DevComponents.DotNetBar.Office2007Form
@@ -11,7 +12,7 @@ Public Class FrmGenerarOC
     Friend cmbUniNeg, CmbCodbod As ComboBox
     Friend txtRutcte As TextBox
     Friend WithEvents dgvArticulos As DataGridView
-    Friend WithEvents btnBuscar, btnGenerar, btnSalir As Button
+    Friend WithEvents btnBuscar, btnGenerar, btnSalir, btnOrdenes, btnSaldos As Button
 
     Private Const Filtro As String = " FROM invDetalle d INNER JOIN invEncabezado e ON e.coddoc = d.coddoc AND e.numinv = d.numinv WHERE d.coddoc = 8 AND e.[tipo] = 2 AND d.salcan > 0 AND d.fecdoc BETWEEN @fecini AND @fecfin AND (e.codcen = @codcen OR @codcen = 0) AND (e.aprobacion = 1 OR @aprobaciones = 0)"
 
@@ -29,8 +30,10 @@ Public Class FrmGenerarOC
         txtRutcte = New TextBox With {.Width = 90}
         btnBuscar = New Button With {.Text = "Buscar", .AutoSize = True}
         btnGenerar = New Button With {.Text = "Generar OC", .AutoSize = True}
+        btnOrdenes = New Button With {.Text = "OC Pendientes", .AutoSize = True}
+        btnSaldos = New Button With {.Text = "Solicitudes con Saldo", .AutoSize = True}
         btnSalir = New Button With {.Text = "Salir", .AutoSize = True}
-        For Each c As Control In New Control() {Etiqueta("Desde"), DTPInicial, Etiqueta("Hasta"), DTPFinal, Etiqueta("Unidad Negocio"), cmbUniNeg, btnBuscar,
+        For Each c As Control In New Control() {Etiqueta("Desde"), DTPInicial, Etiqueta("Hasta"), DTPFinal, Etiqueta("Unidad Negocio"), cmbUniNeg, btnBuscar, btnOrdenes, btnSaldos,
                                                  Etiqueta("Bodega"), CmbCodbod, Etiqueta("RUT Proveedor"), txtRutcte, btnGenerar, btnSalir}
             cab.Controls.Add(c)
         Next
@@ -94,6 +97,14 @@ Public Class FrmGenerarOC
         codigoart = dgvArticulos.Rows(e.RowIndex).Cells("codbus").Value.ToString
         Dim ayu As New ayuSolicitudesOC
         ayu.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>Lists of the selected article; a double-click there opens the order or request.</summary>
+    Private Sub Consultas_Click(sender As Object, e As EventArgs) Handles btnOrdenes.Click, btnSaldos.Click
+        If dgvArticulos.CurrentRow Is Nothing Then Exit Sub
+        codigoart = dgvArticulos.CurrentRow.Cells("codbus").Value.ToString
+        Dim ayu As Form = If(sender Is btnOrdenes, CType(New ayuOC, Form), New ayuSolicitudesSinSaldo)
+        ayu.Show(Me)
     End Sub
 
     ''' <summary>

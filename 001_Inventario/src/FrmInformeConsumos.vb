@@ -9,7 +9,8 @@ Public Class FrmInformeConsumos
 
     Private Shared ReadOnly Numeros As Integer() = {6, 20, 21, 22}
     Friend WithEvents CmbInforme As ComboBox
-    Friend CmbCodUniIni, CmbCodUniFin, CmbCodbodi, CmbCodbodf, cmbItemDesde, cmbItemHasta, txtMarca As ComboBox
+    Friend CmbCodUniIni, CmbCodUniFin, CmbCodbodi, CmbCodbodf, cmbItemDesde, cmbItemHasta As ComboBox
+    Friend WithEvents txtMarca As TextBox
     Friend DtpIni, DtpFin As DateTimePicker
     Friend rbConsumos, rbDevoluciones, rbConDev As RadioButton
     Friend TxtNumIni, TxtNumFin As TextBox
@@ -45,8 +46,8 @@ Public Class FrmInformeConsumos
         cmbItemHasta = Combo("cmbItemHasta", 170)
         Fila("Ítem desde / hasta", cmbItemDesde, cmbItemHasta)
         Rangos()
-        ' Brand of report 22; the list is the one of ayuMarcas (TODAS, SIN MARCA, brands).
-        txtMarca = New ComboBox With {.Name = "txtMarca", .Width = 200, .DropDownStyle = ComboBoxStyle.DropDown, .Text = "TODAS"}
+        ' Brand of report 22, picked with F2 in ayuMarcas (TODAS, SIN MARCA, brands).
+        txtMarca = Texto("txtMarca", "TODAS", 200)
         Fila("Marca", txtMarca)
         CmbInforme.SelectedIndex = 0
         Botones()
@@ -56,11 +57,16 @@ Public Class FrmInformeConsumos
         Rango(CmbCodUniIni, CmbCodUniFin, SqlUniNeg, 0, 999999)
         Rango(CmbCodbodi, CmbCodbodf, SqlBodegas, 0, 99999999)
         Rango(cmbItemDesde, cmbItemHasta, SqlItems, 0, 999999999, "(PRIMERO)", "(ÚLTIMO)")
-        Dim sql = "SELECT 'TODAS' as marca, 0  as cod UNION ALL  SELECT 'SIN MARCA' as marca, 1 as cod  UNION ALL  SELECT marca , 2 as cod  FROM invArticulos  WHERE marca <> ''  GROUP BY marca  ORDER BY cod, marca ASC "
-        For Each r As DataRow In Tabla(sql).Rows
-            txtMarca.Items.Add(CStr(r(0)))
-        Next
-        txtMarca.Text = "TODAS"
+    End Sub
+
+    Private Sub txtMarca_KeyDown(sender As Object, e As KeyEventArgs) Handles txtMarca.KeyDown
+        If e.KeyCode <> Keys.F2 Then Exit Sub
+        e.Handled = True
+        nombreMarca = ""
+        Using f As New ayuMarcas
+            f.ShowDialog(Me)
+        End Using
+        If Not String.IsNullOrEmpty(nombreMarca) Then txtMarca.Text = nombreMarca
     End Sub
 
     Private Sub CmbInforme_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbInforme.SelectedIndexChanged

@@ -69,6 +69,7 @@ Public Class FrmMaestroArticulos
         txtComision = Texto("txtComision", 70)
         txtMargen = Texto("txtMargen", 70)
         txtImpAdi = Texto("txtImpAdi", 70)
+        AddHandler txtImpAdi.KeyDown, AddressOf txtImpAdi_KeyDown
         CmbSistema = New ComboBox With {.Name = "CmbSistema", .Width = 100, .DropDownStyle = ComboBoxStyle.DropDownList}
         CmbSistema.Items.AddRange(New Object() {"N/A", "SERIE", "LOTE"})
         chkActivo = Marca("chkActivo", "Activo")
@@ -365,6 +366,16 @@ Public Class FrmMaestroArticulos
     Private Sub Codigo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCodfam.KeyDown, txtCodsub.KeyDown
         If e.KeyCode <> Keys.F2 OrElse CType(sender, TextBox).ReadOnly Then Exit Sub
         If sender Is txtCodfam Then BtnFamilia.PerformClick() Else BtnSubFamilia.PerformClick()
+    End Sub
+
+    ''' <summary>F2 on the additional tax lists VenImpuestos (ayuImpAdicional); its code comes back in codigoadi.</summary>
+    Private Sub txtImpAdi_KeyDown(sender As Object, e As KeyEventArgs)
+        If e.KeyCode <> Keys.F2 OrElse txtImpAdi.ReadOnly Then Exit Sub
+        codigoadi = ""
+        Using f As New ayuImpAdicional
+            f.ShowDialog(Me)
+        End Using
+        If Not String.IsNullOrEmpty(codigoadi) Then txtImpAdi.Text = codigoadi
     End Sub
 
     Private Sub txtCodsub_Leave(sender As Object, e As EventArgs) Handles txtCodsub.Leave

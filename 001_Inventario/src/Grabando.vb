@@ -22,7 +22,7 @@ Public Class Grabando
             If barra.InvokeRequired Then
                 Dim de As New Setestadobarra(AddressOf progreso_barra)
                 ' Invoke blocks until the UI thread has run this method again with the same value.
-                Me.Invoke(de, New Object() {progresobarra})
+                barra.Invoke(de, New Object() {progresobarra})
             Else
                 barra.Maximum = maximun
                 barra.Value = progresobarra

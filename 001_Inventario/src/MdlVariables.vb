@@ -1128,7 +1128,7 @@ fin:
                     CType(source, StiSqlSource).CommandTimeout = 6000
                 End If
             Next
-            report.Render()
+            Generar(report)
             report.Dictionary.DataStore.Clear() 'Libera el archivo de datos de Memoria Ram
             If Not IsNothing(report.CompiledReport) Then  'Libera el archivo de datos de Memoria Ram del CompiledReport
                 report.CompiledReport.DataStore.Clear()
@@ -1207,7 +1207,7 @@ fin:
             End If
 
             report("RutEmpresa") = rutempresa
-            report.Render()
+            Generar(report)
             report.PreviewMode = StiPreviewMode.StandardAndDotMatrix
 
             Dim pagina As New FrmVisorStimulsoft
@@ -1302,6 +1302,17 @@ fin:
         Catch ex As Exception
             Log(dirdellog, "ERROR - Al Imprimir Documento " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Error, "Cuadro de Mensaje", True)
         Finally
+        End Try
+    End Sub
+
+    ''' <summary>Renders the report while FrmWait3 ("Generando Reporte...") is up.</summary>
+    Private Sub Generar(report As StiReport)
+        FrmWait3.Show()
+        FrmWait3.Refresh()
+        Try
+            report.Render()
+        Finally
+            FrmWait3.Close()
         End Try
     End Sub
 

@@ -27,7 +27,7 @@ Public Class ayuUsuarios
             .Width = 70
             .HeaderText = "Login"
         End With
-        With dgvAyuda.Columns("nombre")
+        With dgvAyuda.Columns("Nombre")
             .Width = 210
             .HeaderText = "Nombre"
         End With
@@ -67,7 +67,7 @@ Public Class ayuUsuarios
             da.Fill(ds)
             dgvAyuda.DataSource = ds.Tables(0)
             ' FormatGrid looks up columns by name, so it must run after the DataSource is bound;
-            ' before that the grid has no "Login" or "nombre" columns.
+            ' before that the grid has no "Login" or "Nombre" columns.
             Call FormatGrid()
             con.Close()
         Catch ex As Exception

@@ -1,0 +1,211 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Inventario
+
+''' <summary>
+''' The first-commit lookups as their screens open them: F2 on the field (or the screen's button)
+''' opens the lookup, the user types over a column, filters with Enter and double-clicks a row, and
+''' the field takes it. A message box that comes up on the way is closed and counted in Avisos.
+''' </summary>
+Public Class AyudasTests
+
+    Private Avisos As Integer
+
+    Public Sub New()
+        BaseDeDatos.Preparar()
+        For Each s As String In {"DELETE FROM conCtacte WHERE rutcte BETWEEN 91000001 AND 91000003",
+                "INSERT INTO conCtacte (rutcte, digcte, nomcte, tipo, status) VALUES (91000001, '1', 'ALFA AYUDA', 1, 0), (91000002, '2', 'BETA AYUDA', 1, 0), (91000003, '3', 'GAMMA AYUDA', 2, 0)",
+                "DELETE FROM InvArticulos WHERE codbus = 'AYU-001'",
+                "INSERT INTO InvArticulos (codbus, codfam, codart, nomart, coduni, activo, marca, precio) VALUES ('AYU-001', '91', '1', 'JUGO AYUDA', 1, 1, 'AYUDAMARCA', 1000)"}
+            Ejecutar(s)
+        Next
+    End Sub
+
+#Region "Apoyo"
+    Private Shared Sub Ejecutar(sql As String)
+        Using cn As New SqlConnection(StrCon)
+            cn.Open()
+            Call New SqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Raises event metodo (OnKeyDown, OnClick...) of a control as the user's input does.</summary>
+    Private Shared Sub Evento(c As Object, metodo As String, e As EventArgs)
+        c.GetType.GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Private Shared Sub Tecla(c As Control, tecla As Keys)
+        Evento(c, "OnKeyDown", New KeyEventArgs(tecla))
+    End Sub
+
+    ''' <summary>Runs abrir, which opens the modal lookup T, and acts on the lookup once it shows.</summary>
+    Private Sub Con(Of T As Form)(abrir As Action, accion As Action(Of T))
+        Dim reloj As New Timer With {.Interval = 100}
+        Dim hecho As Boolean = False
+        AddHandler reloj.Tick,
+            Sub()
+                For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                    Avisos += 1 : m.Close()
+                Next
+                Dim ayu As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                If hecho OrElse ayu Is Nothing OrElse Not ayu.Visible Then Exit Sub
+                hecho = True
+                Try
+                    accion(ayu)
+                Finally
+                    If Not ayu.IsDisposed Then ayu.Close()
+                End Try
+            End Sub
+        reloj.Start()
+        Try
+            abrir()
+        Finally
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Types texto over column columna of the lookup's grid, Enter, then double-clicks row fila.</summary>
+    Private Shared Sub Elegir(ayu As Form, columna As Integer, texto As String, fila As Integer)
+        Dim g = CType(ayu.Controls.Find("dgvAyuda", True)(0), DataGridView)
+        g.CurrentCell = g.Rows(0).Cells(columna)
+        Evento(g, "OnKeyPress", New KeyPressEventArgs(texto(0)))
+        Dim buscar = CType(ayu.Controls.Find("txtBuscar", True)(0), TextBox)
+        buscar.Text = texto
+        Evento(buscar, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        g.CurrentCell = g.Rows(fila).Cells(columna)
+        Evento(g, "OnCellDoubleClick", New DataGridViewCellEventArgs(columna, fila))
+    End Sub
+#End Region
+
+    <Fact>
+    Public Sub Cliente_del_documento_de_venta_se_elige_entre_los_clientes()
+        Using f As New FrmDocumentos
+            f.Show()
+            Con(Of ayuClientes)(Sub() Tecla(f.txtRutcte, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 1))
+            Assert.Equal("91000002", f.txtRutcte.Text)
+            Assert.Equal("BETA AYUDA", f.lblNomcte.Text)
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+    <Fact>
+    Public Sub Proveedor_de_la_orden_y_cuenta_de_la_devolucion_se_eligen_en_sus_listas()
+        Using f As New FrmOrdendeCompra
+            f.Show()
+            ' Suppliers only: the first one found is the supplier, not the customers before it.
+            Con(Of ayuClientes)(Sub() Tecla(f.txtRutcte, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 0))
+            Assert.Equal("91000003", f.txtRutcte.Text)
+        End Using
+        Using f As New FrmDevolucion
+            f.Show()
+            Con(Of ayuClientesProv)(Sub() Tecla(f.txtRutcte, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 1))
+            Assert.Equal("91000002", f.txtRutcte.Text)
+            Assert.Equal("BETA AYUDA", f.lblNomcte.Text)
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+    <Fact>
+    Public Sub Condicion_de_pago_y_sucursal_del_documento_de_venta_se_eligen_en_sus_ayudas()
+        For Each s As String In {"DELETE FROM VenCondicionPago WHERE codpag IN (91, 92)", "DELETE FROM Sucursales WHERE codsuc IN (91, 92)",
+                "INSERT INTO VenCondicionPago (codpag, nompag) VALUES (91, 'AYUDA CONTADO'), (92, 'AYUDA 30 DIAS')",
+                "INSERT INTO Sucursales (codsuc, nomsuc) VALUES (91, 'AYUDA NORTE'), (92, 'AYUDA SUR')"}
+            Ejecutar(s)
+        Next
+        Using f As New FrmDocumentos
+            f.Show()
+            Con(Of AyuFormaPago)(Sub() Tecla(f.txtCodpag, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 1))
+            Assert.Equal("92", f.txtCodpag.Text)
+            Assert.Equal("AYUDA 30 DIAS", f.lblNompag.Text)
+            Con(Of ayuSucursales)(Sub() Tecla(f.txtCodsuc, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 0))
+            Assert.Equal("91", f.txtCodsuc.Text)
+            Assert.Equal("91", codigosuc)
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+    <Fact>
+    Public Sub Impuesto_adicional_del_articulo_pasa_a_la_linea_de_venta_y_la_linea_elige_otro()
+        For Each s As String In {"DELETE FROM VenImpuestos WHERE codigo IN (91, 92)",
+                "INSERT INTO VenImpuestos (codigo, descripcion, valor) VALUES (91, 'AYUDA BEBIDAS', 10), (92, 'AYUDA LICORES', 31.5)"}
+            Ejecutar(s)
+        Next
+        Using f As New FrmMaestroArticulos
+            f.Show()
+            Con(Of ayuImpAdicional)(Sub() Tecla(f.txtImpAdi, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 0))
+            Assert.Equal("91", f.txtImpAdi.Text)
+        End Using
+        Ejecutar("UPDATE InvArticulos SET imp_adi = 91 WHERE codbus = 'AYU-001'")
+        Using f As New FrmDocumentos
+            f.Show()
+            Dim r As DataRow = f.Detalle().NewRow
+            Assert.True(f.DatosArticulo(r, "AYU-001"))
+            f.Detalle().Rows.Add(r)
+            Assert.Equal(91, CInt(r("tip_impadi")))
+            Dim columna As Integer = f.dgvDetalle.Columns("nomart").Index
+            Con(Of FrmAdicional_LineaDetalle)(Sub() Evento(f.dgvDetalle, "OnCellDoubleClick", New DataGridViewCellEventArgs(columna, 0)),
+                Sub(l)
+                    Assert.Equal("AYUDA BEBIDAS", l.DescImpAdi.Text)
+                    Con(Of ayuImpAdicional)(Sub() Evento(l.DescImpAdi, "OnClick", EventArgs.Empty), Sub(a) Elegir(a, 1, "AYUDA", 1))
+                    Assert.Equal("AYUDA LICORES", l.DescImpAdi.Text)
+                End Sub)
+            Assert.Equal(92, CInt(f.Detalle().Rows(0)("tip_impadi")))
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+    <Fact>
+    Public Sub Ordenes_pendientes_del_articulo_se_listan_en_Generar_OC_y_abren_la_orden()
+        Dim hoy As String = Today.ToString("yyyy-MM-dd")
+        For Each s As String In {"DELETE FROM invEncabezado WHERE numinv = 880601 AND coddoc IN (6, 8)", "DELETE FROM invDetalle WHERE numinv = 880601 AND coddoc IN (6, 8)",
+                "INSERT INTO invEncabezado (coddoc, numinv, fecdoc, rutcte, codbod, codcen, tipo, aprobacion, cerrado) VALUES (8, 880601, '" & hoy & "', 0, 1, 0, 2, 1, 0), (6, 880601, '" & hoy & "', 91000003, 1, 0, 0, 1, 0)",
+                "INSERT INTO invDetalle (coddoc, numinv, numlin, fecdoc, codbus, nomart, codbod, cantidad, salcan, preuni, pretot) VALUES (8, 880601, 1, '" & hoy & "', 'AYU-001', 'JUGO AYUDA', 1, 4, 4, 0, 0), (6, 880601, 1, '" & hoy & "', 'AYU-001', 'JUGO AYUDA', 1, 5, 5, 900, 4500)"}
+            Ejecutar(s)
+        Next
+        Using g As New FrmGenerarOC
+            g.Show()
+            Dim fila As DataGridViewRow = g.dgvArticulos.Rows.Cast(Of DataGridViewRow).Single(Function(x) CStr(x.Cells("codbus").Value) = "AYU-001")
+            g.dgvArticulos.CurrentCell = fila.Cells("codbus")
+            g.btnOrdenes.PerformClick()
+            Using ayu As ayuOC = Application.OpenForms.OfType(Of ayuOC).Single
+                Assert.Equal(1, ayu.dgvAyuda.Rows.Count)
+                Assert.Equal("91000003-3", CStr(ayu.dgvAyuda.Rows(0).Cells("rutcte").Value))
+                Evento(ayu.dgvAyuda, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
+                Using oc As FrmOrdendeCompra = Application.OpenForms.OfType(Of FrmOrdendeCompra).Single
+                    Assert.Equal("880601", oc.txtNuminv.Text)
+                End Using
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Marca_del_informe_de_consumos_se_elige_en_ayuMarcas()
+        Using f As New FrmInformeConsumos
+            f.Show()
+            ' TODAS and SIN MARCA stay first whatever is typed.
+            Con(Of ayuMarcas)(Sub() Tecla(f.txtMarca, Keys.F2), Sub(a) Elegir(a, 0, "AYUDAM", 2))
+            Assert.Equal("AYUDAMARCA", f.txtMarca.Text)
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+    ''' <summary>FormatGrid asked for column "nombre" of a query that names it "Nombre".</summary>
+    <Fact>
+    Public Sub Lista_de_usuarios_abre_sin_error_y_entrega_el_login()
+        Ejecutar("DELETE FROM Usuarios WHERE login = 'ayudante'")
+        Ejecutar("INSERT INTO Usuarios (login, nomusu, cargo, codcen, perfil, clave) VALUES ('ayudante', 'AYUDANTE', '', '0', 'ADMIN', 'x')")
+        Using f As New FrmUsuarios
+            f.Show()
+            Con(Of ayuUsuarios)(Sub() f.btnBuscar.PerformClick(),
+                Sub(a)
+                    Dim i As Integer = a.dgvAyuda.Rows.Cast(Of DataGridViewRow).Single(Function(x) CStr(x.Cells(0).Value) = "ayudante").Index
+                    Assert.Equal("Nombre", a.dgvAyuda.Columns(1).HeaderText)
+                    Evento(a.dgvAyuda, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, i))
+                End Sub)
+            Assert.Equal("ayudante", f.txtLogin.Text)
+        End Using
+        Assert.Equal(0, Avisos)
+    End Sub
+
+End Class
