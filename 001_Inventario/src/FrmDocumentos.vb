@@ -239,7 +239,7 @@ Public Class FrmDocumentos
     Private Sub txtRutcte_Leave(sender As Object, e As EventArgs) Handles txtRutcte.Leave
         Dim cli As Clientes = MuestraCliente()
         If cli Is Nothing OrElse existe Then Exit Sub
-        MuestraPago(CStr(cli.codpag))
+        If Num(cli.codpag) > 0 Then MuestraPago(CStr(cli.codpag))
         If Num(cli.codlis) > 0 Then Selecciona(CmbCodlis, CStr(cli.codlis))
     End Sub
 
