@@ -38,11 +38,13 @@ VALUES (1, '2', '3', '5', '0', '0', '0', '1', '0', '0', '0', CONVERT(VARCHAR(4),
         CONVERT(VARCHAR(10), GETDATE(), 105), '', '1.0', '', 0, 0, 0)
 GO
 
--- directorio1/2: the folder the electronic-document files go to (no screen sets them).
+-- directorio1/2: the folder the electronic-document files go to (Ventas > Parámetros de Ventas sets them);
+-- referencia1..3: 0, no reference in the files.
 INSERT INTO VenParametros (id, larfam, larsub, larart, [año], periodo, fecha, coment, version, conpedido,
-                           default_sucursal, a_servidor, cotizacion_bloqueado, documento_bloqueado, NP_bloqueado, directorio1, directorio2)
+                           default_sucursal, a_servidor, cotizacion_bloqueado, documento_bloqueado, NP_bloqueado, directorio1, directorio2,
+                           referencia1, referencia2, referencia3)
 VALUES (1, '2', '3', '5', YEAR(GETDATE()), YEAR(GETDATE()), CONVERT(VARCHAR(10), GETDATE(), 105), '', '1.0', '0',
-        '0', '', '0', '0', '0', '/tmp/inventario/dte', '/tmp/inventario/dte')
+        '0', '', '0', '0', '0', '/tmp/inventario/dte', '/tmp/inventario/dte', '0', '0', '0')
 GO
 
 INSERT INTO InvPeriodos ([año], mes01, mes02, mes03, mes04, mes05, mes06, mes07, mes08, mes09, mes10, mes11, mes12, loging, fecing, logmod, fecmod)
@@ -103,11 +105,13 @@ INSERT INTO Usuarios (login, nomusu, cargo, codcen, perfil, perfilven, clave)
 VALUES ('admin', 'ADMINISTRADOR', 'ADMINISTRADOR', '0', 'ADMIN', 'ADMIN', 'admin')
 GO
 
-INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 33, 'FACTURA ELECTRONICA', 33, 0)
-INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 34, 'FACTURA EXENTA ELECTRONICA', 34, 0)
-INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 39, 'BOLETA ELECTRONICA', 39, 0)
-INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 61, 'NOTA DE CREDITO ELECTRONICA', 61, 0)
-INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (50, 52, 'GUIA DE DESPACHO ELECTRONICA', 52, 0)
+-- folio: the last number authorised (numbers 1 to 1000); a type named FACTORING takes its number from FrmNumeroFactoring.
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 33, 'FACTURA ELECTRONICA', 33, 1000)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 34, 'FACTURA EXENTA ELECTRONICA', 34, 1000)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 39, 'BOLETA ELECTRONICA', 39, 1000)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 61, 'NOTA DE CREDITO ELECTRONICA', 61, 1000)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (10, 90, 'CESION FACTORING', 0, 1000)
+INSERT INTO VenDocumentos (grudoc, coddoc, nombre, codsii, folio) VALUES (50, 52, 'GUIA DE DESPACHO ELECTRONICA', 52, 1000)
 GO
 
 INSERT INTO conParametros (largo_cla, largo_sub, largo_cta) VALUES (2, 2, 3)

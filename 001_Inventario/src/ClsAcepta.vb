@@ -1186,12 +1186,12 @@ Public Class ClsAcepta
             unEncabezado.LeerTimeStamp()
             Dim FECHAUTF As DateTime
             FECHAUTF = DateTime.Parse(unEncabezado.timestamp)
-            TimbTED = FECHAUTF.ToString("yyyy-dd-MM")
+            TimbTED = FECHAUTF.ToString("yyyy-MM-dd")
 
             OFICINASII = unRegistro.oficina_sii.PadRight(20).Substring(0, 20).Trim()
             Dim FECHAUTF1 As DateTime
             FECHAUTF1 = DateTime.Parse(unRegistro.fecha_resol)
-            FECRESOL = FECHAUTF1.ToString("yyyy-dd-MM")
+            FECRESOL = FECHAUTF1.ToString("yyyy-MM-dd")
             ' The resolution number is left-padded with zeros to three digits: 5 becomes "005".
             ' Longer numbers are written unchanged.
             RNUMRESOL = unRegistro.numero_resol.ToString.PadLeft(3).Replace(" ", "0")
@@ -1634,12 +1634,12 @@ Public Class ClsAcepta
             unEncabezado.LeerTimeStamp()
             Dim FECHAUTF As DateTime
             FECHAUTF = DateTime.Parse(unEncabezado.timestamp)
-            TimbTED = FECHAUTF.ToString("yyyy-dd-MM")
+            TimbTED = FECHAUTF.ToString("yyyy-MM-dd")
 
             OFICINASII = unRegistro.oficina_sii.PadRight(20).Substring(0, 20).Trim()
             Dim FECHAUTF1 As DateTime
             FECHAUTF1 = DateTime.Parse(unRegistro.fecha_resol)
-            FECRESOL = FECHAUTF1.ToString("yyyy-dd-MM")
+            FECRESOL = FECHAUTF1.ToString("yyyy-MM-dd")
             RNUMRESOL = unRegistro.numero_resol.ToString.PadLeft(3).Replace(" ", "0")
             RUTFIR = unRegistro.rut_firmante
 

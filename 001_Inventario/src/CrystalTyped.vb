@@ -164,6 +164,43 @@ Public Class Articulos_mas_imagenes
         Database.Tables.Add("sp_Registro_Sel;1")
         Database.Tables.Add("InvArticulos")
     End Sub
+
+    ''' <summary>
+    ''' The articles whose line, subline, article and search codes fall in the ranges of the eight
+    ''' parameters (@codfami to @codfamf, @codsubi to @codsubf, @codarti to @codartf, @codbusi to
+    ''' @codbusf; "*" leaves that end open), each with the bytes of the file named after its search
+    ''' code (any extension) in the folder Path_Imagenes; no file leaves the image empty.
+    ''' </summary>
+    Public Overrides Sub Refresh()
+        Dim filtro As String = "", pares As New List(Of Object)
+        For Each campo As String In {"codfam", "codsub", "codart", "codbus"}
+            For Each extremo As String In {"i", "f"}
+                Dim v As String = Parametro("@" & campo & extremo)
+                If v = "*" OrElse v = "" Then Continue For
+                filtro &= " AND " & campo & If(extremo = "i", " >= @", " <= @") & campo & extremo
+                pares.AddRange({"@" & campo & extremo, v})
+            Next
+        Next
+        Dim t As DataTable = FrmMaestroBase.Tabla("SELECT codbus, codfam, codsub, codart, nomart FROM InvArticulos WHERE 1 = 1" & filtro & " ORDER BY codbus", pares.ToArray)
+        t.Columns.Add("imagen", GetType(Byte()))
+        Dim carpeta As String = RutaLocal(Parametro("Path_Imagenes"))
+        If carpeta <> "" AndAlso Directory.Exists(carpeta) Then
+            For Each r As DataRow In t.Rows
+                Dim codigo As String = r("codbus").ToString.Trim
+                Dim archivo As String = Directory.GetFiles(carpeta).FirstOrDefault(Function(f) String.Equals(Path.GetFileNameWithoutExtension(f), codigo, StringComparison.OrdinalIgnoreCase))
+                If archivo IsNot Nothing Then r("imagen") = File.ReadAllBytes(archivo)
+            Next
+        End If
+        SetDataSource(t)
+    End Sub
+
+    ''' <summary>The first value of a parameter as text, "" when it has none.</summary>
+    Private Function Parametro(nombre As String) As String
+        For Each v As CrystalDecisions.Shared.ParameterDiscreteValue In DataDefinition.ParameterFields(nombre).CurrentValues
+            Return If(v.Value, "").ToString.Trim
+        Next
+        Return ""
+    End Function
 End Class
 
 ''' <summary>Window that shows one Crystal report in crvInforme.</summary>

@@ -81,6 +81,8 @@ Partial Public Class FrmClientes
         Me.TxtCiudad.Clear()
         Me.TxtRegion.Clear()
         Me.CmbComcte.SelectedIndex = -1
+        ' A bound combo under Mono takes the first -1 as its first entry; the second leaves none.
+        Me.CmbComcte.SelectedIndex = -1
         ' These buttons stay disabled until Consulta finds a record.
         Me.ButtonX1.Enabled = False
         Me.ButtonX2.Enabled = False

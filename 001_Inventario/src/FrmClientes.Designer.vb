@@ -159,7 +159,7 @@ Partial Class FrmClientes
         Me.nudPlapag.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.nudPlapag.Size = New System.Drawing.Size(46, 20)
         Me.nudPlapag.TabIndex = 8
-        Me.nudPlapag.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nudPlapag.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         'txtFoncte2
         Me.Highlighter1.SetHighlightOnFocus(Me.txtFoncte2, True)
         Me.txtFoncte2.Location = New System.Drawing.Point(268, 143)

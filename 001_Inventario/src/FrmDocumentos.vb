@@ -526,11 +526,15 @@ Public Class FrmDocumentos
 
     ''' <summary>
     ''' Writes the electronic-document file of the shown document when its type has an electronic SII
-    ''' code and VenParametros.directorio1 names a folder: receipts (39, 41) through
-    ''' ClsAcepta.ArchivoDLLBoletas (directorio1\&lt;SII&gt;_&lt;n&gt;.txt), the rest through
-    ''' ClsAcepta.Archivo (directorio2\&lt;SII&gt;\&lt;SII&gt;_&lt;n&gt;.txt and its copy in directorio1;
-    ''' the header is then marked printed). The writers read dic_documento and dgvdetalle_g, filled
-    ''' here. Returns impresion_ok, False when no file is due.
+    ''' code and VenParametros.directorio1 names a folder. VenParametros.doctoelectronico chooses the
+    ''' layout: 0 (the default) receipts (39, 41) through ClsAcepta.ArchivoDLLBoletas
+    ''' (directorio1\&lt;SII&gt;_&lt;n&gt;.txt), the rest through ClsAcepta.Archivo
+    ''' (directorio2\&lt;SII&gt;\&lt;SII&gt;_&lt;n&gt;.txt and its copy in directorio1; the header is
+    ''' then marked printed); 1 the same with ClsAcepta.ArchivoDLL (directorio1\&lt;SII&gt;_&lt;n&gt;.txt)
+    ''' in place of Archivo; 2 ClsAceptaHotel.Archivo (as Archivo); 3 ClsSignatureDocto.Archivo
+    ''' (directorio1\0&lt;SII&gt;_NPG_&lt;type&gt;_&lt;n&gt;.SPF), dispatch guides (52) through
+    ''' Archivo_Guias. The writers read dic_documento and dgvdetalle_g, filled here. Returns
+    ''' impresion_ok, False when no file is due.
     ''' </summary>
     Public Function GenerarArchivo() As Boolean
         impresion_ok = False
@@ -538,16 +542,26 @@ Public Class FrmDocumentos
         Dim par As New ParametrosVen(StrCon)
         If Not par.Leer() OrElse String.IsNullOrEmpty(par.directorio1) OrElse par.directorio1.Trim = "" Then Return False
         IO.Directory.CreateDirectory(par.directorio1)
+        If If(par.directorio2, "").Trim <> "" Then IO.Directory.CreateDirectory(par.directorio2)
         LlenaDatosArchivo()
         dgvdetalle_g = dgvDetalle
         Try
-            Dim acepta As New ClsAcepta
-            If CodSII = 39 OrElse CodSII = 41 Then
-                acepta.ArchivoDLLBoletas()
-                impresion_ok = IO.File.Exists(par.directorio1 & "\" & CodSII & "_" & txtNuminv.Text.Trim & ".txt")
-            Else
-                acepta.Archivo()
-            End If
+            Select Case CInt(Num(par.doctoelectronico))
+                Case 2
+                    Call New ClsAceptaHotel().Archivo()
+                Case 3
+                    If CodSII = 52 Then Call New ClsSignatureDocto().Archivo_Guias() Else Call New ClsSignatureDocto().Archivo()
+                Case Else
+                    Dim acepta As New ClsAcepta
+                    If CodSII = 39 OrElse CodSII = 41 Then
+                        acepta.ArchivoDLLBoletas()
+                        impresion_ok = IO.File.Exists(par.directorio1 & "\" & CodSII & "_" & txtNuminv.Text.Trim & ".txt")
+                    ElseIf Num(par.doctoelectronico) = 1 Then
+                        acepta.ArchivoDLL()
+                    Else
+                        acepta.Archivo()
+                    End If
+            End Select
         Catch ex As Exception
             Log(dirdellog, "ERROR – Al Generar Archivo " & ex.Message, ex.StackTrace, True, MessageBoxIcon.Exclamation)
         End Try
@@ -559,9 +573,14 @@ Public Class FrmDocumentos
         dic_documento.Clear()
         For Each k As String In {"Analisis", "Bodega", "Centro", "Ciudad", "CmbCodven", "CodImpAdi1", "CodImpAdi2", "CodImpAdi3", "Comuna", "Contacto", "Digtra",
                 "Dirdes", "Docref3", "Docref4", "Docref5", "Glosa", "MonImpAdi1", "MonImpAdi2", "MonImpAdi3", "Pattra", "Ruttra", "Sucursal", "TasImpAdi1",
-                "TasImpAdi2", "TasImpAdi3", "Vendedor", "cmbTipref2", "cmbTipref3", "cmbTipref4", "cmbTipref5", "dtpFecref2", "dtpFecref3", "dtpFecref4", "dtpFecref5"}
+                "TasImpAdi2", "TasImpAdi3", "Vendedor"}
             dic_documento(k) = ""
         Next
+        ' The hotel and DLL layouts read each reference type as a number (0 none) and its date as a date.
+        For i As Integer = 2 To 5
+            dic_documento("cmbTipref" & i) = "0" : dic_documento("dtpFecref" & i) = dtpFecDoc.Value.ToShortDateString
+        Next
+        dic_documento("CodlocAct") = "False" : dic_documento("Codloc") = CStr(CInt(Num(codigosuc)))
         Dim r As DataRow = Tipo()
         dic_documento("GruDoc") = r("grudoc").ToString : dic_documento("CodDoc") = r("coddoc").ToString
         dic_documento("Numinv") = CLng(Num(txtNuminv.Text)).ToString
@@ -575,6 +594,8 @@ Public Class FrmDocumentos
         Dim cli As New Clientes(StrCon)
         cli.rutcte = CStr(CLng(Num(txtRutcte.Text)))
         cli.Leer()
+        cli.idcomuna = cli.comcte
+        cli.leer_comuna()
         dic_documento("Rutcte") = cli.rutcte : dic_documento("Digver") = If(cli.digcte, "").Trim
         dic_documento("CodCte") = If(cli.codcte, "").Trim : dic_documento("Nomcte") = If(cli.nomcte, "").Trim
         dic_documento("GiroCte") = If(cli.gircte, "").Trim : dic_documento("Codcon") = ""
@@ -589,7 +610,7 @@ Public Class FrmDocumentos
         dic_documento("PorIva") = CStr(PorIva) : dic_documento("Iva") = iva.ToString("0") : dic_documento("Total") = total.ToString("0")
         dic_documento("Descuento") = "0" : dic_documento("Monpar") = "0"
         dic_documento("Docref1") = txtDocref.Text.Trim : dic_documento("Docref2") = txtDocref2.Text.Trim
-        dic_documento("cmbTipref1") = If(txtDocref.Text.Trim = "", "", "33") : dic_documento("dtpFecref1") = dtpFecDoc.Value.ToShortDateString
+        dic_documento("cmbTipref1") = If(txtDocref.Text.Trim = "", "0", "33") : dic_documento("dtpFecref1") = dtpFecDoc.Value.ToShortDateString
         dic_documento("CodMotivo") = CStr(CInt(Num(txtCodmot.Text))) : dic_documento("Motivo") = txtMotivo.Text.Trim
         dic_documento("Coment1") = txtComent.Text.Trim
         For i As Integer = 2 To 10

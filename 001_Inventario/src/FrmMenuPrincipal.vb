@@ -39,6 +39,7 @@ Public Class FrmMenuPrincipal
         Opcion(inventario, "Inventario Físico", "nodo062", Sub() Abrir(New FrmTomaInventario))
         Opcion(inventario, "Movimientos Internos", "nodo069", Sub() Abrir(New FrmTraspaso))
         Opcion(inventario, "Devoluciones", "nodo069", Sub() Abrir(New FrmDevolucion))
+        Opcion(inventario, "Parámetros de Inventario", "", Sub() Abrir(New FrmParametrosInv))
 
         Dim costos = Grupo("Costos", "nodo078")
         Opcion(costos, "Cálculo de Costos", "nodo080", Sub() Abrir(FrmCalculoCostos))
@@ -47,6 +48,7 @@ Public Class FrmMenuPrincipal
         Dim ventas = Grupo("Ventas", "")
         Opcion(ventas, "Documentos de Venta", "", Sub() Abrir(FrmDocumentos))
         Opcion(ventas, "Clientes", "", Sub() Abrir(New FrmClientes))
+        Opcion(ventas, "Parámetros de Ventas", "", Sub() Abrir(New FrmParametrosVen))
 
         Dim informes = Grupo("Informes", "nodo020")
         Opcion(informes, "Auxiliar de Existencia", "", Sub() Abrir(New FrmImpAuxiliarExistencia))
@@ -138,10 +140,10 @@ Public Class FrmMenuPrincipal
         ConexionOK(True)
         If terminarapp Then
             TimerSensor.Stop()
-            Mensaje_Balloom(Me, "Cierre del Sistema", "El administrador ha cerrado la aplicación", 3000, 4)
+            Mensaje_Balloom(Me, "Cierre del Sistema", "El administrador ha cerrado la aplicación", 3, 4)
             Application.Exit()
         ElseIf msgusr <> "" Then
-            Mensaje_Balloom(Me, "Mensaje del Administrador", msgusr, 10000, 2)
+            Mensaje_Balloom(Me, "Mensaje del Administrador", msgusr, 10, 2)
             msgusr = ""
         End If
     End Sub

@@ -56,6 +56,16 @@ Partial Public Class FrmProveedores
                 codigocte = unproveedor.rutcte
                 txtCodcte.Focus()
 
+                If unproveedor.cobrador <> Nothing Then
+                    CmbCobrador.SelectedValue = unproveedor.cobrador
+                End If
+                CmbCodven.SelectedValue = unproveedor.codven
+                CmbCodPag.SelectedValue = unproveedor.codpag
+
+                CmbCodlis.SelectedValue = unproveedor.codlisp
+                CmbCodcen.SelectedValue = unproveedor.codcen
+                TxtCiudad.Text = unproveedor.ciudad
+
                 ' A RUT whose type is neither 2 nor 9 is not a supplier. Answering Yes turns it
                 ' into type 9 and saves it at once with no message; answering No clears the form.
                 If unproveedor.tipo <> 2 And unproveedor.tipo <> 9 Then
@@ -71,16 +81,6 @@ Partial Public Class FrmProveedores
                         Limpiar()
                     End If
                 End If
-
-                If unproveedor.cobrador <> Nothing Then
-                    CmbCobrador.SelectedValue = unproveedor.cobrador
-                End If
-                CmbCodven.SelectedValue = unproveedor.codven
-                CmbCodPag.SelectedValue = unproveedor.codpag
-
-                CmbCodlis.SelectedValue = unproveedor.codlisp
-                CmbCodcen.SelectedValue = unproveedor.codcen
-                TxtCiudad.Text = unproveedor.ciudad
 
                 ButtonX1.Enabled = True
                 ButtonX2.Enabled = True

@@ -176,7 +176,7 @@ Partial Class FrmProveedores
         Me.nudPlapag.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.nudPlapag.Size = New System.Drawing.Size(46, 20)
         Me.nudPlapag.TabIndex = 8
-        Me.nudPlapag.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nudPlapag.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         '
         'txtFoncte2
         '

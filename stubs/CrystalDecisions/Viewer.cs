@@ -1,6 +1,6 @@
 // Stand-in for CrystalDecisions.Windows.Forms.CrystalReportViewer (Crystal Reports): no layout
 // engine; it lists the report's name, its parameter values, its table logons and the rows of its
-// data as text, with a Cerrar button that closes the window holding it.
+// data as text (an image as its size), with a Cerrar button that closes the window holding it.
 using System.Data;
 using System.IO;
 using System.Text;
@@ -76,7 +76,7 @@ namespace CrystalDecisions.Windows.Forms
                 sb.Append("\r\n");
                 foreach (DataRow r in data.Rows)
                 {
-                    foreach (DataColumn c in data.Columns) sb.Append(r[c].ToString().Trim().PadRight(20));
+                    foreach (DataColumn c in data.Columns) sb.Append((r[c] is byte[] b ? "(imagen, " + b.Length + " bytes)" : r[c].ToString().Trim()).PadRight(20));
                     sb.Append("\r\n");
                 }
             }

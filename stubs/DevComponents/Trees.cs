@@ -370,8 +370,15 @@ namespace DevComponents.DotNetBar.SuperGrid
                 var cell = PrimaryGrid.Rows[e.RowIndex].Cells[e.ColumnIndex];
                 filling = true;
                 try { cell.Value = Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value; } finally { filling = false; }
-                // Raised after the grid has left edit mode, so handlers may reload the rows.
-                BeginInvoke((Action)(() => EndEdit?.Invoke(this, new GridEditEventArgs(cell))));
+                // Raised after the grid has left edit mode, so handlers may reload the rows. Enter has
+                // moved the current cell on by then; it goes back to the edited cell, so the active
+                // row during EndEdit is the edited row, as in the real grid.
+                int row = e.RowIndex, col = e.ColumnIndex;
+                BeginInvoke((Action)(() =>
+                {
+                    if (row < Grid.Rows.Count && Grid.Columns[col].Visible) Grid.CurrentCell = Grid.Rows[row].Cells[col];
+                    EndEdit?.Invoke(this, new GridEditEventArgs(cell));
+                }));
             };
         }
 
