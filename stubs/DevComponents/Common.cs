@@ -170,7 +170,8 @@ namespace DevComponents.DotNetBar
             if (AutoClose && AutoCloseTimeOut > 0)
             {
                 closeTimer = new Timer { Interval = AutoCloseTimeOut * 1000 };
-                closeTimer.Tick += (s, a) => { closeTimer.Stop(); Close(); };
+                // Mono ignores Close while a modal dialog has disabled the other windows; Dispose still removes it.
+                closeTimer.Tick += (s, a) => { closeTimer.Stop(); Close(); if (!IsDisposed) Dispose(); };
                 closeTimer.Start();
             }
         }
