@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Windows.Forms
 Imports CrystalDecisions.Shared
@@ -10,41 +9,26 @@ Imports Inventario
 ''' settings screens; the customer screen's empty commune after Nuevo.
 ''' </summary>
 Public Class VentasArchivosTests
+    Inherits PruebaConBase
 
     Private Const Rut As Integer = 12121212
-
-    Public Sub New()
-        BaseDeDatos.Preparar()
-    End Sub
-
-    Private Shared Function Sql(texto As String, ParamArray pares() As Object) As Object
-        Using cn As New SqlConnection(StrCon)
-            cn.Open()
-            Using cmd As New SqlCommand(texto, cn)
-                For i As Integer = 0 To pares.Length - 2 Step 2
-                    cmd.Parameters.AddWithValue(CStr(pares(i)), pares(i + 1))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
 
     ''' <summary>Fresh file folders and the layout setting; a customer in ANCUD and an article; returns (directorio1, directorio2).</summary>
     Private Shared Function Preparar(layout As Integer) As String()
         Dim raiz As String = Path.Combine(Path.GetTempPath(), "archivos_" & Guid.NewGuid.ToString("N"))
         Dim d() As String = {Path.Combine(raiz, "d1"), Path.Combine(raiz, "d2")}
-        Sql("UPDATE VenParametros SET directorio1 = @d1, directorio2 = @d2, doctoelectronico = @l", "@d1", d(0), "@d2", d(1), "@l", layout)
-        Sql("DELETE FROM conCtacte WHERE rutcte = @r", "@r", Rut)
-        Sql("INSERT INTO conCtacte (rutcte, digcte, codcte, nomcte, gircte, dircte, ciudad, comcte, tipo, status) VALUES (@r, '4', 'C2', 'RECEPTOR', 'COMERCIO', 'CALLE DOS 2', 'CASTRO', (SELECT IdComuna FROM PriComuna WHERE descripcion = 'ANCUD'), 1, 0)", "@r", Rut)
-        Sql("DELETE FROM InvArticulos WHERE codbus = 'ARC-001'")
-        Sql("INSERT INTO InvArticulos (codbus, codfam, codart, nomart, precio, exento) VALUES ('ARC-001', '10', '300', 'ARANDELA', 500, 0)")
+        Ejecutar("UPDATE VenParametros SET directorio1 = @d1, directorio2 = @d2, doctoelectronico = @l", "@d1", d(0), "@d2", d(1), "@l", layout)
+        Ejecutar("DELETE FROM conCtacte WHERE rutcte = @r", "@r", Rut)
+        Ejecutar("INSERT INTO conCtacte (rutcte, digcte, codcte, nomcte, gircte, dircte, ciudad, comcte, tipo, status) VALUES (@r, '4', 'C2', 'RECEPTOR', 'COMERCIO', 'CALLE DOS 2', 'CASTRO', (SELECT IdComuna FROM PriComuna WHERE descripcion = 'ANCUD'), 1, 0)", "@r", Rut)
+        Ejecutar("DELETE FROM InvArticulos WHERE codbus = 'ARC-001'")
+        Ejecutar("INSERT INTO InvArticulos (codbus, codfam, codart, nomart, precio, exento) VALUES ('ARC-001', '10', '300', 'ARANDELA', 500, 0)")
         Return d
     End Function
 
     ''' <summary>Saves document grudoc/coddoc number n of the shipped type with one line.</summary>
     Private Shared Sub Grabar(grudoc As Integer, coddoc As Integer, n As Integer)
-        Sql("DELETE FROM venEncabezado WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
-        Sql("DELETE FROM venDetalle WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
+        Ejecutar("DELETE FROM venEncabezado WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
+        Ejecutar("DELETE FROM venDetalle WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
         Using f As New FrmDocumentos
             f.Cargar()
             Assert.True(f.SeleccionaTipo(CStr(grudoc), CStr(coddoc)))
@@ -92,15 +76,15 @@ Public Class VentasArchivosTests
             Dim texto As String = If(partes.Length = 1, Leer(d(0), archivo), Leer(d(1), partes(1), partes(2)))
             Assert.Contains(contiene, texto)
         Finally
-            Sql("UPDATE VenParametros SET doctoelectronico = 0")
+            Ejecutar("UPDATE VenParametros SET doctoelectronico = 0")
         End Try
     End Sub
 
     <Fact>
     Public Sub Articulos_mas_imagenes_lista_los_articulos_del_rango_con_su_imagen()
         For Each c As String In {"IMGA1", "IMGA2", "IMGB1"}
-            Sql("DELETE FROM InvArticulos WHERE codbus = @c", "@c", c)
-            Sql("INSERT INTO InvArticulos (codbus, codfam, codart, nomart) VALUES (@c, '10', @c, 'ARTICULO ' + @c)", "@c", c)
+            Ejecutar("DELETE FROM InvArticulos WHERE codbus = @c", "@c", c)
+            Ejecutar("INSERT INTO InvArticulos (codbus, codfam, codart, nomart) VALUES (@c, '10', @c, 'ARTICULO ' + @c)", "@c", c)
         Next
         Dim carpeta As String = Path.Combine(Path.GetTempPath(), "img_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(carpeta)
@@ -135,18 +119,18 @@ Public Class VentasArchivosTests
         Assert.True(par.Leer())
         Assert.Equal("/tmp/dte-prueba", par.directorio1)
         Assert.Equal("2", par.doctoelectronico)
-        Assert.Equal(12.5D, CDec(Sql("SELECT max_desc_lineal FROM VenParametros")))
+        Assert.Equal(12.5D, CDec(Ejecutar("SELECT max_desc_lineal FROM VenParametros")))
         par.año = Today.Year.ToString
         Assert.True(par.Leer_Periodo())
         Assert.False(par.mes12)
-        Sql("UPDATE VenParametros SET directorio1 = @d, doctoelectronico = 0, max_desc_lineal = 0", "@d", If(antes.directorio1, ""))
-        Sql("UPDATE VenPeriodos SET mes12 = 1")
+        Ejecutar("UPDATE VenParametros SET directorio1 = @d, doctoelectronico = 0, max_desc_lineal = 0", "@d", If(antes.directorio1, ""))
+        Ejecutar("UPDATE VenPeriodos SET mes12 = 1")
     End Sub
 
     ''' <summary>A year without months is inserted on the first save and updated on the next.</summary>
     <Fact>
     Public Sub Meses_de_inventario_de_un_año_nuevo_se_insertan_y_luego_se_actualizan()
-        Sql("DELETE FROM InvPeriodos WHERE año = '2031'")
+        Ejecutar("DELETE FROM InvPeriodos WHERE año = '2031'")
         Using f As New FrmParametrosInv
             f.Show()
             f.nudAño.Value = 2031
@@ -156,10 +140,10 @@ Public Class VentasArchivosTests
             f.chkMeses(1).Checked = True
             Assert.True(f.Guardar())
         End Using
-        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM InvPeriodos WHERE año = '2031'")))
-        Assert.Equal("1", Sql("SELECT mes01 FROM InvPeriodos WHERE año = '2031'").ToString)
-        Assert.Equal("1", Sql("SELECT mes02 FROM InvPeriodos WHERE año = '2031'").ToString)
-        Assert.Equal("0", Sql("SELECT mes03 FROM InvPeriodos WHERE año = '2031'").ToString)
+        Assert.Equal(1, CInt(Ejecutar("SELECT COUNT(*) FROM InvPeriodos WHERE año = '2031'")))
+        Assert.Equal("1", Ejecutar("SELECT mes01 FROM InvPeriodos WHERE año = '2031'").ToString)
+        Assert.Equal("1", Ejecutar("SELECT mes02 FROM InvPeriodos WHERE año = '2031'").ToString)
+        Assert.Equal("0", Ejecutar("SELECT mes03 FROM InvPeriodos WHERE año = '2031'").ToString)
     End Sub
 
     <Fact>
