@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ''' payment condition, price list, references and lines. A new document takes its number from
 ''' FrmNumeroDocto (FrmNumeroDoctoDespachoSol for dispatch guides, FrmNumeroFactoring for factoring
 ''' types). After saving, an electronic type (SII code) writes its file for the e-invoicing service
-''' through ClsAcepta into VenParametros.directorio1/directorio2. The document shown on opening is
+''' in the layout chosen by VenParametros.doctoelectronico. The document shown on opening is
 ''' the one in Tag (the datos array of the report viewer: group, code, number) or the one given to
 ''' AbrirDocumento.
 ''' </summary>
