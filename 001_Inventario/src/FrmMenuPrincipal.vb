@@ -43,6 +43,7 @@ Public Class FrmMenuPrincipal
         Opcion(inventario, "Inventario Físico", "nodo062", Sub() Abrir(New FrmTomaInventario))
         Opcion(inventario, "Movimientos Internos", "nodo069", Sub() Abrir(New FrmTraspaso))
         Opcion(inventario, "Devoluciones", "nodo069", Sub() Abrir(New FrmDevolucion))
+        Opcion(inventario, "Parámetros de Inventario", "", Sub() Abrir(New FrmParametrosInv))
 
         Dim costos = Grupo("Costos", "nodo078")
         Opcion(costos, "Cálculo de Costos", "nodo080", Sub() Abrir(FrmCalculoCostos))
@@ -56,6 +57,7 @@ Public Class FrmMenuPrincipal
         Opcion(ventas, "Formas de Pago", "", Sub() Abrir(New FrmFormasPago))
         Opcion(ventas, "Monedas", "", Sub() Abrir(New FrmMonedas))
         Opcion(ventas, "Bancos", "", Sub() Abrir(New FrmBancos))
+        Opcion(ventas, "Parámetros de Ventas", "", Sub() Abrir(New FrmParametrosVen))
 
         Dim informes = Grupo("Informes", "nodo020")
         Opcion(informes, "Auxiliar de Existencia", "", Sub() Abrir(New FrmImpAuxiliarExistencia))
@@ -148,10 +150,10 @@ Public Class FrmMenuPrincipal
         ConexionOK(True)
         If terminarapp Then
             TimerSensor.Stop()
-            Mensaje_Balloom(Me, "Cierre del Sistema", "El administrador ha cerrado la aplicación", 3000, 4)
+            Mensaje_Balloom(Me, "Cierre del Sistema", "El administrador ha cerrado la aplicación", 3, 4)
             Application.Exit()
         ElseIf msgusr <> "" Then
-            Mensaje_Balloom(Me, "Mensaje del Administrador", msgusr, 10000, 2)
+            Mensaje_Balloom(Me, "Mensaje del Administrador", msgusr, 10, 2)
             msgusr = ""
         End If
     End Sub
