@@ -130,7 +130,12 @@ Public Class FrmMenuPrincipal
         Return item
     End Function
 
+    ''' <summary>
+    ''' A menu entry opens its screen empty: a lookup that only brought an open document forward
+    ''' leaves abrirdoc set, which would make this screen load that document.
+    ''' </summary>
     Private Sub Abrir(ByVal frm As Form)
+        abrirdoc = False
         frm.Show()
         frm.Activate()
     End Sub

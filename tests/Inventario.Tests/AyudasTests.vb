@@ -174,6 +174,18 @@ Public Class AyudasTests
                 Evento(ayu.dgvAyuda, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
                 Using oc As FrmOrdendeCompra = Application.OpenForms.OfType(Of FrmOrdendeCompra).Single
                     Assert.Equal("880601", oc.txtNuminv.Text)
+                    ' A second double-click only brings it forward; the menu's Orden de Compra then opens empty.
+                    Evento(ayu.dgvAyuda, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
+                    permisos = New Cls_IngModulos(StrCon)
+                    permisos.LeerPermisos()
+                    Using menu As New FrmMenuPrincipal
+                        Dim abast = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Abastecimiento")
+                        abast.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Orden de Compra").PerformClick()
+                    End Using
+                    permisos = Nothing
+                    Using nueva As FrmOrdendeCompra = Application.OpenForms.OfType(Of FrmOrdendeCompra).Single(Function(f) f IsNot oc)
+                        Assert.Equal("", nueva.txtNuminv.Text)
+                    End Using
                 End Using
             End Using
         End Using

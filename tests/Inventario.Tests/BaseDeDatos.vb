@@ -22,6 +22,7 @@ Public Module BaseDeDatos
         Dim conexion As New ClsConexion
         conexion.BDD_("Inventario")
         login_id = "admin"
+        abrirdoc = False ' as at the start: no screen is waiting to open a document
     End Sub
 
 End Module
