@@ -119,10 +119,6 @@ Public Class FrmDocumentos
         Limpiar()
     End Sub
 
-    Private Shared Sub Enlaza(cmb As ComboBox, t As DataTable, valor As String, texto As String)
-        cmb.DataSource = t : cmb.DisplayMember = texto : cmb.ValueMember = valor
-    End Sub
-
     Private Shared Sub Selecciona(cmb As ComboBox, valor As String)
         Dim t As DataTable = TryCast(cmb.DataSource, DataTable)
         If t Is Nothing Then Exit Sub

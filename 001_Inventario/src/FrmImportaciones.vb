@@ -99,10 +99,6 @@ Public Class FrmImportaciones
         abrirImport = False
     End Sub
 
-    Private Shared Sub Enlaza(cmb As ComboBox, t As DataTable, valor As String, texto As String)
-        cmb.DataSource = t : cmb.DisplayMember = texto : cmb.ValueMember = valor
-    End Sub
-
     Private ReadOnly Property Numero As Integer
         Get
             Return CInt(Num(txtNimport.Text))

@@ -84,6 +84,11 @@ Friend Module MdlDocumentos
         Return New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     End Function
 
+    ''' <summary>Binds a combo to table t: value column valor, shown column texto.</summary>
+    Friend Sub Enlaza(cmb As ComboBox, t As DataTable, valor As String, texto As String)
+        cmb.DataSource = t : cmb.DisplayMember = texto : cmb.ValueMember = valor
+    End Sub
+
     ''' <summary>
     ''' Label and control of a document header in a small panel of their own, so hiding the panel
     ''' hides both; columns are paso pixels apart.

@@ -16,14 +16,7 @@ Public Class CostosInformesTests
     End Sub
 
     Private Shared Function Sql(texto As String, ParamArray pares() As Object) As Object
-        Using cn As New SqlConnection(StrCon)
-            cn.Open()
-            Dim cmd As New SqlCommand(texto, cn)
-            For i As Integer = 0 To pares.Length - 2 Step 2
-                cmd.Parameters.AddWithValue(CStr(pares(i)), pares(i + 1))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
+        Return SqlValor(StrCon, texto, pares)
     End Function
 
     ''' <summary>A new article, e.g. "CI123456"; returns its code.</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports DevComponents.AdvTree
@@ -19,14 +18,7 @@ Public Class ListaPreciosTests
 
 #Region "Apoyo"
     Private Shared Function Sql(texto As String, ParamArray pares() As Object) As Object
-        Using cn As New SqlConnection(StrCon)
-            cn.Open()
-            Dim cmd As New SqlCommand(texto, cn)
-            For i As Integer = 0 To pares.Length - 2 Step 2
-                cmd.Parameters.AddWithValue(CStr(pares(i)), pares(i + 1))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
+        Return SqlValor(StrCon, texto, pares)
     End Function
 
     Private Shared Function Numero() As Integer
