@@ -11,6 +11,9 @@ Module Inicio
     Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        ' As .NET does by default, an error that escapes a window's handler is reported and the
+        ' program goes on; under Mono it would end Application.Run and close every window.
+        AddHandler Application.ThreadException, AddressOf ErrorNoControlado
         Miproceso = Process.GetCurrentProcess()
 
         Dim ini As New CIniClass
@@ -48,6 +51,13 @@ Module Inicio
         FrmMenuPrincipal.unRegistro.Leer()
 
         Application.Run(FrmMenuPrincipal)
+    End Sub
+
+    ''' <summary>
+    ''' An error no handler caught: written to the log and shown; the windows stay open.
+    ''' </summary>
+    Public Sub ErrorNoControlado(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        Log(dirdellog, "ERROR – " & e.Exception.Message, e.Exception.ToString, True, MessageBoxIcon.Error, "Error")
     End Sub
 
     ''' <summary>

@@ -39,15 +39,21 @@ Public Class AyudasTests
         Evento(c, "OnKeyDown", New KeyEventArgs(tecla))
     End Sub
 
+    ''' <summary>Sends the key down to c through Mono's window procedure, the way a key press reaches it.</summary>
+    Private Shared Sub Pulsar(c As Control, tecla As Keys)
+        Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim msg As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+        xplat.GetMethod("SendMessage", BindingFlags.Static Or BindingFlags.NonPublic, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing) _
+            .Invoke(Nothing, {c.Handle, [Enum].ToObject(msg, &H100), New IntPtr(tecla), IntPtr.Zero})
+    End Sub
+
     ''' <summary>Runs abrir, which opens the modal lookup T, and acts on the lookup once it shows.</summary>
     Private Sub Con(Of T As Form)(abrir As Action, accion As Action(Of T))
         Dim reloj As New Timer With {.Interval = 100}
         Dim hecho As Boolean = False
         AddHandler reloj.Tick,
             Sub()
-                For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-                    Avisos += 1 : m.Close()
-                Next
+                CerrarAvisos()
                 Dim ayu As T = Application.OpenForms.OfType(Of T).FirstOrDefault
                 If hecho OrElse ayu Is Nothing OrElse Not ayu.Visible Then Exit Sub
                 hecho = True
@@ -63,6 +69,12 @@ Public Class AyudasTests
         Finally
             reloj.Dispose()
         End Try
+    End Sub
+
+    Private Sub CerrarAvisos()
+        For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+            Avisos += 1 : m.Close()
+        Next
     End Sub
 
     ''' <summary>Types texto over column columna of the lookup's grid, Enter, then double-clicks row fila.</summary>
@@ -200,6 +212,39 @@ Public Class AyudasTests
             Assert.Equal("AYUDAMARCA", f.txtMarca.Text)
         End Using
         Assert.Equal(0, Avisos)
+    End Sub
+
+    ''' <summary>
+    ''' Escape in the customer lookup after a search that found nothing fails in its handler; as
+    ''' Sub Main has it, the error is logged and shown and the document being typed stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub Error_de_un_manejador_se_informa_y_el_documento_sigue_abierto()
+        AddHandler Application.ThreadException, AddressOf Inicio.ErrorNoControlado
+        Try
+            Using f As New FrmDocumentos
+                f.Show()
+                f.txtComent.Text = "SIN GUARDAR"
+                Con(Of ayuClientes)(Sub() Tecla(f.txtRutcte, Keys.F2),
+                    Sub(a)
+                        Evento(a.dgvAyuda, "OnKeyPress", New KeyPressEventArgs("Z"c))
+                        a.txtBuscar.Text = "ZZZ NADA"
+                        Evento(a.txtBuscar, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                        ' The lookup's own timer is busy in this step; another closes the error box.
+                        Using reloj As New Timer With {.Interval = 100}
+                            AddHandler reloj.Tick, Sub() CerrarAvisos()
+                            reloj.Start()
+                            Pulsar(a.dgvAyuda, Keys.Escape)
+                        End Using
+                    End Sub)
+                Assert.Equal(1, Avisos)
+                Assert.Contains("ERROR – ", IO.File.ReadAllText(logfile))
+                Assert.True(f.Visible)
+                Assert.Equal("SIN GUARDAR", f.txtComent.Text)
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, AddressOf Inicio.ErrorNoControlado
+        End Try
     End Sub
 
     ''' <summary>FormatGrid asked for column "nombre" of a query that names it "Nombre".</summary>
