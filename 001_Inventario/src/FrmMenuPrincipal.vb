@@ -136,7 +136,15 @@ Public Class FrmMenuPrincipal
     ''' </summary>
     Private Sub Abrir(ByVal frm As Form)
         abrirdoc = False
-        frm.Show()
+        ' A screen that closes itself in Load (the designer when no blank template is wanted) is
+        ' not shown. Mono lists it as open and then fails in Show on the disposed maximized
+        ' window, where .NET returns; disposing it again takes it off the open forms.
+        Try
+            frm.Show()
+        Catch ex As ObjectDisposedException When frm.IsDisposed
+            frm.Dispose()
+            Exit Sub
+        End Try
         frm.Activate()
     End Sub
 

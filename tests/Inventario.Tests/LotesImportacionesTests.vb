@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Inventario
 
 ''' <summary>
@@ -127,6 +128,25 @@ Public Class LotesImportacionesTests
             Assert.Equal("La importación N° 9301 ya está pagada", f.Pagar())
             Assert.Equal(1, FrmImportaciones.Lista(Today, Today, "", "", 2).Select("nimport = 9301 AND numrecepcion = 930006 AND pagado = 1").Length)
         End Using
+    End Sub
+
+    ''' <summary>No to a blank template from the menu leaves no designer open, no error and no template.</summary>
+    <Fact>
+    Public Sub Disenador_sin_plantilla_no_se_abre_si_no_se_quiere_una_en_blanco()
+        SqlEjecutar(StrCon, "DELETE FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")
+        Dim pregunta As String = Nothing
+        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If caja IsNot Nothing Then pregunta = caja.Text : caja.DialogResult = DialogResult.No
+                                   End Sub
+            reloj.Start()
+            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
+            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Traspaso").PerformClick()
+        End Using
+        Assert.Equal("Confirmación", pregunta)
+        Assert.Empty(Application.OpenForms.OfType(Of FrmDiseñadorDocumentos))
+        Assert.Equal(0, CInt(SqlValor(StrCon, "SELECT COUNT(*) FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")))
     End Sub
 
     <Fact>
