@@ -465,10 +465,10 @@ Partial Public Class FrmProveedores
                     unproveedor.faxsuc = txtFaxcte1.Text
                     ' The default contact is written only if the branch save succeeds.
                     If unproveedor.GrabarSucursal Then
+                        unContacto.rutcte = unproveedor.rutcte
                         unContacto.codsuc = 1
                         unContacto.codcon = 1
                         If Not unContacto.Leer Then
-                            unContacto.rutcte = unproveedor.rutcte
                             unContacto.nomcon = txtNomcte.Text
                             unContacto.dircon = txtDircte.Text
                             unContacto.carcon = ""

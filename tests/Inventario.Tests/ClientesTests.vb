@@ -463,4 +463,34 @@ Public Class FormulariosClientesTests
         BorrarRut(Rut)
     End Sub
 
+    ''' <summary>FrmProveedores: two new suppliers saved one after the other each get contact 1 on branch 1.</summary>
+    <Fact>
+    Public Sub Proveedores_nuevos_seguidos_tienen_cada_uno_su_contacto()
+        Dim proveedores = {(98760005, "5"), (98760006, "3")}
+        Dim menu As FrmMenuPrincipal = Global.Inventario.My.MyProject.Forms.FrmMenuPrincipal
+        menu.unRegistro = New Registro(StrCon) ' as Sub Main leaves it; the screen shows the company's name
+        menu.unRegistro.Leer()
+        Using reloj As New Timer With {.Interval = 100}, f As New FrmProveedores
+            ' "Proveedor Grabado" is accepted; Nuevo's question whether to save first is answered No.
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal)
+                                       If caja IsNot Nothing Then caja.DialogResult = If(caja.Text = "Confirmación", DialogResult.No, DialogResult.OK)
+                                   End Sub
+            reloj.Start()
+            f.Show()
+            For Each p In proveedores
+                BorrarRut(p.Item1)
+                f.ButtonItem3.PerformClick()
+                f.txtRutcte.Text = CStr(p.Item1) : f.txtDigcte.Text = p.Item2
+                f.txtNomcte.Text = "PROVEEDOR " & p.Item1 : f.TxtGircte.Text = "FERRETERIA" : f.TxtCiudad.Text = "SANTIAGO"
+                f.CmbComcte.SelectedIndex = 0
+                f.ButtonItem8.PerformClick()
+            Next
+        End Using
+        For Each p In proveedores
+            Assert.Equal("PROVEEDOR " & p.Item1, Ejecutar("SELECT nomcon FROM conContactos WHERE rutcte = @rut AND codsuc = 1 AND codcon = 1", "@rut", p.Item1))
+            BorrarRut(p.Item1)
+        Next
+    End Sub
+
 End Class
