@@ -64,6 +64,9 @@ Public Class FrmFamilias
 
     Protected Overrides Sub Nuevo()
         LimpiarTextos()
+        chkFacturable.Checked = True
+        chkControlstock.Checked = True
+        chkExento.Checked = False
         txtCodfam.ReadOnly = False
         esNuevo = True
         txtCodfam.Focus()

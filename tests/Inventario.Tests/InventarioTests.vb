@@ -184,6 +184,26 @@ Public Class InventarioTests
         Assert.True(f2.FamEnUso())
     End Sub
 
+    ''' <summary>Líneas: a line made with Nuevo after an exempt one is not exempt.</summary>
+    <Fact>
+    Public Sub Linea_nueva_tras_una_exenta_no_es_exenta()
+        Dim lineas() As String = {Codigo("E", 5), Codigo("N", 5)}
+        Using reloj As New Windows.Forms.Timer With {.Interval = 100}, f As New FrmFamilias
+            AddHandler reloj.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(x) x.Modal)?.Close()
+            reloj.Start()
+            f.Show()
+            For Each cod As String In lineas
+                f.BtnNuevo.PerformClick()
+                f.txtCodfam.Text = cod
+                f.txtNomfam.Text = "LINEA " & cod
+                If cod = lineas(0) Then f.chkExento.Checked = True
+                f.BtnGrabar.PerformClick()
+            Next
+        End Using
+        Assert.Equal(1, CInt(Escalar("SELECT exento FROM InvFamilia WHERE codfam = @c", "@c", lineas(0))))
+        Assert.Equal(0, CInt(Escalar("SELECT exento FROM InvFamilia WHERE codfam = @c", "@c", lineas(1))))
+    End Sub
+
     <Fact>
     Public Sub Bodega_se_graba_con_comillas_y_su_uso_se_informa()
         Dim vacia As New Bodega(StrCon)
