@@ -241,8 +241,8 @@ BEGIN
 END
 GO
 
--- Lots and series of an article (ClsLotesSeries): with no document, each received lot that still
--- has a balance, its balance in cantidad; with a document, that document's rows.
+-- Lots and series of an article (ClsLotesSeries): with no document, each received or transferred
+-- lot that still has a balance, its balance in cantidad; with a document, that document's rows.
 CREATE PROCEDURE sp_invLotesSeries
     @codbus VARCHAR(30),
     @coddoc INT = 0,
@@ -253,14 +253,14 @@ BEGIN
     SELECT codbus, CASE WHEN @numinv = 0 THEN saldo ELSE cantidad END AS cantidad, serie, lote, fechaVencimiento, idlinea, numlinDoc
     FROM invLotesSeries
     WHERE codbus = @codbus
-      AND ((@numinv = 0 AND coddoc IN (1, 4) AND saldo > 0) OR (@numinv <> 0 AND coddoc = @coddoc AND numinv = @numinv))
+      AND ((@numinv = 0 AND coddoc IN (1, 3, 4) AND saldo > 0) OR (@numinv <> 0 AND coddoc = @coddoc AND numinv = @numinv))
     ORDER BY fechaVencimiento, idlinea
 END
 GO
 
--- Lots of an article in a count's warehouse: @consaldo 0 each received lot with its balance
--- (cantidad); @consaldo 1 the lots the count's closing took (consumption @numdocconsumo) or added
--- (internal receipt @numdocdevolucion), with the document as text.
+-- Lots of an article in a count's warehouse: @consaldo 0 each received or transferred lot with its
+-- balance (cantidad); @consaldo 1 the lots the count's closing took (consumption @numdocconsumo) or
+-- added (internal receipt @numdocdevolucion), with the document as text.
 CREATE PROCEDURE sp_invCierreTomaLotes_Sel
     @codbus VARCHAR(30),
     @numlindoc INT = 0,
@@ -278,7 +278,7 @@ BEGIN
     WHERE codbus = @codbus
       AND (@codbod = 0 OR codbod = @codbod)
       AND (@numlindoc = 0 OR numlinDoc = @numlindoc)
-      AND ((@consaldo = 0 AND coddoc IN (1, 4) AND saldo > 0)
+      AND ((@consaldo = 0 AND coddoc IN (1, 3, 4) AND saldo > 0)
         OR (@consaldo <> 0 AND ((coddoc = 2 AND numinv = @numdocconsumo) OR (coddoc = 4 AND numinv = @numdocdevolucion))))
     ORDER BY fechaVencimiento, idlinea
 END

@@ -202,7 +202,7 @@ Public Class ClsEncabezado
                     "@numlinorden", CInt(Num(r("numlinorden"))), "@numorden", dref, "@cantidad", cant, "@salcan", saldo,
                     "@preuni", Num(r("preuni")), "@pretot", Math.Round(cant * Num(r("preuni")), 2), "@cantidadalt", Num(r("cantidadalt")),
                     "@lote", Txt(r, "lote"), "@vence", FechaONula(r("fechaVencimiento")), "@glosa", Txt(r, "glosa"), "@login", If(login_id, ""))
-                ClsLotesSeries.Registrar(_con, Doc, Numero, n, bod, CStr(r("codbus")).Trim, cant, Txt(r, "lote"), r("fechaVencimiento"), usadosLote)
+                ClsLotesSeries.Registrar(_con, Doc, Numero, n, bod, CStr(r("codbus")).Trim, cant, Txt(r, "lote"), r("fechaVencimiento"), usadosLote, CInt(Num(boddes)))
             Next
             Dim nuevas As DataTable = detalle.Clone
             For Each r As DataRow In lineas

@@ -96,6 +96,43 @@ Public Class LotesImportacionesTests
         End Using
     End Sub
 
+    ''' <summary>Movimientos Internos moves the lot to the destination, where its consumption asks nothing.</summary>
+    <Fact>
+    Public Sub Lote_traspasado_se_consume_en_la_bodega_de_destino_sin_preguntar()
+        Const origen As Integer = 932, destino As Integer = 933
+        SqlEjecutar(StrCon, "DELETE FROM InvBodega WHERE codbod IN (932, 933)")
+        SqlEjecutar(StrCon, "INSERT INTO InvBodega (codbod, nombod) VALUES (932, 'ORIGEN LOTES'), (933, 'DESTINO LOTES')")
+        SqlEjecutar(StrCon, "DELETE FROM invLotesSeries WHERE codbus = 'LIT-01'")
+        SqlEjecutar(StrCon, "DELETE FROM invEncabezado WHERE (coddoc = 3 AND numinv = 930009) OR (coddoc = 2 AND numinv = 930010)")
+        Documento(1, 930008, origen, New Object() {"LIT-01", 6D, "L-T", "31-12-2031"})
+        Dim preguntas As Integer = 0
+        Using reloj As New Timer With {.Interval = 100}, traspaso As New FrmTraspaso, consumo As New FrmConsumo
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If TypeOf caja Is FrmLoteNoExiste Then preguntas += 1
+                                       caja?.Close()
+                                   End Sub
+            reloj.Start()
+            For Each f As FrmDocumentoInventario In New FrmDocumentoInventario() {traspaso, consumo}
+                f.Show()
+                f.txtNuminv.Text = If(f Is traspaso, "930009", "930010")
+                f.CmbCodbod.SelectedValue = If(f Is traspaso, origen, destino)
+                f.CmbBoddes.SelectedValue = destino
+                Dim t = CType(f.dgvDetalle.DataSource, DataTable)
+                t.Rows.Add(Nothing, "LIT-01", Nothing, Nothing, If(f Is traspaso, 6D, 4D), 1000D)
+                If f Is consumo Then
+                    t.Rows(0)("lote") = "L-T"
+                    GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                        .Invoke(f.dgvDetalle, {New DataGridViewCellEventArgs(f.dgvDetalle.Columns("lote").Index, 0)})
+                End If
+                f.btnGrabar.PerformClick()
+            Next
+        End Using
+        Assert.Equal(0, preguntas)
+        Assert.Equal(0D, CDec(SqlValor(StrCon, "SELECT SUM(saldo) FROM invLotesSeries WHERE codbus = 'LIT-01' AND codbod = @b AND lote = 'L-T'", "@b", origen)))
+        Assert.Equal(2D, CDec(SqlValor(StrCon, "SELECT SUM(saldo) FROM invLotesSeries WHERE codbus = 'LIT-01' AND codbod = @b AND lote = 'L-T'", "@b", destino)))
+    End Sub
+
     <Fact>
     Public Sub Importacion_se_crea_se_busca_se_asocia_a_orden_y_recepcion_y_se_paga()
         For Each t As String In {"invImportEnc", "invImportDet", "InvImportAnexos"}
