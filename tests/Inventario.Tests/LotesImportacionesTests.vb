@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Inventario
 
 ''' <summary>
@@ -95,6 +96,43 @@ Public Class LotesImportacionesTests
         End Using
     End Sub
 
+    ''' <summary>Movimientos Internos moves the lot to the destination, where its consumption asks nothing.</summary>
+    <Fact>
+    Public Sub Lote_traspasado_se_consume_en_la_bodega_de_destino_sin_preguntar()
+        Const origen As Integer = 932, destino As Integer = 933
+        SqlEjecutar(StrCon, "DELETE FROM InvBodega WHERE codbod IN (932, 933)")
+        SqlEjecutar(StrCon, "INSERT INTO InvBodega (codbod, nombod) VALUES (932, 'ORIGEN LOTES'), (933, 'DESTINO LOTES')")
+        SqlEjecutar(StrCon, "DELETE FROM invLotesSeries WHERE codbus = 'LIT-01'")
+        SqlEjecutar(StrCon, "DELETE FROM invEncabezado WHERE (coddoc = 3 AND numinv = 930009) OR (coddoc = 2 AND numinv = 930010)")
+        Documento(1, 930008, origen, New Object() {"LIT-01", 6D, "L-T", "31-12-2031"})
+        Dim preguntas As Integer = 0
+        Using reloj As New Timer With {.Interval = 100}, traspaso As New FrmTraspaso, consumo As New FrmConsumo
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If TypeOf caja Is FrmLoteNoExiste Then preguntas += 1
+                                       caja?.Close()
+                                   End Sub
+            reloj.Start()
+            For Each f As FrmDocumentoInventario In New FrmDocumentoInventario() {traspaso, consumo}
+                f.Show()
+                f.txtNuminv.Text = If(f Is traspaso, "930009", "930010")
+                f.CmbCodbod.SelectedValue = If(f Is traspaso, origen, destino)
+                f.CmbBoddes.SelectedValue = destino
+                Dim t = CType(f.dgvDetalle.DataSource, DataTable)
+                t.Rows.Add(Nothing, "LIT-01", Nothing, Nothing, If(f Is traspaso, 6D, 4D), 1000D)
+                If f Is consumo Then
+                    t.Rows(0)("lote") = "L-T"
+                    GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                        .Invoke(f.dgvDetalle, {New DataGridViewCellEventArgs(f.dgvDetalle.Columns("lote").Index, 0)})
+                End If
+                f.btnGrabar.PerformClick()
+            Next
+        End Using
+        Assert.Equal(0, preguntas)
+        Assert.Equal(0D, CDec(SqlValor(StrCon, "SELECT SUM(saldo) FROM invLotesSeries WHERE codbus = 'LIT-01' AND codbod = @b AND lote = 'L-T'", "@b", origen)))
+        Assert.Equal(2D, CDec(SqlValor(StrCon, "SELECT SUM(saldo) FROM invLotesSeries WHERE codbus = 'LIT-01' AND codbod = @b AND lote = 'L-T'", "@b", destino)))
+    End Sub
+
     <Fact>
     Public Sub Importacion_se_crea_se_busca_se_asocia_a_orden_y_recepcion_y_se_paga()
         For Each t As String In {"invImportEnc", "invImportDet", "InvImportAnexos"}
@@ -127,6 +165,25 @@ Public Class LotesImportacionesTests
             Assert.Equal("La importación N° 9301 ya está pagada", f.Pagar())
             Assert.Equal(1, FrmImportaciones.Lista(Today, Today, "", "", 2).Select("nimport = 9301 AND numrecepcion = 930006 AND pagado = 1").Length)
         End Using
+    End Sub
+
+    ''' <summary>No to a blank template from the menu leaves no designer open, no error and no template.</summary>
+    <Fact>
+    Public Sub Disenador_sin_plantilla_no_se_abre_si_no_se_quiere_una_en_blanco()
+        SqlEjecutar(StrCon, "DELETE FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")
+        Dim pregunta As String = Nothing
+        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If caja IsNot Nothing Then pregunta = caja.Text : caja.DialogResult = DialogResult.No
+                                   End Sub
+            reloj.Start()
+            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
+            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Traspaso").PerformClick()
+        End Using
+        Assert.Equal("Confirmación", pregunta)
+        Assert.Empty(Application.OpenForms.OfType(Of FrmDiseñadorDocumentos))
+        Assert.Equal(0, CInt(SqlValor(StrCon, "SELECT COUNT(*) FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")))
     End Sub
 
     <Fact>
