@@ -11,6 +11,8 @@ Public Class FrmDocumentoInventario
     Private existe As Boolean
     ''' <summary>Set by the omit box of FrmLoteNoExiste: no more missing-lot questions in this document.</summary>
     Private omitirLote As Boolean
+    ''' <summary>Price each order line was given by PrecioLista; a line whose price differs from it was typed.</summary>
+    Private ReadOnly propuestos As New Dictionary(Of DataRow, Decimal)
 
     Friend WithEvents txtNuminv As TextBox
     Friend dtpFecDoc, dtpFecVen As DateTimePicker
@@ -253,6 +255,7 @@ Public Class FrmDocumentoInventario
     Private Sub dgvDetalle_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellEndEdit
         Dim r As DataRow = CType(dgvDetalle.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
         If dgvDetalle.Columns(e.ColumnIndex).Name = "codbus" Then DatosArticulo(r, r("codbus").ToString.Trim)
+        If dgvDetalle.Columns(e.ColumnIndex).Name = "cantidad" Then PrecioLista(r)
         If dgvDetalle.Columns(e.ColumnIndex).Name = "lote" Then RevisaLote(r)
         BeginInvoke(New MethodInvoker(AddressOf TotalesdedeLookup))
     End Sub
@@ -288,8 +291,26 @@ Public Class FrmDocumentoInventario
         If IsDBNull(r("preuni")) Then r("preuni") = 0
         If IsDBNull(r("codbod")) Then r("codbod") = Valor(CmbCodbod)
         If IsDBNull(r("fecent")) Then r("fecent") = dtpFecVen.Value.ToShortDateString
+        PrecioLista(r)
         Return True
     End Function
+
+    ''' <summary>
+    ''' Price of a purchase order line: the supplier's purchase list (codlisp) for the line's quantity
+    ''' (TraerPrecioRango), else, with no list or no price in it, the last receipt's price
+    ''' (TraerPrecioUltimaCompra). A price typed, or taken from an offer or a reference, stays: only a
+    ''' price of zero or the one proposed before is replaced.
+    ''' </summary>
+    Private Sub PrecioLista(r As DataRow)
+        If coddoc <> 6 OrElse Txt(r, "codbus") = "" Then Exit Sub
+        If Num(r("preuni")) <> 0 AndAlso Not (propuestos.ContainsKey(r) AndAlso propuestos(r) = Num(r("preuni"))) Then Exit Sub
+        Dim lp As New ClsListaPrecio(StrCon) With {.CodBus = Txt(r, "codbus"), .cantidad = Num(r("cantidad")), .codigo = "0"}
+        Dim prov As New Clientes(StrCon) With {.rutcte = CStr(CLng(Num(txtRutcte.Text)))}
+        If Num(txtRutcte.Text) > 0 AndAlso prov.Leer() Then lp.codigo = CStr(prov.codlisp)
+        If Not (CInt(lp.codigo) > 0 AndAlso lp.TraerPrecioRango() AndAlso Num(lp.PreLis) <> 0) Then lp.TraerPrecioUltimaCompra()
+        r("preuni") = Num(lp.PreLis)
+        propuestos(r) = Num(lp.PreLis)
+    End Sub
 
     Private Sub btnNuevo_Click(sender As Object, e As EventArgs) Handles btnNuevo.Click
         Limpiar()

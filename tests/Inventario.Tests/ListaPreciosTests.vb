@@ -5,8 +5,9 @@ Imports Inventario
 Imports Stimulsoft.Report.Components
 
 ''' <summary>
-''' Price lists by range (FrmListaPrecios, report 004), the article's critical stock and alternative
-''' code, the usage counts of warehouses and units, and the subline's line and accounts.
+''' Price lists by range (FrmListaPrecios, report 004) and the line prices they give to purchase
+''' orders, the article's critical stock and alternative code, the usage counts of warehouses and
+''' units, and the subline's line and accounts.
 ''' </summary>
 Public Class ListaPreciosTests
 
@@ -110,6 +111,45 @@ Public Class ListaPreciosTests
         lp.ActualizaPrecio()
         Assert.Equal(2500.5D, CDec(Sql("SELECT Valor1 FROM invListaDetalleRango WHERE codlis = @l AND codbus = @c", "@l", CInt(lp.codigo), "@c", lp.CodBus)))
         Assert.Null(Sql("SELECT prelis FROM VenListaDetalle WHERE codlis = @l AND codbus = @c", "@l", CInt(lp.codigo), "@c", lp.CodBus))
+    End Sub
+
+    ''' <summary>
+    ''' An order line takes its supplier's range list price for its quantity (5 at 1000, 12 at 900)
+    ''' and keeps a typed price; an article outside the list takes its last receipt's price.
+    ''' </summary>
+    <Fact>
+    Public Sub Orden_de_compra_toma_la_lista_del_proveedor_o_la_ultima_compra()
+        Dim lp As ClsListaPrecio = Lista()
+        Dim a As String = Articulo(), b As String = Articulo(), rut As Integer = Numero()
+        lp.CodBus = a : lp.Rf1 = 1 : lp.Valor1 = 1000 : lp.Rf2 = 10 : lp.Valor2 = 900
+        lp.Grabar_Detalle_Rango()
+        Sql("INSERT INTO conCtacte (rutcte, digcte, nomcte, tipo, status, codlisp) VALUES (@r, '1', 'PROVEEDOR LISTA', 2, 0, @l)", "@r", rut, "@l", CInt(lp.codigo))
+        Dim recepcion As New ClsEncabezado(StrCon) With {.coddoc = "1", .numinv = CStr(Numero()), .fecdoc = Today.ToShortDateString, .codbod = "1", .rutcte = CStr(rut)}
+        Dim t As DataTable = ClsEncabezado.TablaDetalle()
+        t.Rows.Add(t.NewRow)
+        t.Rows(0)("codbus") = b : t.Rows(0)("cantidad") = 3D : t.Rows(0)("preuni") = 750D
+        Assert.True(recepcion.Grabar(t))
+        Using f As New FrmOrdendeCompra
+            f.Show()
+            f.txtRutcte.Text = rut.ToString
+            For Each c As String In {a, a, b}
+                AlAbrir(Function(x) TypeOf x Is AyuConsultaArticulos, Sub(x)
+                                                                          codigobus = c
+                                                                          x.Close()
+                                                                      End Sub)
+                f.btnAgregar.PerformClick()
+            Next
+            Dim edita = Sub(fila As Integer, col As String, v As Decimal)
+                            f.dgvDetalle.Rows(fila).Cells(col).Value = v
+                            GetType(DataGridView).GetMethod("OnCellEndEdit", BindingFlags.Instance Or BindingFlags.NonPublic).
+                                Invoke(f.dgvDetalle, {New DataGridViewCellEventArgs(f.dgvDetalle.Columns(col).Index, fila)})
+                        End Sub
+            edita(0, "cantidad", 5) : edita(1, "cantidad", 12)
+            Dim det As DataTable = CType(f.dgvDetalle.DataSource, DataTable)
+            Assert.Equal({1000D, 900D, 750D}, det.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("preuni"))))
+            edita(0, "preuni", 950) : edita(0, "cantidad", 20)
+            Assert.Equal(950D, CDec(det.Rows(0)("preuni")))
+        End Using
     End Sub
 
     ''' <summary>
