@@ -635,6 +635,9 @@ BEGIN
         UPDATE VenListaEncabezado SET nomlis = @nomlis, fecini = @fecini, fecfin = @fecfin, tipo = @tipo WHERE codlis = @codlis
     ELSE
         INSERT INTO VenListaEncabezado (codlis, nomlis, fecini, fecfin, tipo) VALUES (@codlis, @nomlis, @fecini, @fecfin, @tipo)
+    -- Kept in InvListaEncabezado as well, with the range lists, where ClsListaPrecio.Folio finds the last code.
+    DELETE InvListaEncabezado WHERE codlis = @codlis
+    INSERT INTO InvListaEncabezado (codlis, nomlis, fecini, fecfin, fecing, fecmod) VALUES (@codlis, @nomlis, @fecini, @fecfin, GETDATE(), GETDATE())
 END
 GO
 

@@ -354,11 +354,11 @@ Public Class FrmDocumentos
 
     ''' <summary>
     ''' Fills the line from InvArticulos: name, unit, exempt flag, additional tax and the price of the
-    ''' chosen list (the article price when the list has none). False when the code is unknown.
+    ''' chosen list (TraerPrecio; the article price when the list has none). False when the code is unknown.
     ''' </summary>
     Public Function DatosArticulo(r As DataRow, codbus As String) As Boolean
-        Dim t As DataTable = SqlTabla(StrCon, "SELECT a.codbus, a.nomart, a.exento, a.precio, a.imp_adi, u.abruni, l.prelis FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni LEFT JOIN VenListaDetalle l ON l.codbus = a.codbus AND l.codlis = @codlis WHERE a.codbus = @codbus OR a.codalt = @codbus",
-            "@codbus", codbus, "@codlis", CInt(Num(CmbCodlis.SelectedValue)))
+        Dim t As DataTable = SqlTabla(StrCon, "SELECT a.codbus, a.nomart, a.exento, a.precio, a.imp_adi, u.abruni FROM InvArticulos a LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE a.codbus = @codbus OR a.codalt = @codbus",
+            "@codbus", codbus)
         If t.Rows.Count = 0 Then
             Alerta_Msgbox("Artículo " & codbus & " no existe", "Alerta")
             r("nomart") = "" : Return False
@@ -367,7 +367,10 @@ Public Class FrmDocumentos
         r("codbus") = a("codbus") : r("nomart") = Txt(a, "nomart") : r("abruni") = a("abruni")
         r("exento") = CInt(Num(a("exento"))) : r("tip_impadi") = CInt(Num(a("imp_adi")))
         If Num(r("cantidad")) = 0 Then r("cantidad") = 1
-        If Num(r("preuni")) = 0 Then r("preuni") = If(IsDBNull(a("prelis")), Num(a("precio")), Num(a("prelis")))
+        If Num(r("preuni")) = 0 Then
+            Dim lp As New ClsListaPrecio(StrCon) With {.codigo = CStr(CInt(Num(CmbCodlis.SelectedValue))), .CodBus = Txt(a, "codbus")}
+            r("preuni") = If(lp.TraerPrecio() AndAlso Num(lp.PreLis) <> 0, Num(lp.PreLis), Num(a("precio")))
+        End If
         Return True
     End Function
 

@@ -1,18 +1,22 @@
 ''' <summary>
-''' Price lists by quantity range (InvListaEncabezadoRango / invListaDetalleRango) over the class
-''' ClsListaPrecio: each article of a list has up to seven ranges, "from quantity" Rf1..Rf7 with
-''' its price Valor1..Valor7. Nuevo asks for the code in FrmNumeroListaPrecio (the next folio
-''' proposed), Buscar through ayuListaPrecio, Grabar writes the header (Grabar_Rango) and every line
-''' (Grabar_Detalle_Rango), then LimpiaLista drops the lines left at zero. Cargar Artículos adds every
-''' article with zeros; Agregar Artículo sets an article's price in one list or in all of them
-''' (Frm_AgregaListaPrecio, ActualizaPrecio); Reajustar raises every price by a percentage or an
-''' amount (FrmReajusteLista). Imprimir is report 004 (Informe 25).
+''' Price lists over the class ClsListaPrecio, of two kinds (Tipo). By quantity range
+''' (InvListaEncabezadoRango / invListaDetalleRango): each article of a list has up to seven ranges,
+''' "from quantity" Rf1..Rf7 with its price Valor1..Valor7. Simple (VenListaEncabezado /
+''' VenListaDetalle, the lists a sales document offers): one price per article, kept in Valor1.
+''' Nuevo asks for the code in FrmNumeroListaPrecio (the next folio proposed, a code no list of
+''' either kind holds), Buscar through ayuListaPrecio (Tag 1 when Tipo is simple: it lists every
+''' list), and the list read shows in its own kind. Grabar writes the header (Grabar_Rango / Grabar) and every line
+''' (Grabar_Detalle_Rango / Grabar_Detalle), then drops the lines left at zero (LimpiaLista in a range
+''' list). Cargar Artículos adds every article with zeros; Agregar Artículo sets an article's price in
+''' one list or in all of them (Frm_AgregaListaPrecio, ActualizaPrecio); Reajustar raises every price
+''' by a percentage or an amount (FrmReajusteLista). Imprimir is report 004 (Informe 25).
 ''' </summary>
 Public Class FrmListaPrecios
     Inherits FrmMaestroBase
 
     Friend txtCodlis, txtNomlis As TextBox
     Friend dtpFecini, dtpFecfin As DateTimePicker
+    Friend WithEvents CmbTipo As ComboBox
     Friend WithEvents dgvLista As DataGridView
     Friend WithEvents BtnCargar, BtnAgregar, BtnReajustar As Button
 
@@ -22,13 +26,16 @@ Public Class FrmListaPrecios
 
     Private Sub InitializeComponent()
         Me.Name = "FrmListaPrecios"
-        Me.Text = "Listas de Precios por Rango"
+        Me.Text = "Listas de Precios"
         txtCodlis = Texto("txtCodlis", 80)
         txtCodlis.ReadOnly = True
         txtNomlis = Texto("txtNomlis", 300, 100)
         dtpFecini = New DateTimePicker With {.Name = "dtpFecini", .Width = 110, .Format = DateTimePickerFormat.Short}
         dtpFecfin = New DateTimePicker With {.Name = "dtpFecfin", .Width = 110, .Format = DateTimePickerFormat.Short}
+        CmbTipo = New ComboBox With {.Name = "CmbTipo", .Width = 120, .DropDownStyle = ComboBoxStyle.DropDownList}
+        CmbTipo.Items.AddRange({"POR RANGO", "SIMPLE"})
         Fila("Código", txtCodlis)
+        Fila("Tipo", CmbTipo)
         Fila("Nombre", txtNomlis)
         Fila("Vigencia desde / hasta", dtpFecini, dtpFecfin)
         BtnCargar = New Button With {.Name = "BtnCargar", .Text = "Cargar Artículos", .Size = New Size(120, 25)}
@@ -46,6 +53,23 @@ Public Class FrmListaPrecios
         Next
         Bloque(dgvLista)
         Ajustar()
+        CmbTipo.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>True when the list shown is a simple one (one price per article).</summary>
+    Private ReadOnly Property Simple As Boolean
+        Get
+            Return CmbTipo.SelectedIndex = 1
+        End Get
+    End Property
+
+    ''' <summary>A simple list shows only the first price, as "Precio".</summary>
+    Private Sub CmbTipo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbTipo.SelectedIndexChanged
+        For i As Integer = 1 To 7
+            dgvLista.Columns("Rf" & i).Visible = Not Simple
+            dgvLista.Columns("Valor" & i).Visible = Not Simple OrElse i = 1
+        Next
+        dgvLista.Columns("Valor1").HeaderText = If(Simple, "Precio", "Precio 1")
     End Sub
 
     Private Sub Columna(nombre As String, titulo As String, ancho As Integer, formato As String)
@@ -61,6 +85,7 @@ Public Class FrmListaPrecios
 
     Private Sub Limpiar()
         esNuevo = True
+        CmbTipo.Enabled = True
         LimpiarTextos()
         dtpFecini.Value = Date.Today
         dtpFecfin.Value = New Date(Date.Today.Year, 12, 31)
@@ -117,7 +142,7 @@ Public Class FrmListaPrecios
         End Using
         Dim listas As New List(Of Integer)
         If lista = 0 Then
-            For Each r As DataRow In Tabla("SELECT codlis FROM InvListaEncabezadoRango").Rows
+            For Each r As DataRow In Tabla("SELECT codlis FROM InvListaEncabezado").Rows
                 listas.Add(CInt(r("codlis")))
             Next
         Else
@@ -179,17 +204,37 @@ Public Class FrmListaPrecios
         txtNomlis.Focus()
     End Sub
 
-    ''' <summary>Reads the list with this code, header and lines; False when it does not exist.</summary>
+    ''' <summary>
+    ''' Reads the list with this code, header and lines, in its kind (a range list, else a simple
+    ''' one); False when it does not exist.
+    ''' </summary>
     Public Function Cargar(codigo As String) As Boolean
         Dim lp As New ClsListaPrecio(StrCon)
         lp.codigo = codigo.Trim
-        If Not IsNumeric(lp.codigo) OrElse Not lp.Leer_Encabezado_Rango() Then Return False
+        If Not IsNumeric(lp.codigo) Then Return False
+        Dim cab As DataTable = Nothing
+        If Not lp.Leer_Encabezado_Rango() Then
+            cab = Tabla("SELECT nomlis, fecini, fecfin FROM VenListaEncabezado WHERE codlis = @codlis", "@codlis", CInt(lp.codigo))
+            If cab.Rows.Count = 0 Then Return False
+            lp.Nombre = cab.Rows(0)("nomlis").ToString.Trim
+            If IsDate(cab.Rows(0)("fecini")) Then lp.F_Inicio = CDate(cab.Rows(0)("fecini"))
+            If IsDate(cab.Rows(0)("fecfin")) Then lp.F_Termino = CDate(cab.Rows(0)("fecfin"))
+        End If
         Limpiar()
         esNuevo = False
+        CmbTipo.SelectedIndex = If(cab Is Nothing, 0, 1)
+        CmbTipo.Enabled = False
         txtCodlis.Text = lp.codigo
         txtNomlis.Text = lp.Nombre
         If lp.F_Inicio.Year > 1900 Then dtpFecini.Value = lp.F_Inicio
         If lp.F_Termino.Year > 1900 Then dtpFecfin.Value = lp.F_Termino
+        If cab IsNot Nothing Then
+            For Each r As DataRow In Tabla("SELECT codbus FROM VenListaDetalle WHERE codlis = @codlis ORDER BY codbus", "@codlis", CInt(lp.codigo)).Rows
+                lp.CodBus = r("codbus").ToString.Trim
+                If lp.Leer_Detalle() Then Linea(lp.CodBus).Cells("Valor1").Value = Numero(lp.PreLis)
+            Next
+            Return True
+        End If
         Dim t As DataTable = Tabla("SELECT d.*, a.nomart FROM invListaDetalleRango d LEFT JOIN InvArticulos a ON a.codbus = d.codbus" &
                                    " WHERE d.codlis = @codlis ORDER BY d.codbus", "@codlis", CInt(lp.codigo))
         For Each r As DataRow In t.Rows
@@ -205,6 +250,7 @@ Public Class FrmListaPrecios
     Protected Overrides Sub Buscar()
         codigolis = ""
         Using f As New ayuListaPrecio
+            If Simple Then f.Tag = 1
             f.ShowDialog(Me)
         End Using
         If codigolis IsNot Nothing AndAlso codigolis.Trim <> "" Then Cargar(codigolis)
@@ -226,6 +272,17 @@ Public Class FrmListaPrecios
         lp.Nombre = txtNomlis.Text.Trim.ToUpper
         lp.F_Inicio = dtpFecini.Value.Date
         lp.F_Termino = dtpFecfin.Value.Date
+        If Simple Then
+            lp.Grabar()
+            For Each r As DataGridViewRow In dgvLista.Rows
+                lp.CodBus = CStr(r.Cells("codbus").Value)
+                lp.PreLis = Dec(r.Cells("Valor1").Value).ToString(Globalization.CultureInfo.InvariantCulture)
+                lp.Grabar_Detalle()
+            Next
+            Ejecutar("DELETE FROM VenListaDetalle WHERE codlis = @codlis AND prelis = 0", "@codlis", CInt(lp.codigo))
+            Cargar(lp.codigo)
+            Return ""
+        End If
         lp.Grabar_Rango()
         For Each r As DataGridViewRow In dgvLista.Rows
             lp.CodBus = CStr(r.Cells("codbus").Value)

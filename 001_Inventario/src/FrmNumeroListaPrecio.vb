@@ -23,7 +23,8 @@ Public Class FrmNumeroListaPrecio
         Dim numero As Integer
         If Integer.TryParse(Txt_Codigo.Text, numero) AndAlso numero > 0 Then
             ListaPrecio.codigo = Txt_Codigo.Text
-            If ListaPrecio.Leer_Encabezado_Rango Then
+            ' A code is in use when a list of either kind holds it: by ranges or simple.
+            If ListaPrecio.Leer_Encabezado_Rango OrElse SqlValor(StrCon, "SELECT codlis FROM VenListaEncabezado WHERE codlis = @codlis", "@codlis", numero) IsNot Nothing Then
                 ' The form is TopMost; it steps down so the alert is not hidden behind it.
                 TopMost = False
                 Alerta_Msgbox("Codigo se encuentra en Uso", "Alerta")

@@ -5,9 +5,9 @@ Imports Inventario
 Imports Stimulsoft.Report.Components
 
 ''' <summary>
-''' Price lists by range (FrmListaPrecios, report 004) and the line prices they give to purchase
-''' orders, the article's critical stock and alternative code, the usage counts of warehouses and
-''' units, and the subline's line and accounts.
+''' Price lists by range and simple ones (FrmListaPrecios, report 004) and the line prices they give
+''' to purchase orders and sales documents, the article's critical stock and alternative code, the
+''' usage counts of warehouses and units, and the subline's line and accounts.
 ''' </summary>
 Public Class ListaPreciosTests
 
@@ -149,6 +149,55 @@ Public Class ListaPreciosTests
             Assert.Equal({1000D, 900D, 750D}, det.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("preuni"))))
             edita(0, "preuni", 950) : edita(0, "cantidad", 20)
             Assert.Equal(950D, CDec(det.Rows(0)("preuni")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A simple list is created, filled and reopened in Listas de Precios; its code is then in use
+    ''' and the next one is proposed. Chosen on a sales document, it prices both lines.
+    ''' </summary>
+    <Fact>
+    Public Sub Lista_simple_se_crea_se_reabre_y_da_el_precio_de_la_venta()
+        Dim a As String = Articulo(), b As String = Articulo(), codlis As Integer
+        Dim propuesto As String = "", rechazado As String = ""
+        Using f As New FrmListaPrecios
+            f.Show()
+            f.CmbTipo.SelectedIndex = 1
+            AlAbrir(Function(x) TypeOf x Is FrmNumeroListaPrecio, Sub(x) CType(x, FrmNumeroListaPrecio).BtnAceptar.PerformClick())
+            f.BtnNuevo.PerformClick()
+            codlis = CInt(f.txtCodlis.Text)
+            f.txtNomlis.Text = "Publico"
+            f.Linea(a).Cells("Valor1").Value = 1500D
+            f.Linea(b).Cells("Valor1").Value = 2500D
+            Assert.Equal("", f.GrabarLista())
+            Assert.True(f.Cargar(codlis.ToString))
+            Assert.False(f.CmbTipo.Enabled)
+            Assert.Equal("PUBLICO", f.txtNomlis.Text)
+            Assert.Equal(2, f.dgvLista.Rows.Count)
+            Assert.Equal(2500D, CDec(f.Linea(b).Cells("Valor1").Value))
+            AlAbrir(Function(x) TypeOf x Is FrmNumeroListaPrecio,
+                    Sub(x)
+                        Dim n = CType(x, FrmNumeroListaPrecio)
+                        propuesto = n.Txt_Codigo.Text
+                        n.Txt_Codigo.Text = codlis.ToString
+                        AlAbrir(AddressOf Alerta, Sub(m) m.Close())
+                        n.BtnAceptar.PerformClick()
+                        rechazado = n.Txt_Codigo.Text
+                        n.Button2.PerformClick()
+                    End Sub)
+            f.BtnNuevo.PerformClick()
+        End Using
+        Assert.Equal((codlis + 1).ToString, propuesto)
+        Assert.Equal("0", rechazado)
+        Using d As New FrmDocumentos
+            d.Show()
+            d.CmbCodlis.SelectedValue = codlis
+            For Each c As String In {a, b}
+                Dim r As DataRow = d.Detalle.NewRow
+                Assert.True(d.DatosArticulo(r, c))
+                d.Detalle.Rows.Add(r)
+            Next
+            Assert.Equal({1500D, 2500D}, d.Detalle.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("preuni"))))
         End Using
     End Sub
 
