@@ -14,8 +14,8 @@ Public Class FrmImportaciones
 
     Friend WithEvents txtNimport, txtRut As TextBox
     Friend txtDin, txtParidad, txtTransporte, txtPtoEmbarque, txtPtoDestino, txtGlosa, txtArchivo, txtOC, txtRecepcion, txtComentarioPago As TextBox
-    Friend dtpFemision, dtpEntrega As DateTimePicker
-    Friend CmbMoneda, CmbCpago As ComboBox
+    Friend WithEvents dtpFemision, dtpEntrega As DateTimePicker
+    Friend WithEvents CmbMoneda, CmbCpago As ComboBox
     Friend lblNomcte, lblEstado As Label
     Friend WithEvents dgvDetalle, dgvAnexos As DataGridView
     Friend WithEvents btnNuevo, btnGrabar, btnBuscar, btnAgregar, btnAnexo, btnQuitar, btnOrden, btnRecepcion, btnPagar, btnSalir As Button
@@ -158,6 +158,17 @@ Public Class FrmImportaciones
 
     Private Sub txtRut_Leave(sender As Object, e As EventArgs) Handles txtRut.Leave
         lblNomcte.Text = NombreProveedor()
+    End Sub
+
+    ''' <summary>
+    ''' Proposes the rate (paridad) of the import's currency on its issue date, as Ventas > Monedas
+    ''' keeps it (ClsMonedasVentas.LeerParidad); 1 when that day has none.
+    ''' </summary>
+    Private Sub ProponeParidad(sender As Object, e As EventArgs) Handles CmbMoneda.SelectedIndexChanged, dtpFemision.ValueChanged
+        Dim codmon As Integer = CInt(Num(CmbMoneda.SelectedValue))
+        Dim fecha As Date = dtpFemision.Value.Date
+        Dim mon As New ClsMonedasVentas(StrCon) With {.codmon = codmon.ToString, .fecpar = fecha.ToShortDateString}
+        txtParidad.Text = If(codmon > 0 AndAlso mon.LeerParidad(codmon, fecha) AndAlso Num(mon.monpar) > 0, Num(mon.monpar).ToString("0.####"), "1")
     End Sub
 
     Private Sub txtNimport_KeyDown(sender As Object, e As KeyEventArgs) Handles txtNimport.KeyDown

@@ -2,7 +2,8 @@ Imports Inventario
 
 ''' <summary>
 ''' Requests of an article in Generar OC, a receipt loaded from its order, lots from receipt to
-''' count closing, an import from creation to payment, and designers opened one after another.
+''' count closing, an import from creation to payment and the rate it proposes, and designers opened
+''' one after another.
 ''' </summary>
 Public Class LotesImportacionesTests
 
@@ -126,6 +127,23 @@ Public Class LotesImportacionesTests
             Assert.Equal("", f.Pagar())
             Assert.Equal("La importación N° 9301 ya está pagada", f.Pagar())
             Assert.Equal(1, FrmImportaciones.Lista(Today, Today, "", "", 2).Select("nimport = 9301 AND numrecepcion = 930006 AND pagado = 1").Length)
+        End Using
+    End Sub
+
+    ''' <summary>An import proposes the rate Ventas &gt; Monedas keeps for its currency on its issue date.</summary>
+    <Fact>
+    Public Sub Importacion_propone_la_paridad_de_su_moneda_en_su_fecha()
+        SqlEjecutar(StrCon, "DELETE FROM ConMonedas WHERE codmon = 93; DELETE FROM venParidades WHERE codmon = 93")
+        SqlEjecutar(StrCon, "INSERT INTO ConMonedas (codmon, nommon, sigmon, mandec) VALUES (93, 'DOLAR IMPORTACION', 'US$', 2)")
+        SqlEjecutar(StrCon, "INSERT INTO venParidades (codmon, [año], dia, mes03) VALUES (93, 2024, 5, 950.25)")
+        Using f As New FrmImportaciones
+            f.Show()
+            f.btnNuevo.PerformClick()
+            f.CmbMoneda.SelectedValue = 93
+            f.dtpFemision.Value = New Date(2024, 3, 5)
+            Assert.Equal("950,25", f.txtParidad.Text)
+            f.dtpFemision.Value = New Date(2024, 3, 6)
+            Assert.Equal("1", f.txtParidad.Text)
         End Using
     End Sub
 
