@@ -5,8 +5,9 @@ Imports Inventario
 Imports Stimulsoft.Report.Components
 
 ''' <summary>
-''' Price lists by range (FrmListaPrecios, report 004), the article's critical stock and alternative
-''' code, the usage counts of warehouses and units, and the subline's line and accounts.
+''' Price lists by range and simple ones (FrmListaPrecios, report 004) and the line prices they give
+''' to purchase orders and sales documents, the article's critical stock and alternative code, the
+''' usage counts of warehouses and units, and the subline's line and accounts.
 ''' </summary>
 Public Class ListaPreciosTests
 
@@ -110,6 +111,94 @@ Public Class ListaPreciosTests
         lp.ActualizaPrecio()
         Assert.Equal(2500.5D, CDec(Sql("SELECT Valor1 FROM invListaDetalleRango WHERE codlis = @l AND codbus = @c", "@l", CInt(lp.codigo), "@c", lp.CodBus)))
         Assert.Null(Sql("SELECT prelis FROM VenListaDetalle WHERE codlis = @l AND codbus = @c", "@l", CInt(lp.codigo), "@c", lp.CodBus))
+    End Sub
+
+    ''' <summary>
+    ''' An order line takes its supplier's range list price for its quantity (5 at 1000, 12 at 900)
+    ''' and keeps a typed price; an article outside the list takes its last receipt's price.
+    ''' </summary>
+    <Fact>
+    Public Sub Orden_de_compra_toma_la_lista_del_proveedor_o_la_ultima_compra()
+        Dim lp As ClsListaPrecio = Lista()
+        Dim a As String = Articulo(), b As String = Articulo(), rut As Integer = Numero()
+        lp.CodBus = a : lp.Rf1 = 1 : lp.Valor1 = 1000 : lp.Rf2 = 10 : lp.Valor2 = 900
+        lp.Grabar_Detalle_Rango()
+        Sql("INSERT INTO conCtacte (rutcte, digcte, nomcte, tipo, status, codlisp) VALUES (@r, '1', 'PROVEEDOR LISTA', 2, 0, @l)", "@r", rut, "@l", CInt(lp.codigo))
+        Dim recepcion As New ClsEncabezado(StrCon) With {.coddoc = "1", .numinv = CStr(Numero()), .fecdoc = Today.ToShortDateString, .codbod = "1", .rutcte = CStr(rut)}
+        Dim t As DataTable = ClsEncabezado.TablaDetalle()
+        t.Rows.Add(t.NewRow)
+        t.Rows(0)("codbus") = b : t.Rows(0)("cantidad") = 3D : t.Rows(0)("preuni") = 750D
+        Assert.True(recepcion.Grabar(t))
+        Using f As New FrmOrdendeCompra
+            f.Show()
+            f.txtRutcte.Text = rut.ToString
+            For Each c As String In {a, a, b}
+                AlAbrir(Function(x) TypeOf x Is AyuConsultaArticulos, Sub(x)
+                                                                          codigobus = c
+                                                                          x.Close()
+                                                                      End Sub)
+                f.btnAgregar.PerformClick()
+            Next
+            Dim edita = Sub(fila As Integer, col As String, v As Decimal)
+                            f.dgvDetalle.Rows(fila).Cells(col).Value = v
+                            GetType(DataGridView).GetMethod("OnCellEndEdit", BindingFlags.Instance Or BindingFlags.NonPublic).
+                                Invoke(f.dgvDetalle, {New DataGridViewCellEventArgs(f.dgvDetalle.Columns(col).Index, fila)})
+                        End Sub
+            edita(0, "cantidad", 5) : edita(1, "cantidad", 12)
+            Dim det As DataTable = CType(f.dgvDetalle.DataSource, DataTable)
+            Assert.Equal({1000D, 900D, 750D}, det.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("preuni"))))
+            edita(0, "preuni", 950) : edita(0, "cantidad", 20)
+            Assert.Equal(950D, CDec(det.Rows(0)("preuni")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A simple list is created, filled and reopened in Listas de Precios; its code is then in use
+    ''' and the next one is proposed. Chosen on a sales document, it prices both lines.
+    ''' </summary>
+    <Fact>
+    Public Sub Lista_simple_se_crea_se_reabre_y_da_el_precio_de_la_venta()
+        Dim a As String = Articulo(), b As String = Articulo(), codlis As Integer
+        Dim propuesto As String = "", rechazado As String = ""
+        Using f As New FrmListaPrecios
+            f.Show()
+            f.CmbTipo.SelectedIndex = 1
+            AlAbrir(Function(x) TypeOf x Is FrmNumeroListaPrecio, Sub(x) CType(x, FrmNumeroListaPrecio).BtnAceptar.PerformClick())
+            f.BtnNuevo.PerformClick()
+            codlis = CInt(f.txtCodlis.Text)
+            f.txtNomlis.Text = "Publico"
+            f.Linea(a).Cells("Valor1").Value = 1500D
+            f.Linea(b).Cells("Valor1").Value = 2500D
+            Assert.Equal("", f.GrabarLista())
+            Assert.True(f.Cargar(codlis.ToString))
+            Assert.False(f.CmbTipo.Enabled)
+            Assert.Equal("PUBLICO", f.txtNomlis.Text)
+            Assert.Equal(2, f.dgvLista.Rows.Count)
+            Assert.Equal(2500D, CDec(f.Linea(b).Cells("Valor1").Value))
+            AlAbrir(Function(x) TypeOf x Is FrmNumeroListaPrecio,
+                    Sub(x)
+                        Dim n = CType(x, FrmNumeroListaPrecio)
+                        propuesto = n.Txt_Codigo.Text
+                        n.Txt_Codigo.Text = codlis.ToString
+                        AlAbrir(AddressOf Alerta, Sub(m) m.Close())
+                        n.BtnAceptar.PerformClick()
+                        rechazado = n.Txt_Codigo.Text
+                        n.Button2.PerformClick()
+                    End Sub)
+            f.BtnNuevo.PerformClick()
+        End Using
+        Assert.Equal((codlis + 1).ToString, propuesto)
+        Assert.Equal("0", rechazado)
+        Using d As New FrmDocumentos
+            d.Show()
+            d.CmbCodlis.SelectedValue = codlis
+            For Each c As String In {a, b}
+                Dim r As DataRow = d.Detalle.NewRow
+                Assert.True(d.DatosArticulo(r, c))
+                d.Detalle.Rows.Add(r)
+            Next
+            Assert.Equal({1500D, 2500D}, d.Detalle.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("preuni"))))
+        End Using
     End Sub
 
     ''' <summary>
