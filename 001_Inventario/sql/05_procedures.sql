@@ -472,7 +472,7 @@ CREATE PROCEDURE sp_conUnidadNegocio_uso
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT 0 AS TOTVEN, 0 AS TOTCOT,
+    SELECT (SELECT COUNT(*) FROM venDetalle WHERE codcen = @idunineg) AS TOTVEN, 0 AS TOTCOT,
            (SELECT COUNT(*) FROM invEncabezado WHERE codcen = @idunineg)
          + (SELECT COUNT(*) FROM invDetalle WHERE codcen = @idunineg) AS TOTINV
 END
@@ -1338,7 +1338,7 @@ CREATE PROCEDURE sp_invStock_Critico
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT s.codbus AS CODBUS, a.nomart, s.codbod, ISNULL(b.nombod, '') AS nombod, ISNULL(u.abruni, '') AS abruni,
+    SELECT s.codbus AS CODBUS, a.nomart, s.codbod AS codbod, ISNULL(b.nombod, '') AS nombod, ISNULL(u.abruni, '') AS abruni,
            a.codfam, a.ubiinv1, a.ubiinv2, a.ubiinv3,
            ISNULL(c.minimo, a.stomin) AS minimo, ISNULL(c.maximo, a.stomax) AS maximo,
            ISNULL(c.minimo, a.stomin) AS stockminimo, ISNULL(c.maximo, a.stomax) AS stockmaximo, s.saltot
@@ -1353,7 +1353,23 @@ BEGIN
       AND a.codsub BETWEEN @subini AND @subfin
       AND s.saltot <= ISNULL(c.minimo, a.stomin)
       AND (@SoloSaldo = 0 OR s.saltot <> 0)
-    ORDER BY s.codbod, s.codbus
+    UNION ALL
+    -- A warehouse minimum without a stock row there (never received) counts as stock 0.
+    SELECT c.codbus, a.nomart, c.codbod, ISNULL(b.nombod, ''), ISNULL(u.abruni, ''),
+           a.codfam, a.ubiinv1, a.ubiinv2, a.ubiinv3,
+           ISNULL(c.minimo, a.stomin), ISNULL(c.maximo, a.stomax), ISNULL(c.minimo, a.stomin), ISNULL(c.maximo, a.stomax), 0
+    FROM invCritico c
+    INNER JOIN InvArticulos a ON a.codbus = c.codbus
+    LEFT JOIN InvBodega b ON b.codbod = c.codbod
+    LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni
+    WHERE NOT EXISTS (SELECT 1 FROM InvStock s WHERE s.codbus = c.codbus AND s.codbod = c.codbod)
+      AND c.codbus BETWEEN @codbusi AND @codbusf
+      AND c.codbod BETWEEN @codbodi AND @codbodf
+      AND a.codfam BETWEEN @famini AND @famfin
+      AND a.codsub BETWEEN @subini AND @subfin
+      AND 0 <= ISNULL(c.minimo, a.stomin)
+      AND @SoloSaldo = 0
+    ORDER BY codbod, CODBUS
 END
 GO
 

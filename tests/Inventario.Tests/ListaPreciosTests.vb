@@ -113,8 +113,9 @@ Public Class ListaPreciosTests
     End Sub
 
     ''' <summary>
-    ''' The warehouse minimum and maximum go to invCritico (StockCritico, report 13), the alternative
-    ''' code to invArticulosAlt, so another article cannot take it; Imprimir lists the articles.
+    ''' The warehouse minimum and maximum go to invCritico (StockCritico, report 13, which lists it at
+    ''' stock 0 before any receipt), the alternative code to invArticulosAlt, so another article
+    ''' cannot take it; Imprimir lists the articles.
     ''' </summary>
     <Fact>
     Public Sub Articulo_graba_su_critico_por_bodega_y_su_codigo_alternativo()
@@ -140,6 +141,16 @@ Public Class ListaPreciosTests
             Assert.Equal("El código alternativo está en uso por el artículo " & codbus, f.Validar())
             f.Close()
         End Using
+        ' Report 13 lists the minimum of a warehouse the article never entered, at stock 0.
+        Dim filtro = Global.Inventario.My.MyProject.Forms.FrmStockCritico
+        filtro.Show()
+        filtro.Txtcodbusi.Text = codbus : filtro.Txtcodbusf.Text = codbus
+        filtro.BtnAceptar.PerformClick()
+        filtro.Close()
+        Dim visor13 = Application.OpenForms.OfType(Of FrmVisorStimulsoft).Last()
+        Dim fila = visor13.StiViewerControl1.Report.RenderedPages.SelectMany(Function(p) p.Components.OfType(Of StiText)).ToDictionary(Function(t) t.Name, Function(t) t.TextValue)
+        visor13.Close()
+        Assert.Equal({codbus, "0,0000", "10"}, {fila("Datasp_invStock_Valorizado_codbus"), fila("Datasp_invStock_Valorizado_saltot"), fila("Text9")})
         Sql("INSERT INTO InvStock (codbus, codbod, saltot) VALUES (@c, 1, 4)", "@c", codbus)
         Dim critico As DataTable = FrmMaestroBase.Tabla("EXEC sp_invStock_Critico @c, @c, 1, 1, @f, @f, @s, @s, 0", "@c", codbus, "@f", fam, "@s", subl)
         Assert.Equal(10D, CDec(critico.Rows.Cast(Of DataRow).Single()("stockminimo")))

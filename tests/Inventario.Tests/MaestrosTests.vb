@@ -126,8 +126,10 @@ Public Class MaestrosTests
         Assert.True(leida.Leer())
         Assert.Equal("4101001", leida.ctacontable)
         Assert.Equal("", leida.Uso())
+        FrmMaestroBase.Ejecutar("INSERT INTO venDetalle (grudoc, coddoc, numinv, numlin, codcen) VALUES (10, 33, @n, 1, @c)", "@n", CInt(cod), "@c", CInt(cod))
+        Assert.Equal("* Sistema de Ventas" & vbCrLf, leida.Uso())
         FrmMaestroBase.Ejecutar("INSERT INTO invEncabezado (coddoc, numinv, codbod, codcen) VALUES (2, @n, 1, @c)", "@n", CInt(cod), "@c", CInt(cod))
-        Assert.Equal("* Sistema de Inventario" & vbCrLf, leida.Uso())
+        Assert.Equal("* Sistema de Ventas" & vbCrLf & "* Sistema de Inventario" & vbCrLf, leida.Uso())
     End Sub
 
     <Fact>
