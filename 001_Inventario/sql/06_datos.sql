@@ -24,11 +24,17 @@ INSERT INTO Registro (rutemp, digemp, empresa, nombre_fantasia, giremp, giro, di
                       rut_rep, dv_rep, rut_firmante, fecha_resol, numero_resol, fecha_resol_bol, numero_resol_bol,
                       observaciones, nombre_Acepta)
 VALUES (76123456, '0', 'EMPRESA DE INVENTARIO LIMITADA', 'EMPRESA DE INVENTARIO', 'COMERCIALIZADORA', 'COMERCIALIZADORA',
-        'AV. PRINCIPAL 100', 'SANTIAGO', 0, 13, 0, '', '', '', '', 0, 0, 'SANTIAGO CENTRO', '', 0, '', '',
+        'AV. PRINCIPAL 100', 'SANTIAGO', 13101, 13, 0, '', '', '', '', 0, 0, 'SANTIAGO CENTRO', '', 0, '', '',
         CONVERT(DATETIME, '01-01-2020', 105), 0, CONVERT(DATETIME, '01-01-2020', 105), 0, '', '')
 GO
 
 INSERT INTO InvBodega (codbod, nombod) VALUES (1, 'BODEGA CENTRAL')
+GO
+
+-- Additional taxes a sales line can carry (SII code, name, rate in %).
+INSERT INTO VenImpuestos (codigo, descripcion, valor) VALUES
+    (24, 'LICORES, PISCOS Y DESTILADOS', 31.5), (25, 'VINOS', 20.5), (26, 'CERVEZAS Y BEBIDAS ALCOHOLICAS', 20.5),
+    (27, 'BEBIDAS ANALCOHOLICAS Y MINERALES', 10), (271, 'BEBIDAS ANALCOHOLICAS AZUCARADAS', 18)
 GO
 
 INSERT INTO InvParametros (id, larfam, larsub, larart, manejaitem, conventa, cenxdetalle, modfecha, validaoc,

@@ -443,6 +443,12 @@ Public Class ClsAcepta
                     ' False.
                     CodRef = CInt(dic_documento.Item("CodMotivo").ToString) + 1
                     RazonRef = dic_documento.Item("Motivo").ToString
+                Else
+                    ' Other types (an invoice made from a dispatch guide) refer to the type, number
+                    ' and date handed in.
+                    TpoDocRef = dic_documento.Item("cmbTipref1").ToString
+                    FolioRef = dic_documento.Item("Docref1").ToString
+                    FchRef = Convert.ToDateTime(dic_documento.Item("dtpFecref1").ToString).ToString("yyyy-MM-dd")
                 End If
             End If
             objWriter.Write(TpoDocRef)                  '01

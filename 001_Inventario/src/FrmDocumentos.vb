@@ -20,6 +20,8 @@ Public Class FrmDocumentos
     Private existe As Boolean
     Private tipos As New DataTable
     Private neto, exento, iva, adicional, total As Decimal
+    ''' <summary>SII type and date of the first reference (the guide chosen with Guías); 0 and Nothing when typed.</summary>
+    Private tipref As Integer, fecref As Date?
 
     Public WithEvents Cmb_TipoDocto As ComboBox
     Public WithEvents CmbCodlis As ComboBox
@@ -168,6 +170,7 @@ Public Class FrmDocumentos
         txtNuminv.Text = "" : txtRutcte.Text = "" : lblNomcte.Text = ""
         txtDocref.Text = "" : txtDocref2.Text = "" : txtCodmot.Text = "" : txtMotivo.Text = "" : txtComent.Text = ""
         txtCodpag.Text = "" : lblNompag.Text = "" : txtCodsuc.Text = codigosuc
+        tipref = 0 : fecref = Nothing
         dtpFecDoc.Value = Today : dtpFecVen.Value = Today
         If CmbCodlis.Items.Count > 0 Then CmbCodlis.SelectedIndex = 0
         dgvDetalle.DataSource = TablaDetalle()
@@ -199,6 +202,7 @@ Public Class FrmDocumentos
         MuestraPago(Txt(r, "codpag", "0")) : Selecciona(CmbCodlis, Txt(r, "codlis", "0"))
         txtCodsuc.Text = Txt(r, "codsuc", "0")
         txtDocref.Text = Cero(Txt(r, "docref1")) : txtDocref2.Text = Cero(Txt(r, "docref2"))
+        tipref = CInt(Num(Txt(r, "tipref1", "0"))) : fecref = If(IsDate(Txt(r, "fecref1")), CDate(Txt(r, "fecref1")), CType(Nothing, Date?))
         txtCodmot.Text = Cero(Txt(r, "codmot")) : txtMotivo.Text = Txt(r, "motivo") : txtComent.Text = Txt(r, "coment1")
         Dim det As DataTable = TablaDetalle()
         Dim lineas As DataTable = SqlTabla(StrCon, "SELECT d.*, u.abruni FROM venDetalle d LEFT JOIN InvArticulos a ON a.codbus = d.codbus LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE d.grudoc = @grudoc AND d.coddoc = @coddoc AND d.numinv = @numinv ORDER BY d.numlin",
@@ -291,6 +295,7 @@ Public Class FrmDocumentos
 
     ''' <summary>
     ''' Renumbers the lines and recomputes them: line total = Round(quantity × price, 0) − discount;
+    ''' additional tax = Round(line total × rate of its code tip_impadi in VenImpuestos, 0);
     ''' exempt lines (every line of codes 34 and 41) go to exento, the rest to neto; IVA 19 % of neto
     ''' rounded; total = neto + exento + IVA + additional taxes.
     ''' </summary>
@@ -307,6 +312,10 @@ Public Class FrmDocumentos
             If todoExento Then r("exento") = 1
             r("pretot") = Math.Round(Num(r("cantidad")) * Num(r("preuni")), 0) - Num(r("descuento"))
             If Num(r("exento")) = 1 Then exento += CDec(r("pretot")) Else neto += CDec(r("pretot"))
+            Dim imp As New ClsImpuestos(StrCon) With {.codigo = CInt(Num(r("tip_impadi")))}
+            imp.Leer()
+            r("porcadicional") = imp.valor
+            r("adicional") = Math.Round(CDec(r("pretot")) * imp.valor / 100D, 0)
             adicional += Num(r("adicional"))
         Next
         iva = Math.Round(neto * PorIva / 100D, 0)
@@ -329,7 +338,7 @@ Public Class FrmDocumentos
 
     Private Sub FormatoGrilla()
         Dim titulos As New Dictionary(Of String, String) From {{"numlin", "N°"}, {"codbus", "Código"}, {"nomart", "Descripción"}, {"abruni", "Unidad"},
-            {"cantidad", "Cantidad"}, {"preuni", "Precio Unit."}, {"descuento", "Descuento"}, {"pretot", "Total"}, {"glolin", "Glosa"}}
+            {"cantidad", "Cantidad"}, {"preuni", "Precio Unit."}, {"descuento", "Descuento"}, {"pretot", "Total"}, {"adicional", "Imp. Adicional"}, {"glolin", "Glosa"}}
         For Each c As DataGridViewColumn In dgvDetalle.Columns
             c.Visible = titulos.ContainsKey(c.Name)
             If c.Visible Then c.HeaderText = titulos(c.Name)
@@ -438,7 +447,10 @@ Public Class FrmDocumentos
         End Using
     End Sub
 
-    ''' <summary>Picks a dispatch guide; its lines are copied and its number becomes the reference.</summary>
+    ''' <summary>
+    ''' Picks a dispatch guide; its lines are copied, its SII type, number and date become the first
+    ''' reference, and its customer becomes the document's when none was chosen.
+    ''' </summary>
     Private Sub btnGuias_Click(sender As Object, e As EventArgs) Handles btnGuias.Click
         numerodoc = "0"
         Dim g() As String
@@ -458,6 +470,13 @@ Public Class FrmDocumentos
             det.Rows.Add(n)
         Next
         txtDocref.Text = g(2)
+        Dim guia As DataTable = SqlTabla(StrCon, "SELECT rutcte, codsii, fecdoc FROM venEncabezado WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv",
+            "@grudoc", CInt(g(0)), "@coddoc", CInt(g(1)), "@numinv", CLng(g(2)))
+        If guia.Rows.Count > 0 Then
+            tipref = CInt(Num(guia.Rows(0)("codsii")))
+            fecref = If(IsDBNull(guia.Rows(0)("fecdoc")), CType(Nothing, Date?), CDate(guia.Rows(0)("fecdoc")))
+            If Num(txtRutcte.Text) = 0 Then txtRutcte.Text = Txt(guia.Rows(0), "rutcte", "") : txtRutcte_Leave(sender, e)
+        End If
         TotalesdedeLookup()
     End Sub
 
@@ -530,13 +549,13 @@ Public Class FrmDocumentos
                     cab.AddRange({"@codsii", CodSII, "@rutcte", CInt(Num(txtRutcte.Text)), "@codsuc", CInt(Num(codigosuc)),
                         "@fecdoc", dtpFecDoc.Value.Date, "@fecven", dtpFecVen.Value.Date, "@neto", neto, "@exento", exento, "@iva", iva, "@total", total,
                         "@codpag", CInt(Num(txtCodpag.Text)), "@codlis", CInt(Num(CmbCodlis.SelectedValue)),
-                        "@docref1", CLng(Num(txtDocref.Text)), "@docref2", CLng(Num(txtDocref2.Text)), "@codmot", CInt(Num(txtCodmot.Text)),
+                        "@tipref1", tipref, "@docref1", CLng(Num(txtDocref.Text)), "@fecref1", fecref, "@docref2", CLng(Num(txtDocref2.Text)), "@codmot", CInt(Num(txtCodmot.Text)),
                         "@motivo", txtMotivo.Text.Trim, "@coment1", txtComent.Text.Trim, "@login", If(login_id, "")})
                     If hay Then
-                        Ejecuta(cn, tr, "UPDATE venEncabezado SET codsii = @codsii, rutcte = @rutcte, codsuc = @codsuc, fecdoc = @fecdoc, fecven = @fecven, neto = @neto, exento = @exento, iva = @iva, total = @total, codpag = @codpag, codlis = @codlis, docref1 = @docref1, docref2 = @docref2, codmot = @codmot, motivo = @motivo, coment1 = @coment1, logmod = @login, fecmod = GETDATE() WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", cab.ToArray)
+                        Ejecuta(cn, tr, "UPDATE venEncabezado SET codsii = @codsii, rutcte = @rutcte, codsuc = @codsuc, fecdoc = @fecdoc, fecven = @fecven, neto = @neto, exento = @exento, iva = @iva, total = @total, codpag = @codpag, codlis = @codlis, tipref1 = @tipref1, docref1 = @docref1, fecref1 = @fecref1, docref2 = @docref2, codmot = @codmot, motivo = @motivo, coment1 = @coment1, logmod = @login, fecmod = GETDATE() WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", cab.ToArray)
                         Ejecuta(cn, tr, "DELETE FROM venDetalle WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv", llave)
                     Else
-                        Ejecuta(cn, tr, "INSERT INTO venEncabezado (grudoc, coddoc, numinv, codsii, rutcte, codsuc, flgimp, fecdoc, fecven, neto, exento, iva, total, codpag, codlis, docref1, docref2, codmot, motivo, coment1, loging, logmod, fecing, fecmod) VALUES (@grudoc, @coddoc, @numinv, @codsii, @rutcte, @codsuc, 0, @fecdoc, @fecven, @neto, @exento, @iva, @total, @codpag, @codlis, @docref1, @docref2, @codmot, @motivo, @coment1, @login, @login, GETDATE(), GETDATE())", cab.ToArray)
+                        Ejecuta(cn, tr, "INSERT INTO venEncabezado (grudoc, coddoc, numinv, codsii, rutcte, codsuc, flgimp, fecdoc, fecven, neto, exento, iva, total, codpag, codlis, tipref1, docref1, fecref1, docref2, codmot, motivo, coment1, loging, logmod, fecing, fecmod) VALUES (@grudoc, @coddoc, @numinv, @codsii, @rutcte, @codsuc, 0, @fecdoc, @fecven, @neto, @exento, @iva, @total, @codpag, @codlis, @tipref1, @docref1, @fecref1, @docref2, @codmot, @motivo, @coment1, @login, @login, GETDATE(), GETDATE())", cab.ToArray)
                     End If
                     For Each l As DataRow In Detalle().Rows
                         If l.RowState = DataRowState.Deleted Then Continue For
@@ -618,9 +637,8 @@ Public Class FrmDocumentos
     ''' <summary>Fills dic_documento with every key the writers read: document, company, customer, totals, references.</summary>
     Private Sub LlenaDatosArchivo()
         dic_documento.Clear()
-        For Each k As String In {"Analisis", "Bodega", "Centro", "Ciudad", "CmbCodven", "CodImpAdi1", "CodImpAdi2", "CodImpAdi3", "Comuna", "Contacto", "Digtra",
-                "Dirdes", "Docref3", "Docref4", "Docref5", "Glosa", "MonImpAdi1", "MonImpAdi2", "MonImpAdi3", "Pattra", "Ruttra", "Sucursal", "TasImpAdi1",
-                "TasImpAdi2", "TasImpAdi3", "Vendedor"}
+        For Each k As String In {"Analisis", "Bodega", "Centro", "CmbCodven", "Contacto", "Digtra",
+                "Docref3", "Docref4", "Docref5", "Glosa", "Pattra", "Ruttra", "Sucursal", "Vendedor"}
             dic_documento(k) = ""
         Next
         ' The hotel and DLL layouts read each reference type as a number (0 none) and its date as a date.
@@ -649,14 +667,32 @@ Public Class FrmDocumentos
         dic_documento("DirFilial") = If(cli.dircte, "").Trim : dic_documento("ComFilial") = If(cli.nomcom, "").Trim
         dic_documento("CiuFilial") = If(cli.ciudad, "").Trim : dic_documento("Foncte") = If(cli.foncte1, "").Trim
         dic_documento("EmailCliente") = If(cli.emacte, "").Trim
+        ' The dispatch address is the customer's.
+        dic_documento("Dirdes") = If(cli.dircte, "").Trim : dic_documento("Ciudad") = If(cli.ciudad, "").Trim : dic_documento("Comuna") = If(cli.nomcom, "").Trim
         dic_documento("CodPag") = CStr(CInt(Num(txtCodpag.Text)))
         dic_documento("CodpagText") = lblNompag.Text
         dic_documento("PlapagText") = CStr(CInt(Num(cli.plapag)))
         dic_documento("Neto") = neto.ToString("0") : dic_documento("Exento") = exento.ToString("0")
         dic_documento("PorIva") = CStr(PorIva) : dic_documento("Iva") = iva.ToString("0") : dic_documento("Total") = total.ToString("0")
         dic_documento("Descuento") = "0" : dic_documento("Monpar") = "0"
+        ' Up to three additional taxes (code, rate, amount), each summed over the lines of its code.
+        Dim impuestos As New List(Of Decimal())
+        For Each l As DataRow In Detalle().Rows
+            If l.RowState = DataRowState.Deleted OrElse Num(l("tip_impadi")) = 0 Then Continue For
+            Dim imp As Decimal() = impuestos.Find(Function(x) x(0) = Num(l("tip_impadi")))
+            If imp Is Nothing Then imp = {Num(l("tip_impadi")), Num(l("porcadicional")), 0D} : impuestos.Add(imp)
+            imp(2) += Num(l("adicional"))
+        Next
+        For i As Integer = 1 To 3
+            Dim imp As Decimal() = If(i <= impuestos.Count, impuestos(i - 1), Nothing)
+            dic_documento("CodImpAdi" & i) = If(imp Is Nothing, "", imp(0).ToString("0"))
+            dic_documento("TasImpAdi" & i) = If(imp Is Nothing, "", imp(1).ToString("0.##").Replace(",", "."))
+            dic_documento("MonImpAdi" & i) = If(imp Is Nothing, "", imp(2).ToString("0"))
+        Next
         dic_documento("Docref1") = txtDocref.Text.Trim : dic_documento("Docref2") = txtDocref2.Text.Trim
-        dic_documento("cmbTipref1") = If(txtDocref.Text.Trim = "", "0", "33") : dic_documento("dtpFecref1") = dtpFecDoc.Value.ToShortDateString
+        ' A typed reference is taken as an invoice (33) of the document's date; a guide's carries its own type and date.
+        dic_documento("cmbTipref1") = If(txtDocref.Text.Trim = "", "0", If(tipref > 0, CStr(tipref), "33"))
+        dic_documento("dtpFecref1") = If(fecref, dtpFecDoc.Value).ToShortDateString
         dic_documento("CodMotivo") = CStr(CInt(Num(txtCodmot.Text))) : dic_documento("Motivo") = txtMotivo.Text.Trim
         dic_documento("Coment1") = txtComent.Text.Trim
         For i As Integer = 2 To 10

@@ -1,6 +1,7 @@
 ''' <summary>
-''' Lookup of dispatch guides: sales documents whose type has SII code 50 or 52, newest first, of
-''' the customer in Tag when it holds a RUT. Typing filters by number, RUT or name. The chosen guide
+''' Lookup of dispatch guides: sales documents whose type has SII code 50 or 52 and that no document
+''' refers to yet (tipref1/docref1), newest first, of the customer in Tag when it holds a RUT. Typing
+''' filters by number, RUT or name. The chosen guide
 ''' number is returned in numerodoc and numerodoc2 (and group, code, number in Elegida); Escape or
 ''' no row returns 0.
 ''' </summary>
@@ -41,6 +42,7 @@ Public Class ayuGuias
                 "SELECT TOP 500 e.numinv AS Numero, e.fecdoc AS Fecha, e.rutcte AS Rut, c.nomcte AS Cliente, e.total AS Total, e.grudoc, e.coddoc " &
                 "FROM venEncabezado e INNER JOIN VenDocumentos d ON d.grudoc = e.grudoc AND d.coddoc = e.coddoc LEFT JOIN conCtacte c ON c.rutcte = e.rutcte " &
                 "WHERE d.codsii IN (50, 52) AND (@rut = 0 OR e.rutcte = @rut) " &
+                "AND NOT EXISTS (SELECT 1 FROM venEncabezado r WHERE r.tipref1 = d.codsii AND r.docref1 = e.numinv) " &
                 "AND (@buscar = '' OR CONVERT(VARCHAR(20), e.numinv) LIKE @patron OR CONVERT(VARCHAR(20), e.rutcte) LIKE @patron OR c.nomcte LIKE @patron) " &
                 "ORDER BY e.fecdoc DESC, e.numinv DESC",
                 "@rut", rut, "@buscar", txtBuscar.Text.Trim, "@patron", "%" & txtBuscar.Text.Trim.ToUpper & "%")

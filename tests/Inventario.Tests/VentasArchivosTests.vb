@@ -25,8 +25,8 @@ Public Class VentasArchivosTests
         Return d
     End Function
 
-    ''' <summary>Saves document grudoc/coddoc number n of the shipped type with one line.</summary>
-    Private Shared Sub Grabar(grudoc As Integer, coddoc As Integer, n As Integer)
+    ''' <summary>Saves document grudoc/coddoc number n of the shipped type with one line, after antes when given.</summary>
+    Private Shared Sub Grabar(grudoc As Integer, coddoc As Integer, n As Integer, Optional antes As Action(Of FrmDocumentos) = Nothing)
         Ejecutar("DELETE FROM venEncabezado WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
         Ejecutar("DELETE FROM venDetalle WHERE grudoc = @g AND coddoc = @c AND numinv = @n", "@g", grudoc, "@c", coddoc, "@n", n)
         Using f As New FrmDocumentos
@@ -37,6 +37,7 @@ Public Class VentasArchivosTests
             Dim r As DataRow = f.Detalle.NewRow
             Assert.True(f.DatosArticulo(r, "ARC-001"))
             f.Detalle.Rows.Add(r)
+            If antes IsNot Nothing Then antes(f)
             Assert.True(f.Grabar())
         End Using
     End Sub
@@ -67,7 +68,6 @@ Public Class VentasArchivosTests
     <InlineData(1, 10, 33, 991, "33_991.txt", "INT1|ARC-001|")>
     <InlineData(2, 10, 33, 992, "d2/33/33_992.txt", "|ARANDELA ")>
     <InlineData(3, 10, 33, 993, "033_NPG_FACAFE_993.SPF", "ANCUD")>
-    <InlineData(3, 50, 52, 994, "052_NPG_GUIADES_994.SPF", "RECEPTOR")>
     Public Sub El_parametro_de_ventas_elige_el_formato_del_archivo(layout As Integer, grudoc As Integer, coddoc As Integer, n As Integer, archivo As String, contiene As String)
         Dim d() As String = Preparar(layout)
         Try
@@ -78,6 +78,76 @@ Public Class VentasArchivosTests
         Finally
             Ejecutar("UPDATE VenParametros SET doctoelectronico = 0")
         End Try
+    End Sub
+
+    ''' <summary>The SIGNATURE guide file carries the company's comuna and, as dispatch address, the customer's address, city and comuna.</summary>
+    <Fact>
+    Public Sub Guia_SIGNATURE_lleva_la_comuna_de_la_empresa_y_la_direccion_del_cliente()
+        Dim d() As String = Preparar(3)
+        Try
+            Grabar(50, 52, 994)
+            Dim lineas() As String = Leer(d(0), "052_NPG_GUIADES_994.SPF").Split({vbCrLf, vbLf}, StringSplitOptions.None)
+            For Each l As String In {"SANTIAGO".PadRight(40), "CALLE DOS 2".PadRight(57) & "500".PadLeft(10), "CASTRO".PadRight(57) & "95".PadLeft(10), "ANCUD".PadRight(57) & "595".PadLeft(10)}
+                Assert.Contains(Space(12) & l, lineas)
+            Next
+        Finally
+            Ejecutar("UPDATE VenParametros SET doctoelectronico = 0")
+        End Try
+    End Sub
+
+    ''' <summary>A line of 1000 with the shipped 10 % tax (27) carries 100; the DLL file's totals carry code, rate and amount.</summary>
+    <Fact>
+    Public Sub Impuesto_adicional_de_la_linea_entra_al_total_y_al_archivo()
+        Dim d() As String = Preparar(1)
+        Try
+            Grabar(10, 33, 995, Sub(f)
+                                    f.Detalle.Rows(0)("cantidad") = 2
+                                    adicional_detalle.Clear()
+                                    adicional_detalle("row") = "0" : adicional_detalle("tip_impadi") = "27"
+                                    f.actualiza_linea(True)
+                                    Assert.Equal(100D, CDec(f.Detalle.Rows(0)("adicional")))
+                                    Assert.EndsWith("Total: 1.290  ", f.lblTotal.Text)
+                                End Sub)
+            Assert.Equal(1290D, CDec(Ejecutar("SELECT total FROM venEncabezado WHERE grudoc = 10 AND coddoc = 33 AND numinv = 995")))
+            Assert.Contains("|27|10|100|", Leer(d(0), "33_995.txt"))
+        Finally
+            Ejecutar("UPDATE VenParametros SET doctoelectronico = 0")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An invoice made from guide 201 with no customer takes the guide's customer and refers to it
+    ''' (52, 201, its date) in its file; the guide is then no longer offered.
+    ''' </summary>
+    <Fact>
+    Public Sub Factura_desde_una_guia_toma_su_cliente_y_la_referencia()
+        Dim d() As String = Preparar(0)
+        Grabar(50, 52, 201, Sub(f) f.dtpFecDoc.Value = New Date(2024, 2, 1))
+        Dim ofrecidas As Func(Of ayuGuias, String()) = Function(a) a.dgvAyuda.Rows.Cast(Of DataGridViewRow).Select(Function(x) x.Cells("Numero").Value.ToString).ToArray
+        Grabar(10, 33, 996, Sub(f)
+                                f.txtRutcte.Text = ""
+                                f.Show()
+                                Using reloj As New Timer With {.Interval = 100}
+                                    AddHandler reloj.Tick, Sub()
+                                                               Dim ayu = Application.OpenForms.OfType(Of ayuGuias).FirstOrDefault
+                                                               If ayu Is Nothing Then Return
+                                                               reloj.Stop()
+                                                               Dim i As Integer = Array.IndexOf(ofrecidas(ayu), "201")
+                                                               ayu.dgvAyuda.CurrentCell = ayu.dgvAyuda.Rows(i).Cells("Numero")
+                                                               GetType(ayuGuias).GetMethod("dgvAyuda_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                                                   Invoke(ayu, {ayu.dgvAyuda, New DataGridViewCellEventArgs(0, i)})
+                                                           End Sub
+                                    reloj.Start()
+                                    f.btnGuias.PerformClick()
+                                End Using
+                            End Sub)
+        Dim cab As DataTable = FrmMaestroBase.Tabla("SELECT rutcte, tipref1, docref1, fecref1 FROM venEncabezado WHERE grudoc = 10 AND coddoc = 33 AND numinv = 996")
+        Assert.Equal({CStr(Rut), "52", "201", "01-02-2024"}, {Txt(cab.Rows(0), "rutcte"), Txt(cab.Rows(0), "tipref1"), Txt(cab.Rows(0), "docref1"), Txt(cab.Rows(0), "fecref1")})
+        Assert.Contains(vbLf & "52||201|2024-02-01||}", Leer(d(0), "33_996.txt"))
+        Using ayu As New ayuGuias
+            ayu.Show()
+            Assert.DoesNotContain("201", ofrecidas(ayu))
+        End Using
     End Sub
 
     <Fact>

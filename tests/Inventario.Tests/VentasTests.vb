@@ -126,10 +126,10 @@ Public Class VentasTests
 
     <Fact>
     Public Sub ClsImpuestos_lee_la_descripcion()
-        Ejecutar("DELETE FROM VenImpuestos WHERE codigo = 27")
-        Ejecutar("INSERT INTO VenImpuestos (codigo, descripcion, valor) VALUES (27, 'ILA VINOS', 20.5)")
+        Ejecutar("DELETE FROM VenImpuestos WHERE codigo = 25")
+        Ejecutar("INSERT INTO VenImpuestos (codigo, descripcion, valor) VALUES (25, 'ILA VINOS', 20.5)")
         Dim i As New ClsImpuestos(StrCon)
-        i.codigo = "27"
+        i.codigo = "25"
         Assert.True(i.Leer())
         Assert.Equal("ILA VINOS", i.descripcion)
         Assert.Equal(20.5D, i.valor)
