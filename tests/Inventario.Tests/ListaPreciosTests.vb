@@ -148,9 +148,9 @@ Public Class ListaPreciosTests
         filtro.BtnAceptar.PerformClick()
         filtro.Close()
         Dim visor13 = Application.OpenForms.OfType(Of FrmVisorStimulsoft).Last()
-        Dim fila = visor13.StiViewerControl1.Report.RenderedPages.SelectMany(Function(p) p.Components.OfType(Of StiText)).ToDictionary(Function(t) t.Name, Function(t) t.TextValue)
+        Dim fila = visor13.StiViewerControl1.Report.RenderedPages.SelectMany(Function(p) p.Components.OfType(Of StiText)).SkipWhile(Function(t) t.TextValue <> codbus).ToList
         visor13.Close()
-        Assert.Equal({codbus, "0,0000", "10"}, {fila("Datasp_invStock_Valorizado_codbus"), fila("Datasp_invStock_Valorizado_saltot"), fila("Text9")})
+        Assert.Equal({"0,0000", "10"}, {fila.First(Function(t) t.Name = "Datasp_invStock_Valorizado_saltot").TextValue, fila.First(Function(t) t.Name = "Text9").TextValue})
         Sql("INSERT INTO InvStock (codbus, codbod, saltot) VALUES (@c, 1, 4)", "@c", codbus)
         Dim critico As DataTable = FrmMaestroBase.Tabla("EXEC sp_invStock_Critico @c, @c, 1, 1, @f, @f, @s, @s, 0", "@c", codbus, "@f", fam, "@s", subl)
         Assert.Equal(10D, CDec(critico.Rows.Cast(Of DataRow).Single()("stockminimo")))
