@@ -462,7 +462,7 @@ Public Class FrmDocumentos
             g = ayu.Elegida
         End Using
         If Num(numerodoc) = 0 OrElse g Is Nothing Then Exit Sub
-        Dim lineas As DataTable = SqlTabla(StrCon, "SELECT * FROM venDetalle WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv ORDER BY numlin",
+        Dim lineas As DataTable = SqlTabla(StrCon, "SELECT d.*, u.abruni FROM venDetalle d LEFT JOIN InvArticulos a ON a.codbus = d.codbus LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE d.grudoc = @grudoc AND d.coddoc = @coddoc AND d.numinv = @numinv ORDER BY d.numlin",
             "@grudoc", CInt(g(0)), "@coddoc", CInt(g(1)), "@numinv", CLng(g(2)))
         Dim det As DataTable = Detalle()
         For Each l As DataRow In lineas.Rows

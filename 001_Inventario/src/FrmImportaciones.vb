@@ -117,8 +117,9 @@ Public Class FrmImportaciones
         For Each t As TextBox In {txtNimport, txtRut, txtDin, txtParidad, txtTransporte, txtPtoEmbarque, txtPtoDestino, txtGlosa, txtArchivo, txtOC, txtRecepcion, txtComentarioPago}
             t.Text = ""
         Next
-        txtParidad.Text = "1" : lblNomcte.Text = ""
+        lblNomcte.Text = ""
         dtpFemision.Value = Today : dtpEntrega.Value = Today
+        ProponeParidad(Me, EventArgs.Empty)
         estado = 0 : pagadoImport = False
         Lineas(0)
         Calcular()

@@ -187,7 +187,7 @@ Public Class LotesImportacionesTests
         Assert.Equal(0, CInt(SqlValor(StrCon, "SELECT COUNT(*) FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")))
     End Sub
 
-    ''' <summary>An import proposes the rate Ventas &gt; Monedas keeps for its currency on its issue date.</summary>
+    ''' <summary>An import, also a new one after Nuevo, proposes the rate Ventas &gt; Monedas keeps for its currency on its issue date.</summary>
     <Fact>
     Public Sub Importacion_propone_la_paridad_de_su_moneda_en_su_fecha()
         SqlEjecutar(StrCon, "DELETE FROM ConMonedas WHERE codmon = 93; DELETE FROM venParidades WHERE codmon = 93")
@@ -201,6 +201,10 @@ Public Class LotesImportacionesTests
             Assert.Equal("950,25", f.txtParidad.Text)
             f.dtpFemision.Value = New Date(2024, 3, 6)
             Assert.Equal("1", f.txtParidad.Text)
+            SqlEjecutar(StrCon, "INSERT INTO venParidades (codmon, [año], dia, mes" & Today.ToString("MM") & ") VALUES (93, @a, @d, 990)", "@a", Today.Year, "@d", Today.Day)
+            f.dtpFemision.Value = Today
+            f.btnNuevo.PerformClick()
+            Assert.Equal("990", f.txtParidad.Text)
         End Using
     End Sub
 

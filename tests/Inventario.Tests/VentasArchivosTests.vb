@@ -117,11 +117,15 @@ Public Class VentasArchivosTests
 
     ''' <summary>
     ''' An invoice made from guide 201 with no customer takes the guide's customer and refers to it
-    ''' (52, 201, its date) in its file; the guide is then no longer offered.
+    ''' (52, 201, its date) in its file, and its lines keep their article's unit; the guide is then
+    ''' no longer offered.
     ''' </summary>
     <Fact>
     Public Sub Factura_desde_una_guia_toma_su_cliente_y_la_referencia()
         Dim d() As String = Preparar(0)
+        Ejecutar("DELETE FROM InvUnidadMedida WHERE coduni = 91")
+        Ejecutar("INSERT INTO InvUnidadMedida (coduni, nomuni, abruni) VALUES (91, 'KILO', 'KG')")
+        Ejecutar("UPDATE InvArticulos SET coduni = 91 WHERE codbus = 'ARC-001'")
         Grabar(50, 52, 201, Sub(f) f.dtpFecDoc.Value = New Date(2024, 2, 1))
         Dim ofrecidas As Func(Of ayuGuias, String()) = Function(a) a.dgvAyuda.Rows.Cast(Of DataGridViewRow).Select(Function(x) x.Cells("Numero").Value.ToString).ToArray
         Grabar(10, 33, 996, Sub(f)
@@ -140,10 +144,12 @@ Public Class VentasArchivosTests
                                     reloj.Start()
                                     f.btnGuias.PerformClick()
                                 End Using
+                                Assert.All(f.Detalle.Rows.Cast(Of DataRow), Sub(l) Assert.Equal("KG", l("abruni")))
                             End Sub)
         Dim cab As DataTable = FrmMaestroBase.Tabla("SELECT rutcte, tipref1, docref1, fecref1 FROM venEncabezado WHERE grudoc = 10 AND coddoc = 33 AND numinv = 996")
         Assert.Equal({CStr(Rut), "52", "201", "01-02-2024"}, {Txt(cab.Rows(0), "rutcte"), Txt(cab.Rows(0), "tipref1"), Txt(cab.Rows(0), "docref1"), Txt(cab.Rows(0), "fecref1")})
         Assert.Contains(vbLf & "52||201|2024-02-01||}", Leer(d(0), "33_996.txt"))
+        Assert.DoesNotContain("|SER|", Leer(d(0), "33_996.txt"))
         Using ayu As New ayuGuias
             ayu.Show()
             Assert.DoesNotContain("201", ofrecidas(ayu))
