@@ -14,6 +14,7 @@ Module Inicio
         ' As .NET does by default, an error that escapes a window's handler is reported and the
         ' program goes on; under Mono it would end Application.Run and close every window.
         AddHandler Application.ThreadException, AddressOf ErrorNoControlado
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Application.AddMessageFilter(New TeclaProtegida)
         Miproceso = Process.GetCurrentProcess()
 
         Dim ini As New CIniClass
@@ -57,8 +58,47 @@ Module Inicio
     ''' An error no handler caught: written to the log and shown; the windows stay open.
     ''' </summary>
     Public Sub ErrorNoControlado(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
-        Log(dirdellog, "ERROR – " & e.Exception.Message, e.Exception.ToString, True, MessageBoxIcon.Error, "Error")
+        ' As .NET does, an error raised while one is being shown is dropped.
+        If mostrandoError Then Exit Sub
+        mostrandoError = True
+        Try
+            Log(dirdellog, "ERROR – " & e.Exception.Message, e.Exception.ToString, True, MessageBoxIcon.Error, "Error")
+        Finally
+            mostrandoError = False
+        End Try
     End Sub
+
+    Private mostrandoError As Boolean
+
+    ''' <summary>
+    ''' Mono pre-processes a key (ProcessCmdKey, ProcessDialogKey/Char, Tab with its Validating and
+    ''' Validated) outside any try/catch, so an error there ends the loop of the window or dialog.
+    ''' This filter, which Mono calls just before, does that step itself and hands an error to
+    ''' ErrorNoControlado, as .NET does; the loop then only dispatches the key.
+    ''' </summary>
+    Friend Class TeclaProtegida
+        Implements IMessageFilter
+
+        Private Shared ReadOnly capturaTeclado As Reflection.FieldInfo = GetType(Application).GetField("keyboard_capture", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            ' WM_KEYDOWN, WM_CHAR, WM_SYSKEYDOWN, WM_SYSCHAR; an open menu's keys stay with Mono.
+            If Not {&H100, &H102, &H104, &H106}.Contains(m.Msg) OrElse capturaTeclado.GetValue(Nothing) IsNot Nothing Then Return False
+            Dim destino As Control = Control.FromHandle(m.HWnd)
+            If destino Is Nothing Then Return False
+            Dim tecla As Message = m
+            m.Msg = 0
+            Try
+                Return destino.PreProcessControlMessage(tecla) = PreProcessControlState.MessageProcessed
+            Catch ex As Exception
+                Dim ventana As Form = destino.FindForm()
+                ErrorNoControlado(destino, New Threading.ThreadExceptionEventArgs(ex))
+                ' Mono gives the keyboard back to no window when the error box closes.
+                If ventana IsNot Nothing AndAlso ventana.ActiveControl IsNot Nothing Then ventana.ActiveControl.Focus()
+                Return False
+            End Try
+        End Function
+    End Class
 
     ''' <summary>
     ''' Asks for user and password until they match a row of Usuarios; False when cancelled.

@@ -39,12 +39,16 @@ Public Class AyudasTests
         Evento(c, "OnKeyDown", New KeyEventArgs(tecla))
     End Sub
 
-    ''' <summary>Sends the key down to c through Mono's window procedure, the way a key press reaches it.</summary>
-    Private Shared Sub Pulsar(c As Control, tecla As Keys)
+    ''' <summary>
+    ''' Sends the key down (or, with mensaje &amp;H102, the typed character) to c through Mono's window
+    ''' procedure, the way a key press reaches it; with PostMessage it goes to the queue the message
+    ''' loop takes a key press from.
+    ''' </summary>
+    Private Shared Sub Pulsar(c As Control, tecla As Keys, Optional metodo As String = "SendMessage", Optional mensaje As Integer = &H100)
         Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
         Dim msg As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
-        xplat.GetMethod("SendMessage", BindingFlags.Static Or BindingFlags.NonPublic, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing) _
-            .Invoke(Nothing, {c.Handle, [Enum].ToObject(msg, &H100), New IntPtr(tecla), IntPtr.Zero})
+        xplat.GetMethod(metodo, BindingFlags.Static Or BindingFlags.NonPublic, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing) _
+            .Invoke(Nothing, {c.Handle, [Enum].ToObject(msg, mensaje), New IntPtr(tecla), IntPtr.Zero})
     End Sub
 
     ''' <summary>Runs abrir, which opens the modal lookup T, and acts on the lookup once it shows.</summary>
@@ -244,6 +248,52 @@ Public Class AyudasTests
             End Using
         Finally
             RemoveHandler Application.ThreadException, AddressOf Inicio.ErrorNoControlado
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' On a line priced 0, Tab out of the line-extras amount fails in its Validated while the key is
+    ''' pre-processed; Sub Main's key filter shows the error, drops the one an "i" typed into that box
+    ''' raises in Mono, and the dialog and then the document with its line go on.
+    ''' </summary>
+    <Fact>
+    Public Sub Error_de_una_tecla_en_un_dialogo_se_informa_y_el_documento_sigue()
+        Dim filtro As New Inicio.TeclaProtegida
+        Application.AddMessageFilter(filtro)
+        Try
+            Using f As New FrmDocumentos
+                f.Show()
+                Dim r As DataRow = f.Detalle().NewRow
+                Assert.True(f.DatosArticulo(r, "AYU-001"))
+                r("preuni") = 0
+                f.Detalle().Rows.Add(r)
+                Dim teclear = Sub(t As TextBox, texto As String)
+                                  t.Focus() : t.Text = texto
+                                  Pulsar(t, Keys.Tab, "PostMessage")
+                              End Sub
+                Dim pasos As New Queue(Of Action(Of FrmAdicional_LineaDetalle))({Sub(d) teclear(d.TxtPorc_desc, "10"), Sub(d) teclear(d.TxtMont_desc, "300"), Sub(d) d.Close()})
+                Using reloj As New Timer With {.Interval = 100}
+                    AddHandler reloj.Tick, Sub()
+                                               Dim avisos As Integer = Me.Avisos
+                                               Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(m) m.GetType.Name = "MessageBoxForm")
+                                               If caja IsNot Nothing AndAlso caja.Tag Is Nothing Then
+                                                   caja.Tag = "i" : Pulsar(caja.ActiveControl, CType(AscW("i"c), Keys), "PostMessage", &H102)
+                                                   Return
+                                               End If
+                                               CerrarAvisos()
+                                               Dim d = Application.OpenForms.OfType(Of FrmAdicional_LineaDetalle).FirstOrDefault
+                                               If avisos = Me.Avisos AndAlso d IsNot Nothing AndAlso pasos.Count > 0 Then pasos.Dequeue()(d)
+                                           End Sub
+                    reloj.Start()
+                    Evento(f.dgvDetalle, "OnCellDoubleClick", New DataGridViewCellEventArgs(f.dgvDetalle.Columns("nomart").Index, 0))
+                End Using
+                Assert.Equal(1, Avisos)
+                Assert.Contains("ERROR – ", IO.File.ReadAllText(logfile))
+                Assert.True(f.Visible)
+                Assert.Equal(1, f.Detalle().Rows.Count)
+            End Using
+        Finally
+            Application.RemoveMessageFilter(filtro)
         End Try
     End Sub
 
