@@ -205,8 +205,16 @@ Public Class FrmDocumentos
         tipref = CInt(Num(Txt(r, "tipref1", "0"))) : fecref = If(IsDate(Txt(r, "fecref1")), CDate(Txt(r, "fecref1")), CType(Nothing, Date?))
         txtCodmot.Text = Cero(Txt(r, "codmot")) : txtMotivo.Text = Txt(r, "motivo") : txtComent.Text = Txt(r, "coment1")
         Dim det As DataTable = TablaDetalle()
+        AgregaLineas(det, CInt(Num(grudoc)), CInt(Num(coddoc)), CLng(Num(numinv)))
+        dgvDetalle.DataSource = det
+        TotalesdedeLookup()
+        Return True
+    End Function
+
+    ''' <summary>Adds to det the stored lines of document grudoc/coddoc/numinv, each with its article's unit.</summary>
+    Private Shared Sub AgregaLineas(det As DataTable, grudoc As Integer, coddoc As Integer, numinv As Long)
         Dim lineas As DataTable = SqlTabla(StrCon, "SELECT d.*, u.abruni FROM venDetalle d LEFT JOIN InvArticulos a ON a.codbus = d.codbus LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE d.grudoc = @grudoc AND d.coddoc = @coddoc AND d.numinv = @numinv ORDER BY d.numlin",
-            "@grudoc", CInt(Num(grudoc)), "@coddoc", CInt(Num(coddoc)), "@numinv", CLng(Num(numinv)))
+            "@grudoc", grudoc, "@coddoc", coddoc, "@numinv", numinv)
         For Each l As DataRow In lineas.Rows
             Dim n As DataRow = det.NewRow
             For Each c As DataColumn In det.Columns
@@ -214,10 +222,7 @@ Public Class FrmDocumentos
             Next
             det.Rows.Add(n)
         Next
-        dgvDetalle.DataSource = det
-        TotalesdedeLookup()
-        Return True
-    End Function
+    End Sub
 
     Private Shared Function Cero(s As String) As String
         Return If(s = "0", "", s)
@@ -462,16 +467,7 @@ Public Class FrmDocumentos
             g = ayu.Elegida
         End Using
         If Num(numerodoc) = 0 OrElse g Is Nothing Then Exit Sub
-        Dim lineas As DataTable = SqlTabla(StrCon, "SELECT d.*, u.abruni FROM venDetalle d LEFT JOIN InvArticulos a ON a.codbus = d.codbus LEFT JOIN InvUnidadMedida u ON u.coduni = a.coduni WHERE d.grudoc = @grudoc AND d.coddoc = @coddoc AND d.numinv = @numinv ORDER BY d.numlin",
-            "@grudoc", CInt(g(0)), "@coddoc", CInt(g(1)), "@numinv", CLng(g(2)))
-        Dim det As DataTable = Detalle()
-        For Each l As DataRow In lineas.Rows
-            Dim n As DataRow = det.NewRow
-            For Each c As DataColumn In det.Columns
-                If lineas.Columns.Contains(c.ColumnName) AndAlso Not IsDBNull(l(c.ColumnName)) Then n(c.ColumnName) = l(c.ColumnName)
-            Next
-            det.Rows.Add(n)
-        Next
+        AgregaLineas(Detalle(), CInt(g(0)), CInt(g(1)), CLng(g(2)))
         txtDocref.Text = g(2)
         Dim guia As DataTable = SqlTabla(StrCon, "SELECT rutcte, codsii, fecdoc FROM venEncabezado WHERE grudoc = @grudoc AND coddoc = @coddoc AND numinv = @numinv",
             "@grudoc", CInt(g(0)), "@coddoc", CInt(g(1)), "@numinv", CLng(g(2)))
