@@ -1415,7 +1415,7 @@ namespace StiReports
             //
             // Database
             //
-            this.Dictionary.Databases.Add(new Stimulsoft.Report.Dictionary.StiSqlDatabase("CONECCIONAPRIXUS", "CONECCIONAPRIXUS", @"Initial Catalog=InventarioDb;Integrated Security=False;Password=<password>;User ID=sa;Data Source=sqlserver.example,49172;Persist Security Info=False", false));
+            this.Dictionary.Databases.Add(new Stimulsoft.Report.Dictionary.StiSqlDatabase("CONECCIONAPRIXUS", "CONECCIONAPRIXUS", @"Initial Catalog=InventarioDb;Integrated Security=False;Password=" + Environment.GetEnvironmentVariable("INVENTARIODB_PASSWORD") + ";User ID=" + Environment.GetEnvironmentVariable("INVENTARIODB_USER") + @";Data Source=sqlserver.example,49172;Persist Security Info=False", false));
             //
             // sp_Registro_Sel
             //
