@@ -37,11 +37,11 @@ namespace StiReports
             // dates, so only FecIni and FecFin narrow the result; @tipo is always 4 here.
             this.sp_invEntradas_Inf.SqlCommand = "execute sp_invEntradas_Inf @uninegi,@uninegf,@numdoci,\r\n@numdocf,@emisioni,@emisionf,@codbusi,@codbusf,\r\n@famini,@famfin,@subini,@subfin,@codbodi,@codbodf,@ctactei,@ctactef,@tipo";
             this.sp_invEntradas_Inf.Parameters["@uninegi"].ParameterValue = 0;
-            // Upper bounds are passed as 999, 99999999 or "Z" to act as open ceilings; any key
+            // Upper bounds are passed as 999, 99999999, int.MaxValue or "Z" to act as open ceilings; any key
             // above these falls outside the range and its rows are dropped silently.
             this.sp_invEntradas_Inf.Parameters["@uninegf"].ParameterValue = 999;
             this.sp_invEntradas_Inf.Parameters["@numdoci"].ParameterValue = 0;
-            this.sp_invEntradas_Inf.Parameters["@numdocf"].ParameterValue = 999;
+            this.sp_invEntradas_Inf.Parameters["@numdocf"].ParameterValue = int.MaxValue;
             // FecIni and FecFin are read each time the command text is rebuilt, so changes to
             // these variables take effect on the next data request.
             this.sp_invEntradas_Inf.Parameters["@emisioni"].ParameterValue = FecIni;

@@ -59,6 +59,18 @@ INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, preuni
             Assert.Contains("Página 1 de 1", textos);
             Assert.DoesNotContain(textos, t => t.StartsWith("#%#"));
             Assert.Contains("1 @ 4 @ 901", Tags(report, "Datasp_invTrazaOC_PE_numOC"));
+
+            // An entry numbered above 999 is listed too.
+            Informes.Ejecutar(@"
+DELETE FROM invDetalle WHERE coddoc = 4 AND numinv = 1903
+DELETE FROM invEncabezado WHERE coddoc = 4 AND numinv = 1903
+INSERT INTO invEncabezado (coddoc, numinv, fecdoc, rutcte) VALUES (4, 1903, CONVERT(DATETIME, '10-07-2031', 105), 90900001)
+INSERT INTO invDetalle (coddoc, numinv, numlin, codbus, codbod, cantidad, preuni, pretot) VALUES (4, 1903, 1, 'T009A1', 901, 1, 10, 10)");
+            report = Informes.Cargar("invEntradas");
+            report["FecIni"] = new DateTime(2031, 7, 1);
+            report["FecFin"] = new DateTime(2031, 7, 31);
+            Informes.Textos(report);
+            Assert.Contains("1 @ 4 @ 1903", Tags(report, "Datasp_invTrazaOC_PE_numOC"));
         }
 
         static StiReport Traza(bool soloSaldo)
