@@ -936,7 +936,7 @@ namespace Reports
             #endregion Add datasources
 
             #region Add databases
-            this.Dictionary.Databases.Add(new Stimulsoft.Report.Dictionary.StiSqlDatabase("CONECCIONAPRIXUS", "CONECCIONAPRIXUS", "Initial Catalog=Prixus_76377910;Integrated Security=False;Password=<password>;User ID=sa;Data Sour" +
+            this.Dictionary.Databases.Add(new Stimulsoft.Report.Dictionary.StiSqlDatabase("CONECCIONAPRIXUS", "CONECCIONAPRIXUS", "Initial Catalog=Prixus_76377910;Integrated Security=False;Password=" + Environment.GetEnvironmentVariable("INVENTARIODB_PASSWORD") + ";User ID=" + Environment.GetEnvironmentVariable("INVENTARIODB_USER") + ";Data Sour" +
                         "ce=dbserver.example\\SQLEXPRESS;Persist Security Info=False", false));
             #endregion Add databases
 

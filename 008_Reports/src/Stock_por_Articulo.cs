@@ -727,8 +727,8 @@ namespace Reports
             new StiDataParameter("@periodo", (int)System.Data.SqlDbType.Int, 0)});
             this.DataSources.Add(this.sp_invInformeCorrecion);
             this.sp_invInformeCorrecion.Type = StiSqlSourceType.StoredProcedure;
-            this.Dictionary.Databases.Add(new StiSqlDatabase("ConexiónPeldarexAlremex", "ConexiónPeldarexAlremex", "Initial Catalog=PELDAREX_11111111;Integrated Security=False;Password=<password>;User ID" +
-                    "=sa;Data Source=sqlserver.example\\SQLEXPRESS;Persist Security Info=False", false));
+            this.Dictionary.Databases.Add(new StiSqlDatabase("ConexiónPeldarexAlremex", "ConexiónPeldarexAlremex", "Initial Catalog=PELDAREX_11111111;Integrated Security=False;Password=" + Environment.GetEnvironmentVariable("INVENTARIODB_PASSWORD") + ";User ID" +
+                    "=" + Environment.GetEnvironmentVariable("INVENTARIODB_USER") + ";Data Source=sqlserver.example\\SQLEXPRESS;Persist Security Info=False", false));
             this.sp_Registro_Sel.Connecting += new System.EventHandler(this.Getsp_Registro_Sel_SqlCommand);
             this.sp_invInformeCorrecion.Connecting += new System.EventHandler(this.Getsp_invInformeCorrecion_SqlCommand);
         }

@@ -1269,8 +1269,8 @@ namespace Reports
             this.DataSources.Add(this.sp_invStockValorizado);
             this.DataSources.Add(this.invFamilia);
             this.DataSources.Add(this.invSubFamilia);
-            this.Dictionary.Databases.Add(new StiSqlDatabase("ConexiónPeldarexAlremex", "ConexiónPeldarexAlremex", "Initial Catalog=PELDAREX_11111111;Integrated Security=False;Password=<password>;User ID" +
-                "=sa;Data Source=sqlserver.example\\SQLEXPRESS;Persist Security Info=False", false));
+            this.Dictionary.Databases.Add(new StiSqlDatabase("ConexiónPeldarexAlremex", "ConexiónPeldarexAlremex", "Initial Catalog=PELDAREX_11111111;Integrated Security=False;Password=" + Environment.GetEnvironmentVariable("INVENTARIODB_PASSWORD") + ";User ID" +
+                "=" + Environment.GetEnvironmentVariable("INVENTARIODB_USER") + ";Data Source=sqlserver.example\\SQLEXPRESS;Persist Security Info=False", false));
             this.sp_Registro_Sel.Connecting += new EventHandler(this.Getsp_Registro_Sel_SqlCommand);
             this.sp_invStockValorizado.Connecting += new EventHandler(this.Getsp_invStockValorizado_SqlCommand);
             this.invFamilia.Connecting += new EventHandler(this.GetinvFamilia_SqlCommand);
