@@ -137,7 +137,7 @@ namespace Reports
             this.Pages.Clear();
             this.Pages.Add(this.Page1);
 
-            // Dictionary: the SQL is set by the Connecting handlers in Report.2.cs.
+            // Dictionary: the SQL is set by the Connecting handlers in Report.DataSources.cs.
             this.sp_invConsumoListar.Parameters.AddRange(new StiDataParameter[] {
                 new StiDataParameter("@tipo", (int)System.Data.SqlDbType.Int, 0),
                 new StiDataParameter("@coduninegi", (int)System.Data.SqlDbType.Int, 0),

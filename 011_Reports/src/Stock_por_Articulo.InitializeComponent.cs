@@ -153,7 +153,7 @@ namespace Reports
             this.EndRender += new EventHandler(this.Stock_por_ArticuloWordsToEnd__EndRender);
             this.AggregateFunctions = new object[] { this.Text63_Count, this.Text61_Count, this.Text26_Sum, this.Text27_Sum };
 
-            // Dictionary: the SQL is set by the Connecting handlers in Stock_por_Articulo.3.cs.
+            // Dictionary: the SQL is set by the Connecting handlers in Stock_por_Articulo.DataSources.cs.
             this.sp_invStock_Valorizado.Parameters.AddRange(new StiDataParameter[] {
                 new StiDataParameter("@codbusi", (int)System.Data.SqlDbType.VarChar, 100),
                 new StiDataParameter("@codbusf", (int)System.Data.SqlDbType.VarChar, 100),

@@ -145,7 +145,7 @@ namespace Reports
             this.Pages.Clear();
             this.Pages.Add(this.Auxiliar);
 
-            // Dictionary: the SQL is set by the Connecting handlers in Auxiliar_de_Existencia.3.cs.
+            // Dictionary: the SQL is set by the Connecting handlers in Auxiliar_de_Existencia.DataSources.cs.
             this.sp_invAuxiliar_Existencia.Parameters.AddRange(new StiDataParameter[] {
                 new StiDataParameter("@fechai", (int)System.Data.SqlDbType.DateTime, 0),
                 new StiDataParameter("@fechaf", (int)System.Data.SqlDbType.DateTime, 0),
