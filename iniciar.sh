@@ -6,14 +6,14 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Enterprise.sln -nologo -v q
 locale -a 2>/dev/null | grep -qi '^es_CL.utf8$' || localedef -i es_CL -f UTF-8 es_CL.UTF-8 || true
-ini=001_Inventario/config.ini
+ini=Inventario/config.ini
 escucha() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 esperar() { for i in $(seq 1 120); do escucha "$1" && return 0; sleep 1; done; return 1; }
 
 sql_port=$(grep -i '^server=' "$ini" | sed 's/.*,//' | tr -d '\r')
 if ! escucha "$sql_port"; then
   mkdir -p data/sql
-  scripts=(); [ -z "$(ls -A data/sql)" ] && scripts=(001_Inventario/sql/*.sql)
+  scripts=(); [ -z "$(ls -A data/sql)" ] && scripts=(Inventario/sql/*.sql)
   dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll --port "$sql_port" --data data/sql "${scripts[@]}" > data/sqlserver.log 2>&1 &
   esperar "$sql_port"
 fi

@@ -1,5 +1,5 @@
 // Stand-in for CrystalDecisions.Shared (Crystal Reports): the parameter and logon value classes
-// that 001_Inventario fills, and the two types it names only as types.
+// that Inventario fills, and the two types it names only as types.
 using System.Collections.ObjectModel;
 
 namespace CrystalDecisions.Shared

@@ -1,5 +1,5 @@
 // Stand-in for the DevComponents DotNetBar control library (forms, message box, styles, enums).
-// Written from what 001_Inventario calls; style, colour and layout settings are stored and ignored.
+// Written from what Inventario calls; style, colour and layout settings are stored and ignored.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

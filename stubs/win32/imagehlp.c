@@ -1,5 +1,5 @@
 /* Stand-in for MakeSureDirectoryPathExists of the Windows imagehlp.dll, for the VB Declare
-   statements in 001_Inventario (ClsAcepta, ClsAceptaHotel, ClsSignatureDocto). Built as
+   statements in Inventario (ClsAcepta, ClsAceptaHotel, ClsSignatureDocto). Built as
    libimagehlp.so beside Inventario.exe, where Mono finds it.
    As on Windows, every directory up to the last separator is created and the text after it is
    taken as a file name, so "a\b\c\" creates a, a/b and a/b/c while "a\b\c" creates a and a/b.

@@ -1,5 +1,5 @@
 /* Stand-in for the INI-file functions GetPrivateProfileStringA and WritePrivateProfileStringA
-   of the Windows kernel32.dll, for the VB Declare statements in 001_Inventario's CIniClass.
+   of the Windows kernel32.dll, for the VB Declare statements in Inventario's CIniClass.
    Built as libkernel32.so beside Inventario.exe, where Mono finds it.
    They work on real INI files: "[Section]" lines and "key=value" lines, section and key names
    matched without regard to case, names and values trimmed of blanks (and of one pair of
