@@ -70,7 +70,6 @@ namespace Stimulsoft.Base.Drawing
 // internal marker so that it exists in the compiled assembly.
 namespace Stimulsoft.Base { internal static class NamespaceMarker { } }
 namespace Stimulsoft.Base.Localization { internal static class NamespaceMarker { } }
-namespace Stimulsoft.Control { internal static class NamespaceMarker { } }
 namespace Stimulsoft.Controls { internal static class NamespaceMarker { } }
 namespace Stimulsoft.Controls.Win { internal static class NamespaceMarker { } }
 namespace Stimulsoft.Controls.Win.DataVisualization.Charting { internal static class NamespaceMarker { } }
