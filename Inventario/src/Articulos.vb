@@ -101,6 +101,10 @@ Public Class Articulos
     Public Sub New(ByVal strCon As String)
         _bd = New BD(strCon)
     End Sub
+    Private Shared Function Comillas(ByVal valor As String) As String
+        If valor Is Nothing Then Return ""
+        Return valor.Replace("'", "''")
+    End Function
     Public Property codfam() As String
         Get
             Return _codfam
@@ -872,11 +876,12 @@ Public Class Articulos
         If Not IsNothing(dr) Then
             If dr.Read() Then
                 _res = True
-                dr.Close()
             Else
                 _res = False
             End If
+            dr.Close()
         End If
+        _bd.CerrarBD()
         Return _res
     End Function
 
@@ -896,7 +901,7 @@ Public Class Articulos
     End Function
     Public Function LeerBarra() As Boolean
         Dim sql As String = " SELECT nomart,codbus FROM InvArticulos WHERE "
-        sql = sql & "  codbar = '" & _codbar & "'"
+        sql = sql & "  codbar = '" & Comillas(_codbar) & "'"
 
         Dim dr As SqlClient.SqlDataReader
         dr = _bd.obtenerDatos(sql)
@@ -1134,7 +1139,7 @@ Public Class Articulos
         Dim sql As String
         If _isondatabase Then
             sql = " UPDATE InvArticulos "
-            sql = sql & " SET    codbar  = '" & _codbar & "'"
+            sql = sql & " SET    codbar  = '" & Comillas(_codbar) & "'"
             sql = sql & "       ,nomart  = '" & _nomart & "'"
             sql = sql & "       ,nomart2  = '" & _nomart2 & "'"
             sql = sql & "       ,coment  = '" & _coment & "'"
@@ -1146,7 +1151,7 @@ Public Class Articulos
             sql = sql & "       ,comision  =  " & Comision.ToString.Replace(",", ".")
             sql = sql & "       ,medalt  =  " & _medalt
             sql = sql & "       ,faccon  =  " & _faccon.Replace(",", ".")
-            sql = sql & "       ,codalt  = '" & _codalt & "'"
+            sql = sql & "       ,codalt  = '" & Comillas(_codalt) & "'"
             sql = sql & "       ,stomin  =  " & _stomin.Replace(",", ".")
             sql = sql & "       ,stomax  =  " & _stomax.Replace(",", ".")
             sql = sql & "       ,salini  =  " & _salini.Replace(",", ".")
@@ -1162,11 +1167,11 @@ Public Class Articulos
             sql = sql & "       ,balanza  =  " & _balanza
             sql = sql & "       ,compuesto  =  " & _compuesto
             sql = sql & "       ,activo  =  " & _activo
-            sql = sql & "       ,fechaing = '" & _fechaing & "'"
-            sql = sql & "       ,editadesc = '" & _editadesc & "'"
+            sql = sql & "       ,fechaing = '" & Comillas(_fechaing) & "'"
+            sql = sql & "       ,editadesc = '" & Comillas(_editadesc) & "'"
             sql = sql & "       ,impvariable  =  " & _impvariable.Replace(",", ".")
             sql = sql & "       ,impbase  =  " & _impbase.Replace(",", ".")
-            sql = sql & "       ,sistema  =  '" & _sistema & "'"
+            sql = sql & "       ,sistema  =  '" & Comillas(_sistema) & "'"
             sql = sql & "       ,talla = '" & _talla & "'"
             sql = sql & "       ,color = '" & _color & "'"
             sql = sql & "       ,caracteristica = '" & _caracteristica & "'"
@@ -1175,9 +1180,9 @@ Public Class Articulos
             sql = sql & "       ,ultimoPrecioCompra = " & _ultimoPrecioCompra.ToString.Replace(",", ".")
 
             sql = sql & " WHERE "
-            sql = sql & "     codfam = '" & _codfam & "'"
-            sql = sql & " AND codsub = '" & _codsub & "'"
-            sql = sql & " AND codart = '" & _codart & "'"
+            sql = sql & "     codfam = '" & Comillas(_codfam) & "'"
+            sql = sql & " AND codsub = '" & Comillas(_codsub) & "'"
+            sql = sql & " AND codart = '" & Comillas(_codart) & "'"
         Else
             sql = " INSERT INTO InvArticulos ("
             sql = sql & "codfam"
@@ -1229,12 +1234,12 @@ Public Class Articulos
             sql = sql & ",ultimoPrecioCompra"
             sql = sql & ")"
             sql = sql & " VALUES ( "
-            sql = sql & " '" & _codfam & "'"
-            sql = sql & ",'" & _codsub & "'"
-            sql = sql & ",'" & _codart & "'"
-            sql = sql & ",'" & _codbar & "'"
+            sql = sql & " '" & Comillas(_codfam) & "'"
+            sql = sql & ",'" & Comillas(_codsub) & "'"
+            sql = sql & ",'" & Comillas(_codart) & "'"
+            sql = sql & ",'" & Comillas(_codbar) & "'"
             sql = sql & ",'" & _nomart & "'"
-            sql = sql & ",'" & _nomart & "'"
+            sql = sql & ",'" & _nomart2 & "'"
             sql = sql & ",'" & _coment & "'"
             sql = sql & "," & _monori
             sql = sql & "," & _coduni
@@ -1243,7 +1248,7 @@ Public Class Articulos
             sql = sql & "," & Comision.ToString.Replace(",", ".")
             sql = sql & "," & _medalt
             sql = sql & ",0" & _faccon.Replace(",", ".")
-            sql = sql & ",'" & _codalt & "'"
+            sql = sql & ",'" & Comillas(_codalt) & "'"
             sql = sql & ",0" & _stomin.Replace(",", ".")
             sql = sql & ",0" & _stomax.Replace(",", ".")
             sql = sql & ",0" & _stogen.Replace(",", ".")
@@ -1266,12 +1271,12 @@ Public Class Articulos
             sql = sql & "," & _balanza
             sql = sql & "," & _compuesto
             sql = sql & ",0" & _activo
-            sql = sql & ",'" & fechaing & "'"
+            sql = sql & ",'" & Comillas(fechaing) & "'"
             sql = sql & "," & _editadesc
 
             sql = sql & "," & _impvariable.Replace(",", ".")
             sql = sql & "," & _impbase.Replace(",", ".")
-            sql = sql & ",'" & _sistema & "'"
+            sql = sql & ",'" & Comillas(_sistema) & "'"
             sql = sql & ",'" & _talla & "'"
             sql = sql & ",'" & _color & "'"
             sql = sql & ",'" & _caracteristica & "'"
@@ -1281,9 +1286,8 @@ Public Class Articulos
             sql = sql & "," & _ultimoPrecioCompra.ToString.Replace(",", ".")
             sql = sql & ")"
         End If
-        _bd.EjecutarSQL(sql, False, True)
-        _isondatabase = True
-        Grabar = True
+        Grabar = _bd.EjecutarSQL(sql, False, True)
+        If Grabar Then _isondatabase = True
         _bd.CerrarBD()
     End Function
 
@@ -1296,16 +1300,16 @@ Public Class Articulos
             Dim sql As String
             sql = " DELETE InvArticulos WHERE "
             If _codart <> "" Then
-                sql = sql & "     codart = '" & _codart & "'"
-                sql = sql & " and codfam = '" & _codfam & "'"
-                sql = sql & " and codsub = '" & _codsub & "'"
+                sql = sql & "     codart = '" & Comillas(_codart) & "'"
+                sql = sql & " and codfam = '" & Comillas(_codfam) & "'"
+                sql = sql & " and codsub = '" & Comillas(_codsub) & "'"
             ElseIf _codbar <> "" Then
-                sql = sql & " codbar = '" & _codbar & "'"
+                sql = sql & " codbar = '" & Comillas(_codbar) & "'"
             End If
             _bd.EjecutarSQL(sql, False, True)
             res = True
         End If
-        _isondatabase = True
+        _isondatabase = False
         Borrar = res
         _bd.CerrarBD()
     End Function
@@ -1403,6 +1407,7 @@ Public Class Articulos
         Dim sql As String
         Dim res As Boolean
 
+        res = True
         If folio_con <> "" Then
 
             sql = " UPDATE InvCierreToma "
@@ -1412,7 +1417,7 @@ Public Class Articulos
             sql = sql & "    AND documento = 0 "
             sql = sql & "    AND codbus = '" & _codbus & "'"
             sql = sql & "    AND CONVERT(DATE,fecha_toma) = '" & _fec_toma & "'"
-            _bd.EjecutarSQL(sql, False, True)
+            res = _bd.EjecutarSQL(sql, False, True)
         End If
 
         If folio_dev <> "" Then
@@ -1425,8 +1430,9 @@ Public Class Articulos
             sql = sql & "    AND codbus = '" & _codbus & "'"
             sql = sql & "    AND CONVERT(DATE,fecha_toma) = '" & _fec_toma & "'"
 
-            _bd.EjecutarSQL(sql, False, True)
+            res = _bd.EjecutarSQL(sql, False, True) AndAlso res
         End If
+        Return res
     End Function
 
     Public Function Limpiar_Toma() As Boolean
@@ -1608,7 +1614,7 @@ Public Class Articulos
         sql = sql & "     codbus = '" & _codbus & "'"
 
 
-        _bd.EjecutarSQL(sql, False, True)
+        Actualiza_UltimoPrecio = _bd.EjecutarSQL(sql, False, True)
     End Function
 
     Public Function StockBodegaTotal(ByVal CODIGO As String, ByVal CODBOD As Integer) As Decimal
@@ -1811,15 +1817,15 @@ Public Class Articulos
         Dim sql As String
 
         sql = "  sp_inv_grillaArticulos "
-        sql = sql & " '" & filtro("bodega") & "'"
-        sql = sql & ", '" & filtro("listaprecio") & "'"
-        sql = sql & ", '" & filtro("caracteristica") & "'"
-        sql = sql & ", '" & filtro("familia") & "'"
-        sql = sql & ", '" & filtro("subfamilia") & "'"
-        sql = sql & ", '" & filtro("codbus") & "'"
-        sql = sql & ", '" & filtro("codbar") & "'"
-        sql = sql & ", '" & filtro("nomart") & "'"
-        sql = sql & ", '" & filtro("tipo") & "'"
+        sql = sql & " '" & Comillas(filtro("bodega")) & "'"
+        sql = sql & ", '" & Comillas(filtro("listaprecio")) & "'"
+        sql = sql & ", '" & Comillas(filtro("caracteristica")) & "'"
+        sql = sql & ", '" & Comillas(filtro("familia")) & "'"
+        sql = sql & ", '" & Comillas(filtro("subfamilia")) & "'"
+        sql = sql & ", '" & Comillas(filtro("codbus")) & "'"
+        sql = sql & ", '" & Comillas(filtro("codbar")) & "'"
+        sql = sql & ", '" & Comillas(filtro("nomart")) & "'"
+        sql = sql & ", '" & Comillas(filtro("tipo")) & "'"
         _bd.SetSentencia(sql)
         Return _bd.ObtenerDataset
     End Function
@@ -1882,9 +1888,10 @@ Public Class Articulos
                 revisaEncabezado = True
             End If
         Else
-            dr.Close()
-            _bd.CerrarBD()
+            revisaEncabezado = False
         End If
+        dr.Close()
+        _bd.CerrarBD()
     End Function
 
     Function grabaEnc(ByVal existe As Integer) As Boolean
