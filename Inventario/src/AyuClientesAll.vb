@@ -69,6 +69,8 @@ Public Class ayuClientesAll
             FormatGrid()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            CoNNectdb.Dispose()
         End Try
     End Sub
 
@@ -150,6 +152,8 @@ Public Class ayuClientesAll
             CoNNectdb.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            CoNNectdb.Dispose()
         End Try
     End Sub
 
