@@ -147,7 +147,7 @@ Public Class AyuConsultaArticulos
             da.SelectCommand.Parameters.AddWithValue("@exacta", 0)
             da.SelectCommand.Parameters.AddWithValue("@compuestos", compuestos)
             da.SelectCommand.Parameters.AddWithValue("@facturables", facturables)
-            da.SelectCommand.Parameters.AddWithValue("@balanza", facturables)
+            da.SelectCommand.Parameters.AddWithValue("@balanza", balanza)
             da.SelectCommand.Parameters.AddWithValue("@origen", origen)
             da.SelectCommand.Parameters.AddWithValue("@sistema", sistema)
 
@@ -204,6 +204,8 @@ Public Class AyuConsultaArticulos
             ' Errors are only shown to the user, and the method then carries on with whatever the
             ' grid holds.
             MsgBox(ex.Message)
+        Finally
+            Cn.Dispose()
         End Try
 
         ' Counts the rows after the exact filter, not the server total.
@@ -551,6 +553,7 @@ Public Class AyuConsultaArticulos
     End Sub
 
     Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX1.Click
+        If IsNothing(Me.dgvAyuda.CurrentRow) Then Exit Sub
         Dim Codbus As String = Me.dgvAyuda.CurrentRow.Cells("codbus").Value
         LlamaStock(Codbus, Me)
     End Sub
@@ -584,6 +587,7 @@ Public Class AyuConsultaArticulos
     End Function
 
     Private Sub ButtonX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX2.Click
+        If IsNothing(Me.dgvAyuda.CurrentRow) Then Exit Sub
         Dim codbus As String = Me.dgvAyuda.CurrentRow.Cells("codbus").Value
         Dim nomart As String = Me.dgvAyuda.CurrentRow.Cells("nomart").Value
         LLamaImagenes(codbus, nomart)
@@ -604,6 +608,7 @@ Public Class AyuConsultaArticulos
     End Sub
 
     Private Sub ButtonX3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX3.Click
+        If IsNothing(Me.dgvAyuda.CurrentRow) Then Exit Sub
         Dim codbus As String = Me.dgvAyuda.CurrentRow.Cells("codbus").Value
         Dim nomart As String = Me.dgvAyuda.CurrentRow.Cells("nomart").Value
         LLamaUbicaciones(codbus, nomart)
@@ -653,6 +658,7 @@ Public Class AyuConsultaArticulos
     End Sub
 
     Private Sub dgvAyuda_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellClick
+        If IsNothing(Me.dgvAyuda.CurrentCell) Then Exit Sub
         ' The mark is flipped here on each click on a Sel cell.
         If Me.dgvAyuda.CurrentCell.OwningColumn.Name = "Sel" Then
 
@@ -808,7 +814,7 @@ Public Class AyuConsultaArticulos
     End Sub
 
     Private Sub BtnSeriesLotes_Click(sender As Object, e As EventArgs) Handles BtnSeriesLotes.Click
-        If Me.dgvAyuda.CurrentRow.Index <> -1 Then
+        If Not IsNothing(Me.dgvAyuda.CurrentRow) AndAlso Me.dgvAyuda.CurrentRow.Index <> -1 Then
             Dim frm As New AyuConsultaSeriesLotes
             frm.CODBUS = Me.dgvAyuda.CurrentRow.Cells("codbus").Value
             frm.Show()
