@@ -177,6 +177,9 @@ Public Class AyuConsultaSeriesLotes
         Catch ex As Exception
             MsgBox(ex.Message)
 
+        Finally
+            cnx.Dispose()
+
         End Try
 
         dgvAyuda.Refresh()
