@@ -230,6 +230,8 @@ Public Class AyuConsultaStock
             Next
         Catch exc As Exception
             MsgBox(exc.Message)
+        Finally
+            cn.Dispose()
         End Try
         Me.dgvAyuda.Refresh()
         Me.dgvAyuda.Focus()
