@@ -74,13 +74,20 @@ Public Class AyuFormaPago
             cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
     End Sub
 
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
 
         Dim filaa As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim columnaa As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim columnaa As Integer = 0
+        If dgvAyuda.CurrentCell IsNot Nothing Then
+            columnaa = dgvAyuda.CurrentCell.ColumnIndex
+        ElseIf colum IsNot Nothing Then
+            columnaa = CInt(colum)
+        End If
 
         Select Case e.KeyChar
 
@@ -98,6 +105,7 @@ Public Class AyuFormaPago
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         ' Cells(0) is by column index, not display order, so dragging columns still returns the
         ' code.
@@ -144,6 +152,8 @@ Public Class AyuFormaPago
             cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
     End Sub
 
@@ -158,8 +168,10 @@ Public Class AyuFormaPago
     Private Sub dgvAyuda_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape does not cancel: it returns the current row just like Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigopag = row.Cells(0).Value
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigopag = row.Cells(0).Value
+            End If
             Me.Close()
         End If
     End Sub
