@@ -55,6 +55,8 @@ Public Class ayuMarcas
         Catch ex As Exception
             ' On any error the grid keeps its previous contents.
             MsgBox(ex.Message)
+        Finally
+            Cnn.Dispose()
         End Try
 
 
@@ -135,9 +137,10 @@ Public Class ayuMarcas
     Public Sub FILTRAR()
 
         Dim strSQL As String = ""
+        Dim Cnn As SqlConnection = Nothing
         Try
 
-            Dim Cnn As SqlConnection = New SqlConnection(StrCon)
+            Cnn = New SqlConnection(StrCon)
 
             Cnn.Open()
 
@@ -194,6 +197,8 @@ Public Class ayuMarcas
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If Cnn IsNot Nothing Then Cnn.Dispose()
         End Try
 
     End Sub
