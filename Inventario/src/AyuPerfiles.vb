@@ -50,6 +50,7 @@ Public Class AyuPerfiles
     Private Sub ayuperfiles_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) = False Then
             Me.Close()
+            Exit Sub
         End If
 
         Listado.DataSource = Nothing
@@ -76,10 +77,13 @@ Public Class AyuPerfiles
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
     End Sub
 
     Private Sub Listado_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles Listado.CellDoubleClick
+        If Listado.CurrentRow Is Nothing Then Exit Sub
         Dim hilo_com As DataGridViewRow = Listado.Rows(Listado.CurrentRow.Index)
         perfil = hilo_com.Cells(0).Value
         Me.Close()
