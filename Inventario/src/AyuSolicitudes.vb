@@ -235,13 +235,14 @@ Public Class ayuSolicitudes
             sql += " CASE WHEN e.tipo = 1 THEN 'INSUMO/MP' WHEN e.tipo = 2 THEN 'ABASTECIMIENTO' END AS tipodoc"
             sql += " FROM invEncabezado e"
             sql += " INNER JOIN SaldosPorSolicitud s ON e.numinv = s.numinv"
-            sql += " WHERE (e.coddoc = 8"
+            sql += " WHERE ((e.coddoc = 8"
             sql += " AND e.tipo =" & tipo & ") "
             ' When tipo2 is 2, requisitions of that type are added to the result alongside those
             ' of tipo.
             If tipo2 = 2 Then
                 sql += " OR (e.coddoc = 8 AND e.tipo =" & tipo2 & ")"
             End If
+            sql += ")"
             ' A cerrada of 2 means no filter on the closed flag. Any other value must match
             ' e.cerrado exactly.
             sql += IIf(cerrada = 2, "", " AND e.cerrado = " & cerrada)
@@ -280,6 +281,8 @@ Public Class ayuSolicitudes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -289,7 +292,7 @@ Public Class ayuSolicitudes
             Pn_Buscar.Visible = False
         End If
 
-        If e.KeyChar = Chr(135) Then
+        If e.KeyChar = Chr(27) Then
             txtBuscar.Text = ""
             FILTRAR()
             Pn_Buscar.Visible = False
@@ -304,7 +307,7 @@ Public Class ayuSolicitudes
             Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
 
             'VALIDA ESTADO DE APROBACION
-            If parametrosInv.aprobaciones = 1 Then
+            If tipo = 2 AndAlso parametrosInv.aprobaciones = 1 Then
                 If row.Cells("aprobacion").Value = 0 Then
                     MessageBoxEx.Show("Solicitud no Aprobada", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
