@@ -6,6 +6,7 @@ Imports System.Data.SqlClient
 Public Class BD
     Implements IDisposable
     Private conBD As SqlConnection
+    Private _cadenaCon As String
     Private _sentenciaSQL As String
     Private _mensaje As String
     Public pkregistro As Boolean = False
@@ -25,6 +26,7 @@ Public Class BD
     End Sub
 
     Public Sub New(strCon As String)
+        _cadenaCon = strCon
         conBD = New SqlConnection(strCon)
     End Sub
 
@@ -110,6 +112,7 @@ Public Class BD
         ' returns False. The timeout is 190 seconds.
         Try
             AbrirBD()
+            If conBD.State <> ConnectionState.Open Then Return False
             Dim cmd As New SqlCommand(sql, conBD)
             cmd.CommandTimeout = 190
 
@@ -145,6 +148,8 @@ Public Class BD
             End If
 
             Return False
+        Finally
+            CerrarBD()
         End Try
 
     End Function
@@ -218,6 +223,8 @@ Public Class BD
         Catch ex As Exception
             Log(dirdellog, $"ERROR – ‘{"Error al Obtener Datos " & ex.Message.Trim}’", sql, True, MessageBoxIcon.Warning, "Error al Obtener Datos", True)
             Return Nothing
+        Finally
+            CerrarBD()
         End Try
     End Function
 
@@ -275,6 +282,8 @@ Public Class BD
         Catch ex As Exception
             info = "Servidor: " + conBD.DataSource.ToString + "   BD: " + conBD.Database.ToString
             Log(dirdellog, $"ERROR {ex.Message}", info + " - " + ex.StackTrace, True, MessageBoxIcon.Error, info, True)
+        Finally
+            conBD.Close()
         End Try
     End Function
 
@@ -300,12 +309,13 @@ Public Class BD
     End Function
 
     ''' <summary>
-    ''' Dispose means this connection cannot be opened again. Methods that call AbrirBD get a new
-    ''' one.
+    ''' The disposed connection is replaced by a new one built from the string passed to New.
+    ''' Methods that call AbrirBD get a new one.
     ''' </summary>
     Public Sub CerrarBD()
         conBD.Close()
         conBD.Dispose()
+        conBD = New SqlConnection(_cadenaCon)
     End Sub
 
 End Class
