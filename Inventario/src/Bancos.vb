@@ -124,7 +124,7 @@ Public Class Bancos
 
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
 
     End Function
 
