@@ -169,7 +169,7 @@ Public Class Bodega
 
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
 
