@@ -190,7 +190,7 @@ Public Class CalculoCostos
             sql = "UPDATE invArticulos "
             ' Double.ToString follows the current culture. Swapping the comma makes 12,5 read as
             ' 12.5 in SQL.
-            sql = sql & " SET stogen = stogen " & operacion & cantidad.ToString.Replace(",", ".") & ", s" & bodegaorigen & " = s" & bodegaorigen & operacion & cantidad.ToString.Replace(",", ".")
+            sql = sql & " SET stogen = stogen " & operacion & " " & cantidad.ToString.Replace(",", ".") & ", s" & bodegaorigen & " = s" & bodegaorigen & " " & operacion & " " & cantidad.ToString.Replace(",", ".")
             sql = sql & " WHERE (codbus = '" & Replace(articulo, "'", "''") & "')"
             _bd.EjecutarSQL(sql, False, True)
         Else
@@ -305,6 +305,7 @@ Public Class CalculoCostos
             rowUltimoCosto("stockBodega") = stockbod
             rowUltimoCosto("ordenid") = ordenid
         End If
+        retval = True
 
         Return retval
 
