@@ -33,8 +33,8 @@ Public Class ClsAceptaHotel
         'si no existe créalo. 
         If Len(Dir(sDirPath, FileAttribute.Directory)) = 0 Then
             MakeSureDirectoryPathExists(sDirPath)
-            Create_Directory = Len(Dir(sDirPath, FileAttribute.Directory)) = 0
         End If
+        Create_Directory = Len(Dir(sDirPath, FileAttribute.Directory)) <> 0
 
     End Function
 
