@@ -131,7 +131,7 @@ Public Class ClsDevolucion
         Dim datos As SqlDataReader
         strSql = " SELECT * FROM Invencabezado "
         strSql += "WHERE coddoc = " & codigodoc
-        strSql += "AND   numinv = " & _numinv
+        strSql += "AND   numinv = '" & Replace(_numinv, "'", "''") & "'"
         If _numinv <> "" Then
             datos = _bd.obtenerDatos(strSql)
             If datos.Read Then
@@ -139,6 +139,8 @@ Public Class ClsDevolucion
                 _rutcte = datos.Item("rutcte")
                 _tipref1 = datos.Item("tipref1")
                 _docref1 = datos.Item("docref1")
+                _codmon = datos.Item("codmon")
+                _monpar = datos.Item("monpar")
                 _codcen = datos.Item("codcen")
                 _codbod = datos.Item("codbod")
                 _boddes = datos.Item("boddes")
@@ -161,19 +163,19 @@ Public Class ClsDevolucion
         If _isondatabase Then
             strSql = " UPDATE InvEncabezado "
             strSql += " SET    fecdoc = '" & Replace(_fecdoc, "'", "''") & "'"
-            strSql += "       ,rutcte =  " & _rutcte
-            strSql += "       ,tipref1 = " & _tipref1
-            strSql += "       ,docref1 = " & _docref1
-            strSql += "       ,codmon =  0" & _codmon
+            strSql += "       ,rutcte =  '" & Replace(_rutcte, "'", "''") & "'"
+            strSql += "       ,tipref1 = '" & Replace(_tipref1, "'", "''") & "'"
+            strSql += "       ,docref1 = '" & Replace(_docref1, "'", "''") & "'"
+            strSql += "       ,codmon =  '0" & Replace(_codmon, "'", "''") & "'"
             strSql += "       ,monpar =  0" & _monpar
-            strSql += "       ,codbod =  " & _codbod
-            strSql += "       ,codcen =  " & _codcen
-            strSql += "       ,boddes =  " & _boddes
+            strSql += "       ,codbod =  '" & Replace(_codbod, "'", "''") & "'"
+            strSql += "       ,codcen =  '" & Replace(_codcen, "'", "''") & "'"
+            strSql += "       ,boddes =  '" & Replace(_boddes, "'", "''") & "'"
             strSql += "       ,glosa  = '" & Replace(_glosa, "'", "''") & "'"
             strSql += "       ,logmod = 'ADMIN' "
             strSql += "       ,fecmod = '" & Date.Today.ToShortDateString.ToString.Trim & "'"
             strSql += " WHERE  coddoc = " & codigodoc
-            strSql += "   AND  numinv =  " & _numinv
+            strSql += "   AND  numinv =  '" & Replace(_numinv, "'", "''") & "'"
         Else
             strSql = " INSERT INTO InvEncabezado (coddoc "
             strSql += "                       ,numinv "
@@ -184,6 +186,7 @@ Public Class ClsDevolucion
             strSql += "                       ,codmon "
             strSql += "                       ,monpar "
             strSql += "                       ,codbod "
+            strSql += "                       ,codcen "
             strSql += "                       ,boddes "
             strSql += "                       ,glosa "
             strSql += "                       ,loging "
@@ -192,15 +195,16 @@ Public Class ClsDevolucion
             strSql += "                       ,fecmod "
             strSql += ")"
             strSql += " VALUES ( " & codigodoc
-            strSql += "         ," & _numinv
+            strSql += "         ,'" & Replace(_numinv, "'", "''") & "'"
             strSql += "         ,'" & Replace(_fecdoc, "'", "''") & "'"
-            strSql += "         ," & _rutcte
-            strSql += "         ," & _tipref1
-            strSql += "         ," & _docref1
-            strSql += "         ,0" & _codmon
+            strSql += "         ,'" & Replace(_rutcte, "'", "''") & "'"
+            strSql += "         ,'" & Replace(_tipref1, "'", "''") & "'"
+            strSql += "         ,'" & Replace(_docref1, "'", "''") & "'"
+            strSql += "         ,'0" & Replace(_codmon, "'", "''") & "'"
             strSql += "         ,0" & _monpar
-            strSql += "         ," & _codbod
-            strSql += "         ," & _boddes
+            strSql += "         ,'" & Replace(_codbod, "'", "''") & "'"
+            strSql += "         ,'" & Replace(_codcen, "'", "''") & "'"
+            strSql += "         ,'" & Replace(_boddes, "'", "''") & "'"
             strSql += "         ,'" & Replace(_glosa, "'", "''") & "'"
             strSql += "         , 'ADMIN' "
             strSql += "         ,'" & Date.Today.ToShortDateString.ToString.Trim & "'"
@@ -220,11 +224,11 @@ Public Class ClsDevolucion
         If _isondatabase Then
             strSql = " DELETE InvEncabezado "
             strSql += " WHERE  coddoc = " & codigodoc
-            strSql += " AND    numinv = " & _numinv
+            strSql += " AND    numinv = '" & Replace(_numinv, "'", "''") & "'"
             _bd.EjecutarSQL(strSql, False, True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
 End Class
