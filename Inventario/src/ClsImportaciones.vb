@@ -750,7 +750,7 @@ Public Class ClsImportaciones
             sql &= "       ,totalLineaPesos  = " & _totallineapesos.F2_FormattedValue
             sql &= "       ,asigGastoAnex  = " & _asiggastoanexo.F2_FormattedValue
             sql &= "       ,costoUniFin  = " & _costounifinal.F2_FormattedValue
-            sql &= "       ,logmod  = '" & Replace(_loging, "'", "''") & "'"
+            sql &= "       ,logmod  = '" & Replace(_logmod, "'", "''") & "'"
             sql &= "       ,fecmod  = GETDATE() "
             sql &= " WHERE  nimport  =  " & _numimport
             sql &= " AND  numlinea  =  " & _numlineadetalle
@@ -790,7 +790,7 @@ Public Class ClsImportaciones
         End If
 
         _bd.EjecutarSQL(sql, False, True)
-        _insertEncabezado = True
+        _insertDetalle = True
         Return True
     End Function
     Public Function Eliminar(ByVal lineas As Integer) As Boolean
