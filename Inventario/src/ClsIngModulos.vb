@@ -1153,8 +1153,8 @@ Public Class ClsIngModulos
     End Property
 
     ''' <summary>
-    ''' LeerPermisos resets nodo101 to nodo110 but never loads them. After that call they read
-    ''' "False" whatever the database holds.
+    ''' LeerPermisos resets nodo101 to nodo110 and then loads them. After that call they hold the
+    ''' String form of the loaded column, or "False" when no row is found.
     ''' </summary>
     Public Property nodo101 As String
         Get
@@ -1918,8 +1918,18 @@ Public Class ClsIngModulos
             _nodo098 = reader("nodo098")
             _nodo099 = reader("nodo099")
             _nodo100 = reader("nodo100")
-            ' Loading skips from nodo100 to nodo111, so nodo101 to nodo110 keep "False". Reading
-            ' nodo113 before nodo112 has no effect, because each column is looked up by name.
+            _nodo101 = reader("nodo101")
+            _nodo102 = reader("nodo102")
+            _nodo103 = reader("nodo103")
+            _nodo104 = reader("nodo104")
+            _nodo105 = reader("nodo105")
+            _nodo106 = reader("nodo106")
+            _nodo107 = reader("nodo107")
+            _nodo108 = reader("nodo108")
+            _nodo109 = reader("nodo109")
+            _nodo110 = reader("nodo110")
+            ' Reading nodo113 before nodo112 has no effect, because each column is looked up by
+            ' name.
             _nodo111 = reader("nodo111")
             _nodo113 = reader("nodo113")
             _nodo112 = reader("nodo112")
