@@ -1154,7 +1154,8 @@ Public Class ClsIngModulosVentas
 
         ' Only the first row supplies the flags. When there is none, the fields keep the values
         ' set above or left by earlier calls.
-        If reader.Read Then
+        Dim hayFila As Boolean = reader.Read
+        If hayFila Then
             ' Each column is matched by name and converted to String implicitly, so a bit column
             ' arrives as "True" or "False". A column name the procedure does not return raises
             ' IndexOutOfRangeException. A NULL value cannot convert to String and throws. In both
@@ -1261,7 +1262,7 @@ Public Class ClsIngModulosVentas
             _nodo100 = reader.Item("nodo100")
         End If
 
-        If reader.Read Then
+        If hayFila Then
             If Not IsDBNull(reader.Item("login")) Then _login = Trim(reader.Item("login"))
 
             _isondatabase = True
