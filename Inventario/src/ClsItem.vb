@@ -52,7 +52,7 @@ Public Class ClsItem
     End Property
     Public Function Leer() As Boolean
         Dim sql As String = " SELECT * FROM ConItem "
-        sql &= " WHERE codigo = " & _coditem
+        sql &= " WHERE codigo = '" & Replace(_coditem, "'", "''") & "'"
         Dim dr As SqlDataReader
         dr = _bd.obtenerDatos(sql)
         If dr.Read Then
@@ -80,7 +80,7 @@ Public Class ClsItem
             sql &= ",       logmod = '" & login_id & "'"
             sql &= ",       fecmod = GETDATE()"
             sql &= ",       unineg = 0" & _unineg
-            sql &= " WHERE   codigo = " & _coditem
+            sql &= " WHERE   codigo = '" & Replace(_coditem, "'", "''") & "'"
 
         Else
             sql = " INSERT INTO conitem (codigo,descripcion "
@@ -90,7 +90,7 @@ Public Class ClsItem
             sql &= "                   ,loging"
             sql &= "                   ,logmod"
             sql &= ")"
-            sql &= " VALUES ( " & _coditem
+            sql &= " VALUES ( '" & Replace(_coditem, "'", "''") & "'"
             sql &= "         ,'" & Replace(_nomitem, "'", "''") & "'"
             sql &= "         ,'" & Replace(_ctaitem, "'", "''") & "'"
             sql &= "         ," & _activo
@@ -107,17 +107,16 @@ Public Class ClsItem
     Public Function Borrar() As Boolean
         If _isondatabase Then
             Dim sql As String = " DELETE conitem "
-            sql &= " WHERE  codigo = " & _coditem
-            _bd.EjecutarSQL(sql, False, True)
-            Borrar = True
+            sql &= " WHERE  codigo = '" & Replace(_coditem, "'", "''") & "'"
+            Borrar = _bd.EjecutarSQL(sql, False, True)
         End If
-        _isondatabase = True
+        If Borrar Then _isondatabase = False
     End Function
     Public Function Uso() As Boolean
         Dim dr As SqlDataReader
         Dim sql As String
         sql = " select COUNT(numero) as Total from conComprobantes"
-        sql &= " WHERE item = " & _coditem
+        sql &= " WHERE item = '" & Replace(_coditem, "'", "''") & "'"
         dr = _bd.obtenerDatos(sql)
         Uso = False
         If IsNothing(dr) Then
@@ -127,6 +126,7 @@ Public Class ClsItem
                 If dr.Read Then
                     If CInt(dr("Total")) > 0 Then
                         Uso = True
+                        dr.Close()
                         Exit Function
                     End If
                 End If
