@@ -15,6 +15,9 @@ Public Class ClsListaPrecio
     Public Sub New(ByVal strCon As String)
         _bd = New BD(strCon)
     End Sub
+    Private Function CodigoSql() As String
+        Return "'" & Replace(Trim(_Codigo), "'", "''") & "'"
+    End Function
     Public Property codigo() As String
         Get
             Return _Codigo
@@ -80,7 +83,7 @@ Public Class ClsListaPrecio
         End Set
     End Property
     Public Function Leer_Encabezado() As Boolean
-        sql = "SELECt * FROM         InvListaencabezadorango WHERE codlis= " & Trim(_Codigo)
+        sql = "SELECt * FROM         InvListaencabezadorango WHERE codlis= " & CodigoSql()
         Dim dr As SqlDataReader
         dr = _bd.obtenerDatos(sql)
         If dr.Read Then
@@ -98,7 +101,7 @@ Public Class ClsListaPrecio
         End If
     End Function
     Public Function Leer_Encabezado_Rango() As Boolean
-        sql = "SELECt * FROM INVListaencabezadorango WHERE codlis=  " & Trim(_Codigo)
+        sql = "SELECt * FROM INVListaencabezadorango WHERE codlis=  " & CodigoSql()
         Dim dr As SqlDataReader
         dr = _bd.obtenerDatos(sql)
         If dr.Read Then
@@ -116,7 +119,7 @@ Public Class ClsListaPrecio
         End If
     End Function
     Public Function Leer_Detalle() As Boolean
-        sql = "Sp_VenListaDetalle_Sel " & Trim(_Codigo) & ", '" & Replace(Trim(_CodBus), "'", "''") & "',2"
+        sql = "Sp_VenListaDetalle_Sel " & CodigoSql() & ", '" & Replace(Trim(_CodBus), "'", "''") & "',2"
         Dim dr As SqlDataReader
         dr = _bd.obtenerDatos(sql)
         If dr.Read Then
@@ -148,21 +151,21 @@ Public Class ClsListaPrecio
         End If
     End Function
     Public Function ActualizaPrecio() As Boolean
-        sql = "Sp_VenActualiza_Precio " & _Codigo & ", '" & Replace(_CodBus, "'", "''") & "', " & _PreLis & ",2"
-        _bd.EjecutarSQL(sql, False, True)
+        sql = "Sp_VenActualiza_Precio " & CodigoSql() & ", '" & Replace(_CodBus, "'", "''") & "', " & _PreLis & ",2"
+        If Not _bd.EjecutarSQL(sql, False, True) Then Return False
         Return True
     End Function
     Public Function Grabar() As Boolean
         'Grabar Encabezado.
-        sql = "Sp_venListaEncabezado_Ins " & _Codigo & ", '" & Replace(_Nombre, "'", "''") & "', '" & _F_Inicio & "', '" & F_Termino & "'"
+        sql = "Sp_venListaEncabezado_Ins " & CodigoSql() & ", '" & Replace(_Nombre, "'", "''") & "', '" & _F_Inicio.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "', '" & F_Termino.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'"
         sql &= ",2"
-        _bd.EjecutarSQL(sql, False, True)
+        If Not _bd.EjecutarSQL(sql, False, True) Then Return False
         _isondatabase = True
         Return True
     End Function
     Public Function Grabar_Rango() As Boolean
         'Grabar Encabezado.
-        sql = "Sp_venListaEncabezadoRango_Ins " & _Codigo & ", '" & Replace(_Nombre, "'", "''") & "', '" & _F_Inicio & "', '" & F_Termino & "'"
+        sql = "Sp_venListaEncabezadoRango_Ins " & CodigoSql() & ", '" & Replace(_Nombre, "'", "''") & "', '" & _F_Inicio.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "', '" & F_Termino.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'"
         sql &= ",2"
         sql &= ",0"
         sql &= ",0"
@@ -173,15 +176,15 @@ Public Class ClsListaPrecio
     End Function
     Public Function Grabar_Detalle() As Boolean
         'Grabar Detalle.
-        sql = "Sp_VenListaDetalle_Ins " & _Codigo & ", '" & Replace(_CodBus, "'", "''") & "', 0" & _PreLis & ", ''"
+        sql = "Sp_VenListaDetalle_Ins " & CodigoSql() & ", '" & Replace(_CodBus, "'", "''") & "', 0" & _PreLis & ", ''"
         sql &= ",2"
-        _bd.EjecutarSQL(sql, False, True)
+        If Not _bd.EjecutarSQL(sql, False, True) Then Return False
         _isondatabase = True
         Return True
     End Function
     Public Function Grabar_Detalle_Rango() As Boolean
         'Grabar Detalle.
-        sql = "Sp_invListaDetalleRango_Ins " & _Codigo & ", '" & Replace(_CodBus, "'", "''") & "'"
+        sql = "Sp_invListaDetalleRango_Ins " & CodigoSql() & ", '" & Replace(_CodBus, "'", "''") & "'"
         sql &= ", " & _rf1
         sql &= ", " & _valor1.ToString.Replace(",", ".")
         sql &= ", " & _rf2
@@ -201,14 +204,14 @@ Public Class ClsListaPrecio
         Return True
     End Function
     Public Function Borrar_Encabezado() As Boolean
-        sql = "Sp_VenListaEncabezado_Del " & _Codigo
+        sql = "Sp_VenListaEncabezado_Del " & CodigoSql()
         sql &= ",2"
         _bd.EjecutarSQL(sql, False, True)
         Return True
     End Function
     Public Function TraerPrecio() As Boolean
         Dim dr As SqlDataReader
-        Dim sql = "sp_VenListaDetalle_Sel " & _Codigo & ", '" & Replace(_CodBus, "'", "''") & "'"
+        Dim sql = "sp_VenListaDetalle_Sel " & CodigoSql() & ", '" & Replace(_CodBus, "'", "''") & "'"
         sql &= ",2"
         dr = _bd.obtenerDatos(sql)
         If Not IsNothing(dr) Then
@@ -217,6 +220,7 @@ Public Class ClsListaPrecio
                 dr.Close()
                 Return True
             Else
+                dr.Close()
                 Return False
             End If
         End If
@@ -376,7 +380,7 @@ Public Class ClsListaPrecio
         PreLis = 0
         _cantidad = Math.Round(_cantidad, 0)
         Dim dr As SqlDataReader
-        Dim sql = "sp_invPreciorango " & _Codigo & ", '" & Replace(_CodBus, "'", "''") & "' ," & _cantidad
+        Dim sql = "sp_invPreciorango " & CodigoSql() & ", '" & Replace(_CodBus, "'", "''") & "' ," & _cantidad
         dr = _bd.obtenerDatos(sql)
         If Not IsNothing(dr) Then
             If dr.Read Then
@@ -411,7 +415,7 @@ Public Class ClsListaPrecio
     End Function
     Public Function LimpiaLista()
         sql = " DELETE invListaDetalleRango"
-        sql &= " WHERE  codlis = " & _Codigo
+        sql &= " WHERE  codlis = " & CodigoSql()
         sql &= " AND (Rf1 = 0) And (Valor1 = 0) And (Rf2 = 0) And (Valor2 = 0) And (Rf3 = 0)"
         sql &= " AND (valor3 = 0) AND (rf4 = 0) AND (valor4 = 0) AND (rf5 = 0) AND (valor5 = 0) "
         sql &= " AND (rf6 = 0) AND   (valor6 = 0)  AND (rf7 = 0) AND (valor7 = 0) "
