@@ -186,7 +186,7 @@ Public Class ClsLocales
             _isondatabase = False
             LeerVen = False
         End If
-        linea.Close()
+        If Not IsNothing(linea) Then linea.Close()
     End Function
 
     Public Function Grabar() As Boolean
@@ -247,7 +247,7 @@ Public Class ClsLocales
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
     Public Function BorrarVen() As Boolean
@@ -263,7 +263,7 @@ Public Class ClsLocales
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
     ''' <summary>
