@@ -268,7 +268,7 @@ Public Class ClsMonedasVentas
                 _bd.EjecutarSQL(strDelete, False, True)
                 Borrar = True
             End If
-            _isondatabase = True
+            _isondatabase = Not Borrar
         End If
     End Function
 
@@ -281,7 +281,7 @@ Public Class ClsMonedasVentas
         Try
 
             ' This uses its own connection from StrCon rather than _bd.
-            Dim sqlConn1 As New SqlConnection(StrCon)
+            Using sqlConn1 As New SqlConnection(StrCon)
             Dim sqlConn As SqlConnection = sqlConn1
 
             sqlConn.Open()
@@ -301,6 +301,7 @@ Public Class ClsMonedasVentas
                 .ValueMember = "codmon"
 
             End With
+            End Using
         Catch sqlexc1 As Exception
             Log(dirdellog, String.Format("ERROR – ‘{0}’", "al cargar combo" & sqlexc1.Source), sqlexc1.StackTrace.ToString, True, MessageBoxIcon.Warning, "Alerta", True)
 
@@ -363,8 +364,8 @@ Public Class ClsMonedasVentas
         strSelect = strSelect & " AND dia = " & ValorNumerico(_dia)
         dr = _bd.obtenerDatos(strSelect)
 
-        ' On a hit, the flag is not changed here, so GuardarParidad keeps whatever UPDATE/INSERT
-        ' choice was set before. On a miss, the dictionary keeps its earlier values.
+        ' On a hit, the flag is set to True, so GuardarParidad updates the existing row. On a
+        ' miss, the dictionary keeps its earlier values.
         If dr.Read Then
             ' NULL months are stored as 0. Values are stored in the string dictionary through
             ' current-culture conversion, so a decimal may arrive with a comma separator.
@@ -381,6 +382,7 @@ Public Class ClsMonedasVentas
             paridades("mes11") = IIf(Not IsDBNull(dr("mes11")), dr("mes11"), 0)
             paridades("mes12") = IIf(Not IsDBNull(dr("mes12")), dr("mes12"), 0)
 
+            _isondatabase = True
             LeerParidades = True
         Else
             _isondatabase = False
