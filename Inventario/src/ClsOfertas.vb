@@ -183,7 +183,7 @@ Public Class ClsOfertas
 
         strSQL = " SELECT * FROM InvOfertas "
         strSQL = strSQL & " WHERE coddoc = " & codigodoc
-        strSQL = strSQL & " AND   numinv = " & Numinv
+        strSQL = strSQL & " AND   numinv = '" & Replace(Numinv, "'", "''") & "'"
 
         ' Si no esta  el numinv
         If Me.Numinv = "" Then Exit Function
@@ -328,8 +328,8 @@ Public Class ClsOfertas
         strSQL = strSQL & codigodoc
         strSQL = strSQL & ", " & Numinv
         strSQL = strSQL & ", " & Numlin
-        strSQL = strSQL & ", '" & Codbus & "'"
-        strSQL = strSQL & ", '" & Nomart.Trim() & "'"
+        strSQL = strSQL & ", '" & Replace(Codbus, "'", "''") & "'"
+        strSQL = strSQL & ", '" & Replace(Nomart.Trim(), "'", "''") & "'"
         strSQL = strSQL & ", " & RutProveedor1
         strSQL = strSQL & ", " & Cantidad.Trim()
         strSQL = strSQL & ", " & Preuni1
@@ -340,10 +340,10 @@ Public Class ClsOfertas
         strSQL = strSQL & ", " & RutProveedor3
         strSQL = strSQL & ", " & Preuni3
         strSQL = strSQL & ", " & Pretot3.Trim()
-        strSQL = strSQL & ", '" & RutaArchivo1 & "'"
-        strSQL = strSQL & ", '" & RutaArchivo2 & "'"
-        strSQL = strSQL & ", '" & RutaArchivo3 & "'"
-        strSQL = strSQL & ", '" & IdLinea & "')"
+        strSQL = strSQL & ", '" & Replace(RutaArchivo1, "'", "''") & "'"
+        strSQL = strSQL & ", '" & Replace(RutaArchivo2, "'", "''") & "'"
+        strSQL = strSQL & ", '" & Replace(RutaArchivo3, "'", "''") & "'"
+        strSQL = strSQL & ", '" & Replace(IdLinea, "'", "''") & "')"
         mensaje_exeption = strSQL
         _bd.EjecutarSQL(strSQL, False, True)
         _isondatabase = True
@@ -357,7 +357,7 @@ Public Class ClsOfertas
 
         strSQL = "DELETE FROM invOfertas "
         strSQL = strSQL & " WHERE coddoc = " & codigodoc
-        strSQL = strSQL & " AND numinv = " & Numinv
+        strSQL = strSQL & " AND numinv = '" & Replace(Numinv, "'", "''") & "'"
 
         _bd.EjecutarSQL(strSQL, False, True)
 
