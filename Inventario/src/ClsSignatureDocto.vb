@@ -29,10 +29,12 @@ Public Class ClsSignatureDocto
         If Len(Dir$(sDirPath, vbDirectory)) = 0 Then
             MakeSureDirectoryPathExists(sDirPath)
             If Len(Dir$(sDirPath, vbDirectory)) = 0 Then
-                Create_Directory = True
-            Else
                 Create_Directory = False
+            Else
+                Create_Directory = True
             End If
+        Else
+            Create_Directory = True
         End If
     End Function
 
@@ -416,6 +418,7 @@ Public Class ClsSignatureDocto
                                  "Mensaje de Error: " & ex.Message
                 ' With archivookey False the document is neither marked printed nor announced.
                 archivookey = False
+                MsgBox(msgtext, MsgBoxStyle.Critical, "")
 
             Finally
                 If srFac IsNot Nothing Then
@@ -634,6 +637,7 @@ Public Class ClsSignatureDocto
                                  "y que tiene los permisos necesarios para escribir en ese directorio." & vbCr & vbCr & _
                                  "Mensaje de Error: " & ex.Message
                 archivookey = False
+                MsgBox(msgtext, MsgBoxStyle.Critical, "")
 
             Finally
                 If srFac IsNot Nothing Then
