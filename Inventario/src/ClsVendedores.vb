@@ -109,6 +109,7 @@ Public Class ClsVendedores
                 SQL = "sp_Vendedores_Del '" & Literal(Trim(_codigo)) & "'"
                 _bd.EjecutarSQL(SQL, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                Borrar = True
             End If
             ' Cleared on Yes even when no delete ran, so the next Grabar inserts.
             _isondatabase = False
