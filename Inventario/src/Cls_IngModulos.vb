@@ -1479,10 +1479,13 @@ Public Class Cls_IngModulos
         tSQL = "exec sp_InvPermisos_Modulo '" & Replace(CStr(MdlVariables.login_id), "'", "''") & "'"
 
         Dim reader As SqlDataReader = _bd.obtenerDatos(tSQL)
+        Dim hayFila As Boolean
 
         ' When a row comes back, every flag is replaced from it. When none does, the reset values
         ' above and the earlier values of the other flags stay.
-        If reader.Read Then
+        Try
+        hayFila = reader.Read
+        If hayFila Then
 
             ' LeerPermisos reads every flag by column name, so the result must hold nodo001
             ' through nodo109 plus nodo40 through nodo45, and a missing name throws
@@ -1612,7 +1615,7 @@ Public Class Cls_IngModulos
         End If
 
 
-        If reader.Read Then
+        If hayFila Then
 
             If Not IsDBNull(reader.Item("login")) Then _login = Trim(reader.Item("login"))
             _isondatabase = True
@@ -1621,7 +1624,9 @@ Public Class Cls_IngModulos
             _isondatabase = False
             LeerPermisos = False
         End If
+        Finally
         reader.Close()
+        End Try
         Return LeerPermisos
     End Function
 
