@@ -164,8 +164,9 @@ Public Class Cls_Locales
                 strSQL = "sp_venLocal_Del" & " " & Literal(Trim(_codloc))
                 _bd.EjecutarSQL(strSQL, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                Borrar = True
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
 
@@ -178,8 +179,9 @@ Public Class Cls_Locales
                 strSQL = "sp_venVendedores_Del" & " " & Literal(Trim(_codven))
                 _bd.EjecutarSQL(strSQL, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                BorrarVen = True
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
 
