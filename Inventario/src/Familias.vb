@@ -1,6 +1,6 @@
 ''' <summary>
 ''' One row of InvFamilia keyed by codfam. The _isondatabase flag decides whether Grabar sends an
-''' UPDATE or an INSERT. Leer sets it, and Grabar and Borrar set it to True.
+''' UPDATE or an INSERT. Leer sets it, Grabar sets it to True and Borrar sets it to False.
 ''' </summary>
 Public Class Familias
     Private _codfam As String
@@ -309,7 +309,7 @@ Public Class Familias
             Borrar = True
         End If
 
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
 
