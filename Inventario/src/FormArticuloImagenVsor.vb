@@ -27,6 +27,9 @@ Public Class FormArticuloImagenVsor
         End If
         If Not IsNothing(PictureBox1.Image.Tag) Then
             ConsultaArchivo()
+        Else
+            Label1.Text = ""
+            Label2.Text = ""
         End If
 
     End Sub
@@ -41,6 +44,9 @@ Public Class FormArticuloImagenVsor
         PictureBox1.Image = listimagenes(idactual)
         If Not IsNothing(PictureBox1.Image.Tag) Then
             ConsultaArchivo()
+        Else
+            Label1.Text = ""
+            Label2.Text = ""
         End If
     End Sub
 
