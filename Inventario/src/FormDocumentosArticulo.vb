@@ -33,7 +33,7 @@ Public Class FormDocumentosArticulo
             DgvDocumentacion.PrimaryGrid.MultiSelect = False
             Dim StrSql As String = ""
             Dim dats As New DataSet
-            Dim InvCon As New SqlConnection(StrCon)
+            Using InvCon As New SqlConnection(StrCon)
             ' The adapter starts with empty text; CommandText must be set before Fill.
             Dim Da As New SqlDataAdapter(StrSql, InvCon)
             InvCon.Open()
@@ -48,6 +48,7 @@ Public Class FormDocumentosArticulo
             Da.SelectCommand.Parameters.AddWithValue("@codigo", If(codigoarticulo, ""))
             Da.Fill(dats, "Tablas")
             InvCon.Close()
+            End Using
             Dim sName As String = ""
             For Each TRow As DataRow In dats.Tables(0).Rows
                 ' The ten slots follow the column order: 0 ColumnId, 1 ColumnNombreArchivo, 2
@@ -71,7 +72,7 @@ Public Class FormDocumentosArticulo
                 vItems(5) = TRow("glosa")
                 Dim item As DevComponents.DotNetBar.SuperGrid.GridRow = New GridRow(vItems)
                 DgvDocumentacion.PrimaryGrid.Rows.Add(item)
-                item = DgvDocumentacion.PrimaryGrid.LastOnScreenRow
+                item = CType(DgvDocumentacion.PrimaryGrid.Rows(DgvDocumentacion.PrimaryGrid.Rows.Count - 1), GridRow)
                 If TRow("nombre_archivo") <> "" Then
                     item.Cells(1).CellStyles.Default.Image = ShellServices.GetFileImage(CStr(TRow("nombre_archivo")), False, True)
                 End If
@@ -258,7 +259,7 @@ Public Class FormDocumentosArticulo
                 fname = fileInfo.Name
                 Dim New_id As Long
                 Dim strCon1 = "Data Source=" & mi_Servidor & ";Initial Catalog=" & bdempresa & "_ARCHIVOS" & ";Persist Security Info=False;User ID=" & usuario & ";Password=" & pass & ";Connect Timeout=40"
-                Dim MyCanalarchAgre As SqlConnection = New SqlConnection(strCon1)
+                Using MyCanalarchAgre As SqlConnection = New SqlConnection(strCon1)
                 Dim StrSql As String = ""
                 MyCanalarchAgre.Open()
                 If agregar Then
@@ -295,6 +296,7 @@ Public Class FormDocumentosArticulo
                     inscmd.ExecuteScalar()
                 End If
                 MyCanalarchAgre.Close()
+                End Using
                 CargaDocumentacion()
             End If
         Catch ex As Exception
@@ -373,12 +375,14 @@ Public Class FormDocumentosArticulo
         Dim fInfo As New FileInfo(sPath)
         Dim numBytes As Long = fInfo.Length
         'Open FileStream to read file
-        Dim fStream As New FileStream(sPath, FileMode.Open, FileAccess.Read)
+        Using fStream As New FileStream(sPath, FileMode.Open, FileAccess.Read)
         'Use BinaryReader to read file stream into byte array.
-        Dim br As New BinaryReader(fStream)
+        Using br As New BinaryReader(fStream)
         'When you use BinaryReader, you need to supply number of bytes to read from file.
         'In this case we want to read entire file. So supplying total number of bytes.
         data = br.ReadBytes(CInt(numBytes))
+        End Using
+        End Using
         Return data
     End Function
     Private Sub AgregarArchivoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AgregarArchivoToolStripMenuItem.Click
