@@ -265,7 +265,7 @@ Public Class FormaPago
             Borrar = True
         End If
 
-        _isondatabase = True
+        _isondatabase = False
         Return Borrar
     End Function
 
