@@ -58,6 +58,7 @@ Public Class FrmAdicional_LineaDetalle
 
     Private Sub TxtPorc_desc_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TxtPorc_desc.Validating
         Try
+            If TxtPorc_desc.Text = "" Then TxtPorc_desc.Text = 0
             ' Over the cap, the percentage goes back to the last accepted value, lowered to the
             ' cap if that value is also over it, or to 0 if there is none.
             If Convert.ToDouble(Convert.ToDecimal(TxtPorc_desc.Text)) > maximo_descuento Then
@@ -90,7 +91,7 @@ Public Class FrmAdicional_LineaDetalle
             Dim uValor As Double = Convert.ToDouble(TxtMont_desc.Text)
             uValor = Math.Round(uValor)
             ' The percentage follows the amount as typed. With 375 of 3751 it is about 9.997%.
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
         Catch ex As Exception
 
         End Try
