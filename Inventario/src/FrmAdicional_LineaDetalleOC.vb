@@ -123,6 +123,10 @@ Public Class FrmAdicional_LineaDetalleOC
 
         ' A value that cannot be parsed leaves both discount fields as they are, with no message.
         Try
+            If TxtPorc_desc.Text = "" Then
+                TxtPorc_desc.Text = 0
+            End If
+
             'Mira si el maximo no es superado
             If Convert.ToDouble(Convert.ToDecimal(TxtPorc_desc.Text)) > maximo_descuento Then
                 MdlVariables.Alerta_Msgbox("Maximo descuento excedido", "Alerta")
@@ -139,10 +143,6 @@ Public Class FrmAdicional_LineaDetalleOC
 
             Dim prcdes As Decimal = TxtPorc_desc.Text
 
-            If TxtPorc_desc.Text = "" Then
-                TxtPorc_desc.Text = 0
-            End If
-
             ' The amount is rounded first and the percent is then recomputed from it, so both
             ' fields agree. For example, 10% of 3751 gives 375.1, shown as 375, and the percent
             ' becomes 375 / 3751 * 100, about 9.9973.
@@ -158,11 +158,13 @@ Public Class FrmAdicional_LineaDetalleOC
         Dim total_desc As Double
         Try
             Dim monto_desc As Double = Convert.ToDouble(TxtMont_desc.Text)
-            monto_desc = Math.Round(total_desc)
+            monto_desc = Math.Round(monto_desc)
+            TxtMont_desc.Text = monto_desc
 
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            TxtPorc_desc.Text = (monto_desc / pretot) * 100
 
         Catch ex As Exception
+            TxtMont_desc.Text = TxtMont_desc.Tag
             Exit Sub
         End Try
 
