@@ -159,7 +159,7 @@ Partial Public Class FrmClientes
             ' party's data stays on screen.
             If unCliente.tipo <> 1 And unCliente.tipo <> 9 Then
                 Dim res As String
-                res = MsgBox("      Rut No es del tipo CLIENTE " & Chr(13) & "¿ Desea cambiarlo a RUT UNIVERSAL ?", vbYesNo + vbCritical + vbQuestion, "Información")
+                res = MsgBox("      Rut No es del tipo CLIENTE " & Chr(13) & "¿ Desea cambiarlo a RUT UNIVERSAL ?", vbYesNo + vbQuestion, "Información")
                 If res = MsgBoxResult.Yes Then
                     tipo = 9
                     Grabar(False)
