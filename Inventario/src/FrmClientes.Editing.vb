@@ -112,7 +112,7 @@ Partial Public Class FrmClientes
 
     End Function
     Private Function CargaComuna() As Boolean
-        Dim Con As New SqlConnection(StrCon)
+        Using Con As New SqlConnection(StrCon)
         Dim sql As String
         Con.Open()
         sql = "SELECT     IdComuna, UPPER(descripcion) as Descripcion " &
@@ -138,6 +138,7 @@ Partial Public Class FrmClientes
             MessageBox.Show(ex.Message)
         End Try
         Con.Close()
+        End Using
     End Function
 
     Private Function CargaGrupo1() As Boolean
@@ -183,7 +184,7 @@ Partial Public Class FrmClientes
     End Function
     Private Function ObtenerRegion() As Boolean
         oConexion.BDD_("Alremex")
-        Dim Con As New SqlConnection(StrCon)
+        Using Con As New SqlConnection(StrCon)
         Dim sql As String
         Con.Open()
         ' The RIGHT OUTER JOIN keeps comunas with no region. COALESCE turns their NULL region into
@@ -208,6 +209,7 @@ Partial Public Class FrmClientes
             MessageBox.Show(ex.Message)
         End Try
         Con.Close()
+        End Using
     End Function
 
     Private Sub btn_Cancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItem18.Click
@@ -232,6 +234,10 @@ Partial Public Class FrmClientes
         Validaciones = True
         Dim Mensaje As String = ""
 
+        If txtRutcte.Text.Trim = "" Then
+            Mensaje &= "Rut" & vbCrLf
+            Validaciones = False
+        End If
         If txtNomcte.Text = "" Then
             Mensaje = Mensaje & LabelX4.Text & vbCrLf
             Validaciones = False
@@ -251,7 +257,7 @@ Partial Public Class FrmClientes
             Validaciones = False
         End If
         If CmbMedpag.Text = "" Then
-            Mensaje = Mensaje & LabelX9.Text & vbCrLf
+            Mensaje &= "Medio de Pago" & vbCrLf
             Validaciones = False
         End If
         If txtDigcte.Text = "" Then
