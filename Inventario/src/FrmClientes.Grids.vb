@@ -46,7 +46,7 @@ Partial Public Class FrmClientes
 
     ''' <summary>
     ''' Reloads dgvdetalle from the extended-attributes procedure with fixed arguments 0, 99999999,
-    ''' 1. On any error the message is shown and the grid keeps its previous contents.
+    ''' 1. On any error the message is shown and the grid is cleared.
     ''' </summary>
     Private Sub Genera_Grid_Extendido()
         Dim Sql As String
@@ -83,6 +83,9 @@ Partial Public Class FrmClientes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            dgvdetalle.DataSource = Nothing
+        Finally
+            conn.Close()
         End Try
 
     End Sub
@@ -127,6 +130,8 @@ Partial Public Class FrmClientes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
        
     End Sub
@@ -169,6 +174,8 @@ Partial Public Class FrmClientes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
 
     End Sub
@@ -234,6 +241,8 @@ Partial Public Class FrmClientes
             '- si no hay información avisemos de este hecho
             If fila <= 1 Then
                 MsgBox("No hay información por exportar a Excel", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Reporte Notas de Pedido")
+                ap.DisplayAlerts = False
+                ap.Quit()
             Else
 
                 max = 0
@@ -280,13 +289,16 @@ Partial Public Class FrmClientes
             [lib] = Nothing
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Error al exportar a Excel")
+            If ap IsNot Nothing Then
+                ap.DisplayAlerts = False
+                ap.Quit()
+            End If
             Return False
         End Try
 
         Return True
     End Function
     Private Sub mostrar_tooltip(ByVal ctrl As Control, ByVal msg As String)
-        msg = ""
         Dim tip As New ToolTip
         tip.ToolTipTitle = "  Tooltip"
         tip.UseFading = True

@@ -34,6 +34,15 @@ namespace Microsoft.Office.Interop.Excel
                 if (value) { window = HostWindow.Build(this); window.Show(); }
             }
         }
+
+        public bool DisplayAlerts { get; set; }
+
+        /// <summary>Closes the window, if shown, and drops the workbooks.</summary>
+        public void Quit()
+        {
+            Visible = false;
+            Books.Clear();
+        }
     }
 
     public class Workbooks
