@@ -12,9 +12,11 @@ Public Class FrmInformeToma
         Me.MinimumSize = New System.Drawing.Size(300, 112)
         Me.MaximumSize = New System.Drawing.Size(300, 112)
         Call CargaBodegas()
-        ' Fails when the warehouse query returned no rows or failed, since the combo then has no
+        ' Skipped when the warehouse query returned no rows or failed, since the combo then has no
         ' item at index 0.
-        Me.CmbCodbod.SelectedIndex = 0
+        If Me.CmbCodbod.Items.Count > 0 Then
+            Me.CmbCodbod.SelectedIndex = 0
+        End If
     End Sub
     Private Sub CargaBodegas()
         Dim StrSQL As String = "SELECT codbod,nombod FROM InvBodega ORDER BY codbod"
