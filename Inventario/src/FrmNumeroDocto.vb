@@ -65,9 +65,9 @@ Public Class FrmNumeroDocto
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
 
-        ' Non-numeric input becomes 0 so CLng cannot throw. An unreadable final folio becomes 0,
-        ' which rejects every positive number.
-        If Not IsNumeric(TxtNumDocto.Text) Then
+        ' Non-numeric input other than an empty box becomes 0 so CLng cannot throw. An unreadable
+        ' final folio becomes 0, which rejects every positive number.
+        If TxtNumDocto.Text <> "" AndAlso Not IsNumeric(TxtNumDocto.Text) Then
             TxtNumDocto.Text = 0
         End If
 
@@ -75,7 +75,7 @@ Public Class FrmNumeroDocto
             Documentos.Folio = 0
         End If
 
-        If CLng(TxtNumDocto.Text) > CLng(Documentos.Folio) Then
+        If TxtNumDocto.Text <> "" AndAlso CLng(TxtNumDocto.Text) > CLng(Documentos.Folio) Then
             ' TopMost is dropped so the message box is not hidden behind this dialog, then
             ' restored.
             Me.TopMost = False
