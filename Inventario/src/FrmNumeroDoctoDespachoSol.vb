@@ -110,7 +110,7 @@ Public Class FrmNumeroDoctoDespachoSol
 
                 unEncabezadoInv.numinv = TxtNumDocto.Text
 
-                If unEncabezadoVen.Leer Then
+                If unEncabezadoInv.Leer Then
                     Me.TopMost = False
                     Alerta_Msgbox("Folio en Uso", "Alerta")
                     Me.TopMost = True
