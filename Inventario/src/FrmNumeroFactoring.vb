@@ -16,12 +16,17 @@ Public Class FrmNumeroFactoring
     End Sub
 
     ''' <summary>
-    ''' CLng throws on empty or non-numeric text, and the number is returned without any range or
+    ''' Empty or non-numeric text keeps the dialog open, and the number is returned without any range or
     ''' duplicate check.
     ''' </summary>
     Private Sub BtnAceptar_Click(sender As System.Object, e As System.EventArgs) Handles BtnAceptar.Click
         retornoInteger = 0
-        retornoInteger = CLng(TxtNumDocto.Text)
+        Try
+            retornoInteger = CLng(TxtNumDocto.Text)
+        Catch ex As InvalidCastException
+            TxtNumDocto.Focus()
+            Exit Sub
+        End Try
         Me.Close()
 
     End Sub
