@@ -13,6 +13,7 @@ Partial Public Class FrmProveedores
         If txtRutcte.Text.Trim <> "" Then
             unproveedor.rutcte = txtRutcte.Text
             If unproveedor.Leer Then
+                tipo = unproveedor.tipo
                 nudPlapag.Value = unproveedor.plapag
                 txtNomcte.Text = unproveedor.nomcte
                 txtComent.Text = unproveedor.coment
@@ -79,6 +80,7 @@ Partial Public Class FrmProveedores
                         Grabar(False)
                     Else
                         Limpiar()
+                        Exit Sub
                     End If
                 End If
 
@@ -222,6 +224,7 @@ Partial Public Class FrmProveedores
         CONECCION.Open()
         Dim comandoSQL As SqlClient.SqlCommand
         Dim strSQL As String = "SELECT     IdComuna, UPPER(descripcion) as Descripcion FROM  PriComuna ORDER BY descripcion"
+        Try
         Dim adaptador As New SqlClient.SqlDataAdapter(strSQL, CONECCION)
 
         Dim Ds As New DataSet
@@ -229,7 +232,6 @@ Partial Public Class FrmProveedores
         adaptador.Fill(Ds)
 
         Me.CmbComcte.DataSource = Ds.Tables(0)
-        Try
 
             With Me.CmbComcte
                 .DisplayMember = "descripcion"
@@ -304,6 +306,7 @@ Partial Public Class FrmProveedores
         strSQL = "SELECT     Comuna.Id, UPPER(Comuna.Comuna) AS Comuna, COALESCE (UPPER(Region.Region), '', UPPER(Region.Region)) AS Region "
         strSQL = strSQL & "FROM         Region RIGHT OUTER JOIN Comuna ON Region.Id = Comuna.Id_region "
         strSQL = strSQL & "ORDER BY Comuna"
+        Try
         Dim adaptador As New SqlClient.SqlDataAdapter(strSQL, CONECCION)
 
         Dim ds As New DataSet
@@ -312,7 +315,6 @@ Partial Public Class FrmProveedores
         dt1 = ds.Tables(0)
         dt1.TableName = "Comuna"
         Me.CmbComcte.DataSource = ds.Tables(0)
-        Try
             Dim adaptador1 As New SqlClient.SqlDataAdapter(strSQL, CONECCION)
             Dim Dt As New DataTable("Comuna")
             With Me.CmbComcte
@@ -369,7 +371,7 @@ Partial Public Class FrmProveedores
         End If
 
         If CmbMedpag.Text = "" Then
-            camposRequeridos &= LabelX9.Text & vbCrLf
+            camposRequeridos &= "Medio de Pago" & vbCrLf
             Validaciones = False
         End If
 
@@ -390,7 +392,7 @@ Partial Public Class FrmProveedores
     End Function
     ''' <summary>
     ''' Re-reads by RUT to decide between insert and update. A new record always gets type 2. An
-    ''' existing one takes the form-level tipo, which Consulta leaves at 2 or sets to 9.
+    ''' existing one takes the form-level tipo, which Consulta takes from the loaded record or sets to 9.
     ''' </summary>
     Private Sub Grabar(Optional ByVal mostrar_mensaje As Boolean = True)
 
@@ -494,6 +496,8 @@ Partial Public Class FrmProveedores
             End If
 
 
+        Else
+            Exit Sub
         End If
         ' Grabar(False) is used by the type-9 conversion to save without this message.
         If mostrar_mensaje Then
@@ -515,13 +519,16 @@ Partial Public Class FrmProveedores
 
 
     ''' <summary>
-    ''' The save offer only appears when a RUT has been entered. Either way the form is then
-    ''' cleared.
+    ''' The save offer only appears when a RUT has been entered. If a save is chosen and fields
+    ''' are missing, the form is kept; otherwise it is then cleared.
     ''' </summary>
     Private Sub btn_Nuevo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem3.Click
         If txtRutcte.Text <> "" Then
             Dim resp As String = MessageBoxEx.Show("¿Desea Grabar antes de Limpiar ?", "Confirmación", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If resp = MsgBoxResult.Yes Then
+                If Not Validaciones() Then Exit Sub
+                TxtMaxcred.Text = IIf(IsNumeric(TxtMaxcred.Text), TxtMaxcred.Text, 0)
+                TxtUticred.Text = IIf(IsNumeric(TxtUticred.Text), TxtUticred.Text, 0)
                 Grabar()
 
             End If
