@@ -283,7 +283,10 @@ Partial Public Class FrmProveedores
             Next
             cn.Close()
         Catch ex As Exception
+            dgvdetalle.DataSource = Nothing
             MsgBox(ex.Message)
+        Finally
+            cn.Close()
         End Try
 
     End Sub
@@ -333,6 +336,8 @@ Partial Public Class FrmProveedores
             cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Close()
         End Try
 
     End Sub
@@ -380,6 +385,8 @@ Partial Public Class FrmProveedores
             cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Close()
         End Try
 
 
@@ -444,6 +451,8 @@ Partial Public Class FrmProveedores
             ' empty and nothing is exported.
             If nFilas <= 1 Then
                 MsgBox("No hay información por exportar a Excel", MsgBoxStyle.Information, "Reporte Notas de Pedido")
+                my_app.DisplayAlerts = False
+                my_app.Quit()
             Else
 
                 t = 0
@@ -495,6 +504,8 @@ Partial Public Class FrmProveedores
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Error al exportar a Excel")
+            my_app.DisplayAlerts = False
+            my_app.Quit()
             ' False only on an exception; the empty-grid case still returns True.
             Return False
         End Try
@@ -504,7 +515,6 @@ Partial Public Class FrmProveedores
     Private Sub mostrar_tooltip(ByVal ctrl As Control, ByVal msg As String)
 
 
-        msg = ""
         Dim toolTip1 As New ToolTip()
 
         toolTip1.ToolTipTitle = "  Tooltip"
