@@ -24,13 +24,14 @@ Public Class FrmPruebaImagenes
         Try
 
             ' Open file and store it in a byte array
-            Dim fs As New FileStream(FilePath, FileMode.Open, FileAccess.Read)
+            Dim ImageData As Byte()
+            Using fs As New FileStream(FilePath, FileMode.Open, FileAccess.Read)
             ' The upper bound is Length - 1, so the array holds exactly Length bytes. For example,
             ' a 1024-byte file gives New Byte(1023), which has 1024 elements.
-            Dim ImageData As Byte() = New Byte(fs.Length - 1) {}
+            ImageData = New Byte(fs.Length - 1) {}
             ' Convert.ToInt32 throws on files of 2 GB or more, and the Catch below handles that.
             fs.Read(ImageData, 0, Convert.ToInt32(fs.Length))
-            fs.Close()
+            End Using
 
             ' Save array to database
             objDataRow(strImageField) = ImageData
@@ -186,7 +187,7 @@ Public Class FrmPruebaImagenes
         Try
             oCon.Open()
 
-            da.Fill(ds.Tables(0))
+            da.Fill(ds)
 
             oCon.Close()
 
@@ -194,6 +195,8 @@ Public Class FrmPruebaImagenes
 
             ' A bare Throw rethrows the exception with its original stack trace.
             Throw
+        Finally
+            oCon.Dispose()
         End Try
 
 
