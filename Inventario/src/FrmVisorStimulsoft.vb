@@ -224,7 +224,7 @@ Public Class FrmVisorStimulsoft
                     Alerta_Msgbox("Debe Abrir Sistema de Ventas", "Alerta")
                     Exit Sub
                 End If
-                Dim pipestring As New System.IO.Pipes.NamedPipeClientStream(".", strc, System.IO.Pipes.PipeDirection.InOut, System.IO.Pipes.PipeOptions.None)
+                Using pipestring As New System.IO.Pipes.NamedPipeClientStream(".", strc, System.IO.Pipes.PipeDirection.InOut, System.IO.Pipes.PipeOptions.None)
                 If Not pipestring.IsConnected Then
                     ' After 1.5 seconds without a connection this throws, and the Catch below
                     ' shows the alert.
@@ -247,6 +247,7 @@ Public Class FrmVisorStimulsoft
                 result = sr_pipe.ReadLine()
 
                 pipestring.Close()
+                End Using
             End If
         Catch ex As Exception
             Alerta_Msgbox("Debe Abrir Sistema de Ventas " & ex.Message, "Alerta")
