@@ -35,9 +35,8 @@ Public Class FrmWait
 
     Private Sub CircularProgress1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircularProgress1.ValueChanged
 
-        ' Every Value change flips IsRunning, so one change stops a spinning indicator and the
-        ' next restarts it.
-        CircularProgress1.IsRunning = Not CircularProgress1.IsRunning
+        ' Every Value change keeps the indicator spinning.
+        CircularProgress1.IsRunning = True
 
     End Sub
 
