@@ -18,12 +18,12 @@ Public Class Grabando
 
     Private Sub progreso_barra(ByVal progresobarra As Integer)
         Try
-            Me.Show()
             If barra.InvokeRequired Then
                 Dim de As New Setestadobarra(AddressOf progreso_barra)
                 ' Invoke blocks until the UI thread has run this method again with the same value.
                 barra.Invoke(de, New Object() {progresobarra})
             Else
+                Me.Show()
                 barra.Maximum = maximun
                 barra.Value = progresobarra
                 ' Closes one step before the end: with maxvalue 10, value 9 closes it, value 10
@@ -33,6 +33,7 @@ Public Class Grabando
                 End If
             End If
         Catch ex As Exception
+            Log(dirdellog, String.Format("ERROR – ‘{0}’", "progreso_barra"), ex.Message, False, MessageBoxIcon.Exclamation, "Error en Sensor BD", True)
         End Try
 
     End Sub
