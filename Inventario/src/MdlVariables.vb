@@ -186,7 +186,7 @@ Module MdlVariables
     Sub ExecuteCommand(ByVal comando As String) ' Funcion que Reemplaza la Consola
         Dim ProcessInfo As ProcessStartInfo
         ProcessInfo = New ProcessStartInfo("cmd", "/c " & comando) 'Todo comando debe empezar con cmd y luego llevar / (ESTO ES OBVIO  :) )
-        ProcessInfo.RedirectStandardOutput = True
+        ProcessInfo.RedirectStandardOutput = False
         ProcessInfo.UseShellExecute = False
         ProcessInfo.CreateNoWindow = True
         ProcessInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -194,6 +194,7 @@ Module MdlVariables
         mi_Proceso = New Process()
         mi_Proceso.StartInfo = ProcessInfo
         mi_Proceso.Start()
+        mi_Proceso.Dispose()
     End Sub
 
 
@@ -254,6 +255,7 @@ Module MdlVariables
                 cmd.ExecuteScalar()
             End Using
         Catch ex As Exception
+            Log(dirdellog, String.Format("ERROR - {0}", "Insertar_Log"), ex.Message, False, MessageBoxIcon.Information, "Cuadro de Mensaje", False)
         End Try
     End Function
 
@@ -359,7 +361,7 @@ Module MdlVariables
     Public Sub Log(sPathName As String, sMsg As String, Optional sMsg2 As String = Nothing, Optional MostrarMsgBox As Boolean = False, Optional TipoDeMsgBox As MessageBoxIcon = MessageBoxIcon.Information, Optional titulo As String = "Cuadro de Mensaje", Optional info_error As Boolean = True)
         ErrorLog(sPathName, sMsg, sMsg2)
         If MostrarMsgBox Then
-            MessageBoxEx.Show(sMsg, titulo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBoxEx.Show(sMsg, titulo, MessageBoxButtons.OK, TipoDeMsgBox)
         End If
         ' The error report goes out only when both the global switch and this call's info_error
         ' are True.
@@ -435,9 +437,9 @@ Module MdlVariables
             Dim sYear As String = "Inv_Log_" + DateTime.Now.ToShortDateString().ToString().Replace("/", "-") + ".log"
             sErrFile = System.IO.Path.Combine(sPathName, sYear)
             ' The system header is written only with the first entry of each day's file. It
-            ' replaces any sErrMsg2 the caller passed for that entry.
+            ' is appended after any sErrMsg2 the caller passed for that entry.
             If Not System.IO.File.Exists(sErrFile) Then
-                sErrMsg2 = vbCrLf + "                        SISTEMA: " + Application.ProductName + " Version: " + Application.ProductVersion
+                sErrMsg2 = sErrMsg2 & vbCrLf + "                        SISTEMA: " + Application.ProductName + " Version: " + Application.ProductVersion
 
                 sErrMsg2 = sErrMsg2 & vbCrLf & "                        SERVIDOR :" + mi_Servidor
                 sErrMsg2 = sErrMsg2 & vbCrLf & "                        SISTEMA OPERATIVO:" + My.Computer.Info.OSFullName.ToString + IIf(IntPtr.Size = 8, " 64 Bits", " 32 Bits").ToString()
@@ -1346,8 +1348,8 @@ fin:
         ' The fallback is the local clock, passed through a string, so fractions of a second are
         ' lost and the conversion follows the current culture.
         Dim DTServidor As Date = DateTime.Now.ToString
+        Dim cnx As SqlConnection = Nothing
         Try
-            Dim cnx As SqlConnection
             Dim Cmd As SqlCommand
             cnx = New SqlConnection(StrCon)
             cnx.Open()
@@ -1356,6 +1358,8 @@ fin:
             FechaSrv = DTServidor
             cnx.Close()
         Catch ex As Exception
+        Finally
+            If cnx IsNot Nothing Then cnx.Dispose()
         End Try
         Return DTServidor
     End Function
