@@ -238,7 +238,7 @@ Public Class Monedas
                 Borrar = True
 
             End If
-            _isondatabase = True
+            _isondatabase = Not Borrar
         End If
     End Function
     Public Function Uso(codcon As Integer) As String
@@ -295,6 +295,7 @@ Public Class Monedas
             .DisplayMember = "nommon"
             .ValueMember = "codmon"
         End With
+        cargamonedas = True
 
     End Function
     Public Function LeerParidades() As Boolean
@@ -321,6 +322,7 @@ Public Class Monedas
             paridades("mes10") = IIf(Not IsDBNull(linea("mes10")), linea("mes10"), 0)
             paridades("mes11") = IIf(Not IsDBNull(linea("mes11")), linea("mes11"), 0)
             paridades("mes12") = IIf(Not IsDBNull(linea("mes12")), linea("mes12"), 0)
+            _isondatabase = True
             LeerParidades = True
 
         Else
