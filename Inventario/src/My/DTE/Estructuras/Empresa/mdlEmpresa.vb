@@ -317,11 +317,13 @@ Namespace My.DTE.Estructuras.Empresa
 
             'Si puede, cargara los datos de la empresa
             Dim bd As BD = New BD(Conn2)
+            Dim bdPro As BD = Nothing
+            Dim dr As SqlDataReader = Nothing
 
             Try
                 ' Only the first row is read. The procedure must return every column named below,
                 ' because an unknown column name throws and the call ends in False.
-                Dim dr As SqlDataReader = bd.obtenerDatos("Exec PELDAREX.dbo.sp_info_empresa " & rut)
+                dr = bd.obtenerDatos("Exec PELDAREX.dbo.sp_info_empresa " & rut)
 
                 'Vericar si la respuesta es nula
                 If IsNothing(dr) Then
@@ -399,9 +401,8 @@ Namespace My.DTE.Estructuras.Empresa
                 ' row. If this read or its conversion to Boolean fails, the fields above are
                 ' already overwritten but DatosOK stays False, so the gated getters return
                 ' Nothing.
-                bd = New BD(StrCon)
-                Produccion = bd.obtenerValor("SELECT TOP(1) dtePro FROM venParametros")
-                bd.Dispose()
+                bdPro = New BD(StrCon)
+                Produccion = bdPro.obtenerValor("SELECT TOP(1) dtePro FROM venParametros")
 
 
                 ' This is set only after every step has succeeded. All the descriptive and
@@ -409,6 +410,10 @@ Namespace My.DTE.Estructuras.Empresa
                 DatosOK = True
             Catch ex As Exception
                 DatosOK = False
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+                bd.Dispose()
+                If bdPro IsNot Nothing Then bdPro.Dispose()
             End Try
 
             Return DatosOK
