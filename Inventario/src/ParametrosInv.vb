@@ -583,6 +583,7 @@ Public Class ParametrosInv
     End Function
 
     Public Function Leer() As Boolean
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Try
             Dim sql As String
 
@@ -597,7 +598,7 @@ Public Class ParametrosInv
             sql = " SELECT * , GETDATE() as dtservidor FROM InvParametros "
 
 
-            Dim dr As SqlClient.SqlDataReader = _bd.obtenerDatos(sql)
+            dr = _bd.obtenerDatos(sql)
 
             ' A Nothing reader is taken to mean no settings. The flag is cleared so callers see
             ' the settings as absent.
@@ -667,12 +668,17 @@ Public Class ParametrosInv
             dr.Close()
             _bd.CerrarBD()
         Catch ex As System.IndexOutOfRangeException
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            _bd.CerrarBD()
             MessageBox.Show("Campo " + ex.Message + " No existe ", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             _isondatabase = False
-            ' Any other exception ends the call with the function's default value, False, and no
-            ' message.
+            ' Any other exception ends the call with the function's default value, False, after
+            ' showing its message.
             Return False
         Catch ex As Exception
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            _bd.CerrarBD()
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
 
@@ -805,9 +811,9 @@ Public Class ParametrosInv
             sql = sql & ",          mes12 = '" & SqlTexto(_mes12) & "'"
             ' login_id is written as text, so it goes through SqlTexto like the month values.
             sql = sql & ",          logmod = '" & SqlTexto(login_id) & "'"
-            ' The date is the client's, not the server's. ToShortDateString follows the client's
-            ' current culture, so the server must be able to read that format as a date.
-            sql = sql & ",          fecmod = '" & Now.ToShortDateString & "'"
+            ' The date is the client's, not the server's. It is written as yyyyMMdd, which the
+            ' server reads the same way under any date format setting.
+            sql = sql & ",          fecmod = '" & Now.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) & "'"
             sql = sql & " WHERE año = '" & SqlTexto(_año) & "'"
         Else
             ' The column list and the VALUES list must stay in the same order. Here that is año,
