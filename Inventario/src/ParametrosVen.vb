@@ -67,6 +67,7 @@ Public Class ParametrosVen
     '----
     Private _bd As BD
     Private _isondatabase As Boolean
+    Private _periodoondatabase As Boolean
     Private _preciocosto As String
     Private _articulorestringido As Int32
     Private _dtePro As Boolean
@@ -630,10 +631,10 @@ Public Class ParametrosVen
         End Set
     End Property
     Public Function Leer() As Boolean
+        Dim datos As SqlClient.SqlDataReader = Nothing
         Try
             Dim sql As String
             sql = " SELECT * FROM VenParametros "
-            Dim datos As SqlClient.SqlDataReader
             datos = _bd.obtenerDatos(sql)
             If datos.Read Then
                 If Not IsDBNull(datos("año")) Then _año = datos("año")
@@ -694,10 +695,14 @@ Public Class ParametrosVen
             _bd.CerrarBD()
         Catch ex As System.IndexOutOfRangeException
             mensaje_ex = "Verificar Campo : " & ex.Message & " en tabla Parametros"
+            If datos IsNot Nothing Then datos.Close()
+            _bd.CerrarBD()
         Catch ex As Exception
             mensaje_ex = ex.Message
             _isondatabase = False
             Leer = False
+            If datos IsNot Nothing Then datos.Close()
+            _bd.CerrarBD()
         End Try
     End Function
 
@@ -720,7 +725,8 @@ Public Class ParametrosVen
             datos.Close()
             _bd.CerrarBD()
         Catch ex As Exception
-
+            mensaje_ex = ex.Message
+            Fecha_Server = False
         End Try
     End Function
 
@@ -744,7 +750,7 @@ Public Class ParametrosVen
             DateTime_Server = retValue
             Exit Function
         End Try
-        retValue = Date.Now
+        If retValue = "" Then retValue = Date.Now
         DateTime_Server = retValue
     End Function
 
@@ -752,30 +758,30 @@ Public Class ParametrosVen
         Dim sql As String
         If _isondatabase Then
             sql = " UPDATE VenParametros "
-            sql += "SET     conconta = " + _conconta
-            sql += "       ,coninven = " + _coninven
+            sql += "SET     conconta = " + SqlNumero(_conconta)
+            sql += "       ,coninven = " + SqlNumero(_coninven)
             sql += "       ,conpedido = '" + SqlTexto(_conpedido) + "'"
-            sql += "       ,conventa = " + _conventa
-            sql += "       ,moniva = " + _moniva
-            sql += "       ,cenxdetalle = " + _cenxdetalle
-            sql += "       ,modfecha = " + _modfecha
-            sql += "       ,validaoc = " + _validaoc
-            sql += "       ,año = " + _año
+            sql += "       ,conventa = " + SqlNumero(_conventa)
+            sql += "       ,moniva = " + SqlNumero(_moniva)
+            sql += "       ,cenxdetalle = " + SqlNumero(_cenxdetalle)
+            sql += "       ,modfecha = " + SqlNumero(_modfecha)
+            sql += "       ,validaoc = " + SqlNumero(_validaoc)
+            sql += "       ,año = " + SqlNumero(_año)
             sql += "       ,fecha = '" + SqlTexto(_fecha) + "'"
             sql += "       ,coment = '" + SqlTexto(_coment) + "'"
             sql += "       ,directorio1 = '" + SqlTexto(_directorio1) + "'"
             sql += "       ,directorio2 = '" + SqlTexto(_directorio2) + "'"
             sql += "       ,directorio3 = '" + SqlTexto(_directorio3) + "'"
-            sql += "       ,doctoelectronico = " + _doctoelectronico
-            sql += "       ,ctaclientes = " + _ctaclientes
-            sql += "       ,ctaiva = " + _ctaiva
-            sql += "       ,ctadescuentos = " + _ctadescuentos
-            sql += "       ,ctaimpadic = " + _ctaimpadic
-            sql += "       ,ctaexento = " + _ctaexento
-            sql += "       ,ctaafecto = " + _ctaafecto
-            sql += "       ,default_docto = " + _default_docto
-            sql += "       ,periodo = " + _periodo
-            sql += "       ,fechafija = " + _fechafija
+            sql += "       ,doctoelectronico = " + SqlNumero(_doctoelectronico)
+            sql += "       ,ctaclientes = " + SqlNumero(_ctaclientes)
+            sql += "       ,ctaiva = " + SqlNumero(_ctaiva)
+            sql += "       ,ctadescuentos = " + SqlNumero(_ctadescuentos)
+            sql += "       ,ctaimpadic = " + SqlNumero(_ctaimpadic)
+            sql += "       ,ctaexento = " + SqlNumero(_ctaexento)
+            sql += "       ,ctaafecto = " + SqlNumero(_ctaafecto)
+            sql += "       ,default_docto = " + SqlNumero(_default_docto)
+            sql += "       ,periodo = " + SqlNumero(_periodo)
+            sql += "       ,fechafija = " + SqlNumero(_fechafija)
             sql += "       ,etiq_ref1 = '" + SqlTexto(_etiq_ref1) + "'"
             sql += "       ,etiq_ref2 = '" + SqlTexto(_etiq_ref2) + "'"
             sql += "       ,etiq_ref3 = '" + SqlTexto(_etiq_ref3) + "'"
@@ -784,12 +790,12 @@ Public Class ParametrosVen
             sql += "       ,referencia3 = '" + SqlTexto(_referencia3) + "'"
             sql += "       ,default_sucursal = '" + SqlTexto(_default_sucursal) + "'"
             sql += "       ,tolerancia = 0" + _tolerancia
-            sql += "       ,folio_suc = " + _folio_Suc
+            sql += "       ,folio_suc = " + SqlNumero(_folio_Suc)
             sql += "       ,a_servidor = '" + SqlTexto(_Acepta_Servidor) + "'"
             sql += "       ,a_puerto = " & _Acepta_Puerto
-            sql += "       ,a_tiempo = " + _Acepta_Tiempo
-            sql += "       ,a_uso  = " + _Acepta_Uso
-            sql += "       ,a_formato  = " + _Acepta_Formato
+            sql += "       ,a_tiempo = " + SqlNumero(_Acepta_Tiempo)
+            sql += "       ,a_uso  = " + SqlNumero(_Acepta_Uso)
+            sql += "       ,a_formato  = " + SqlNumero(_Acepta_Formato)
             sql += "       ,max_desc_global  = '0" + SqlTexto(_Max_desc_global) + "'"
             sql += "       ,max_desc_lineal  = '0" + SqlTexto(_Max_desc_lineal) + "'"
             sql += "       ,cotizacion_bloqueado  = '" + SqlTexto(_Cliente_Bloq_Cot) + "'"
@@ -846,18 +852,18 @@ Public Class ParametrosVen
             sql += "         ,'" + SqlTexto(_larart) + "'"
             sql += "         ," + _conconta
             sql += "         ," + _coninven
-            sql += "         ," + _conpedido
+            sql += "         ,'" + SqlTexto(_conpedido) + "'"
             sql += "         ," + _conventa
             sql += "         ," + _moniva
             sql += "         ," + _cenxdetalle
             sql += "         ," + _modfecha
             sql += "         ," + _validaoc
             sql += "         ," + _año
-            sql += "         ," + _fecha
-            sql += "         ," + _coment
-            sql += "         ," + _directorio1
-            sql += "         ," + _directorio2
-            sql += "         ," + _directorio3
+            sql += "         ,'" + SqlTexto(_fecha) + "'"
+            sql += "         ,'" + SqlTexto(_coment) + "'"
+            sql += "         ,'" + SqlTexto(_directorio1) + "'"
+            sql += "         ,'" + SqlTexto(_directorio2) + "'"
+            sql += "         ,'" + SqlTexto(_directorio3) + "'"
             sql += "         ," + _doctoelectronico
             sql += "         ," + _ctaclientes
             sql += "         ," + _ctaiva
@@ -865,13 +871,13 @@ Public Class ParametrosVen
             sql += "         ," + _default_docto
             sql += "         ," + _periodo
             sql += "         ," + _fechafija
-            sql += "       ," + _etiq_ref1
-            sql += "       ," + _etiq_ref2
-            sql += "       ," + _etiq_ref3
-            sql += "       ," + _referencia1
-            sql += "       ," + _referencia2
-            sql += "       ," + _referencia3
-            sql += "       ," + _default_sucursal
+            sql += "       ,'" + SqlTexto(_etiq_ref1) + "'"
+            sql += "       ,'" + SqlTexto(_etiq_ref2) + "'"
+            sql += "       ,'" + SqlTexto(_etiq_ref3) + "'"
+            sql += "       ,'" + SqlTexto(_referencia1) + "'"
+            sql += "       ,'" + SqlTexto(_referencia2) + "'"
+            sql += "       ,'" + SqlTexto(_referencia3) + "'"
+            sql += "       ,'" + SqlTexto(_default_sucursal) + "'"
             sql += "       ," + _tolerancia
             sql += "       ," + _folio_Suc
             sql += "       ,'" + SqlTexto(_Acepta_Servidor) + "'"
@@ -907,17 +913,17 @@ Public Class ParametrosVen
             If Not IsDBNull(datos("mes10")) Then _mes10 = datos("mes10")
             If Not IsDBNull(datos("mes11")) Then _mes11 = datos("mes11")
             If Not IsDBNull(datos("mes12")) Then _mes12 = datos("mes12")
-            _isondatabase = True
+            _periodoondatabase = True
             Leer_Periodo = True
         Else
-            _isondatabase = False
+            _periodoondatabase = False
             Leer_Periodo = False
         End If
         datos.Close()
     End Function
     Public Function Grabar_Periodo() As Boolean
         Dim sql As String
-        If _isondatabase Then
+        If _periodoondatabase Then
             sql = " UPDATE VenPeriodos "
             sql += " SET    mes01 = " & IIf(_mes01, "1", "0")
             sql += ",          mes02 = " & IIf(_mes02, "1", "0")
@@ -974,9 +980,8 @@ Public Class ParametrosVen
             sql += ",          '" + Now.ToShortDateString + "'"
             sql += " )"
         End If
-        _bd.EjecutarSQL(sql, False, True)
-        _isondatabase = True
-        Return True
+        Grabar_Periodo = _bd.EjecutarSQL(sql, False, True)
+        If Grabar_Periodo Then _periodoondatabase = True
     End Function
 
 
@@ -988,6 +993,11 @@ Public Class ParametrosVen
     Private Shared Function SqlTexto(ByVal valor As String) As String
         If valor Is Nothing Then Return valor
         Return valor.Replace("'", "''")
+    End Function
+
+    Private Shared Function SqlNumero(ByVal valor As String) As String
+        If String.IsNullOrEmpty(valor) Then Return "NULL"
+        Return valor
     End Function
 
 End Class
