@@ -222,7 +222,7 @@ Public Class SubFamilias
             _bd.EjecutarSQL(strSQL, False, True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
 End Class
