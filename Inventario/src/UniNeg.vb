@@ -182,7 +182,7 @@ Public Class UniNeg
             Me._bd.EjecutarSQL(sql, , True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
     Public Function Uso() As String
