@@ -99,7 +99,7 @@ Public Class Unidades
             Me._bd.EjecutarSQL(sql, , True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
     Public Function Uso(ByVal codcon As Integer) As String
@@ -150,6 +150,7 @@ Public Class Unidades
                 .DisplayMember = "nomuni"
                 .ValueMember = "coduni"
             End With
+            Carga_Combo = True
         Catch ex As Exception
             Carga_Combo = False
         End Try
