@@ -159,6 +159,7 @@ Public Class Usuarios
     Private _nodo45 As String = "0"
     Private _bd As BD
     Private _isondatabase As Boolean
+    Private _perfilondatabase As Boolean
     Private _vendedor As Integer
     Private _bodega As Integer
     Public Sub New(ByVal strCon As String)
@@ -1587,10 +1588,10 @@ Public Class Usuarios
             _nodo43 = dr("nodo43")
             _nodo44 = dr("nodo44")
             _nodo45 = dr("nodo45")
-            _isondatabase = True
+            _perfilondatabase = True
             Leer_Perfil = True
         Else
-            _isondatabase = False
+            _perfilondatabase = False
             Leer_Perfil = False
         End If
 
@@ -1634,7 +1635,7 @@ Public Class Usuarios
     Public Function Grabar_Perfil() As Boolean
 
         Dim strSQL As String
-        If _isondatabase Then
+        If _perfilondatabase Then
             strSQL = " UPDATE InvPerfiles "
             strSQL = strSQL & " SET     " & "nombre" & " = '" & Replace(_nomper, "'", "''") & "'"
 
@@ -1994,7 +1995,7 @@ Public Class Usuarios
             strSQL += "')"
         End If
         _bd.EjecutarSQL(strSQL, False, True)
-        _isondatabase = True
+        _perfilondatabase = True
         Return True
     End Function
 
@@ -2007,7 +2008,7 @@ Public Class Usuarios
             _bd.EjecutarSQL(strSQL, False, True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
 
     End Function
     Public Function Borrar_Perfil() As Boolean
@@ -2019,7 +2020,7 @@ Public Class Usuarios
         _bd.EjecutarSQL(strSQL, False, True)
         Borrar_Perfil = True
 
-        _isondatabase = True
+        _perfilondatabase = False
 
     End Function
 
