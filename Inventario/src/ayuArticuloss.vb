@@ -254,6 +254,8 @@ Public Class ayuArticuloss
             ubicar()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
         ' The title count is set again here so it still shows after a failed query.
         Me.Text = "Artículos (" & dgvAyuda.RowCount.ToString & ")"
