@@ -43,6 +43,7 @@ Public Class ayuBancos
     Private Sub ayuBodegas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) Then
             Me.Close()
+            Exit Sub
         End If
 
         Dim pcnx As New ClsConexion
@@ -72,12 +73,14 @@ Public Class ayuBancos
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
     End Sub
 
     Private Sub dgvAyuda_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim DGVR As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim i As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim i As Integer = If(dgvAyuda.CurrentCell Is Nothing, 0, dgvAyuda.CurrentCell.ColumnIndex)
         Select Case e.KeyChar
             ' Printable ASCII only; Enter and Escape never open the box and are handled in
             ' KeyDown.
@@ -94,9 +97,9 @@ Public Class ayuBancos
 
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
         'procedimiento 1: tecla ENTER y DOBLE CLICK para seleccionar el resultado del filtro.
+        If e.RowIndex < 0 Then Exit Sub
         Dim DGVR As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-        ' This reads CurrentRow, not e.RowIndex, so a header double-click also returns the
-        ' selected row's code.
+        ' This reads CurrentRow, not e.RowIndex; header double-clicks are ignored above.
         codigoban = CStr(DGVR.Cells(0).Value)
         Me.Close()
     End Sub
@@ -104,7 +107,7 @@ Public Class ayuBancos
     'busqueda rapida
     Public Sub FILTRAR()
         Dim pcnx As New ClsConexion
-        pcnx.BDD_("Inventario")
+        pcnx.BDD_("Contabilidad")
 
         Dim Cn As New SqlConnection(StrCon)
         Dim sql As String = ""
@@ -142,6 +145,8 @@ Public Class ayuBancos
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
     End Sub
 
@@ -156,8 +161,10 @@ Public Class ayuBancos
     Private Sub dgvAyuda_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape closes the window with the current row's code, same as Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim DGVR As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigoban = CStr(DGVR.Cells(0).Value)
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim DGVR As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigoban = CStr(DGVR.Cells(0).Value)
+            End If
             Me.Close()
         End If
     End Sub
