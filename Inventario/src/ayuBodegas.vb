@@ -107,6 +107,8 @@ Public Class ayuBodegas
         Dim row As DataGridViewRow
         Dim index As Integer
 
+        If e.RowIndex < 0 Then Exit Sub
+
         index = dgvAyuda.CurrentRow.Index
         row = dgvAyuda.Rows(index)
         ' Cell 0 is codbod because it comes first in the SELECT.
