@@ -51,6 +51,7 @@ Public Class ayuCentroCosto
 
     Private Sub ayuCentroCosto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim objConn As New ClsConexion
+        objConn.BDD_("Contabilidad")
 
         Dim sql As String
         Dim con As New SqlClient.SqlConnection(StrCon)
@@ -72,6 +73,8 @@ Public Class ayuCentroCosto
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 
