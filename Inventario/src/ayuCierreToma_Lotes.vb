@@ -262,7 +262,8 @@ Public Class ayuCierreToma_Lotes
 
         Catch exc As Exception
             ' On any database error this returns what was read so far, for example (n, 0) when
-            ' only the second query fails, and the caller gets no message.
+            ' only the second query fails, and the error message is shown.
+            MsgBox(exc.Message)
             Return datos
         Finally
             If cn IsNot Nothing AndAlso cn.State = ConnectionState.Open Then
@@ -326,6 +327,8 @@ Public Class ayuCierreToma_Lotes
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
 
         dgvAyuda.Refresh()
