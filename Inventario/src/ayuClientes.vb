@@ -110,6 +110,8 @@ Public Class ayuClientes
             sqlConn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            sqlConn.Dispose()
         End Try
     End Sub
 
@@ -222,6 +224,8 @@ Public Class ayuClientes
             sqlConn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            sqlConn.Dispose()
         End Try
     End Sub
 
@@ -234,10 +238,12 @@ Public Class ayuClientes
 
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            ' Column 0 is rutcte, the first column in the SELECT. Escape returns the current row
-            ' the same way Enter does.
-            codigocte = CStr(row.Cells(0).Value)
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim row As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                ' Column 0 is rutcte, the first column in the SELECT. Escape returns the current row
+                ' the same way Enter does.
+                codigocte = CStr(row.Cells(0).Value)
+            End If
             Me.Close()
         End If
     End Sub
