@@ -89,6 +89,8 @@ Public Class ayuClientesProv
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
 
 
@@ -174,6 +176,8 @@ Public Class ayuClientesProv
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
 
     End Sub
