@@ -46,7 +46,7 @@ Public Class ayuFamilias
 
             dgvAyuda.DataSource = Nothing
             Dim sql As String
-            Dim conn As New System.Data.SqlClient.SqlConnection(StrCon)
+            Using conn As New System.Data.SqlClient.SqlConnection(StrCon)
             conn.Open()
             sql = "SELECT codfam, nomfam FROM InvFamilia"
             Dim da As New System.Data.SqlClient.SqlDataAdapter(sql, conn)
@@ -56,6 +56,7 @@ Public Class ayuFamilias
             FormatGrid()
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -63,7 +64,8 @@ Public Class ayuFamilias
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
-        Dim drAyuda As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+        If e.RowIndex < 0 Then Exit Sub
+        Dim drAyuda As DataGridViewRow = dgvAyuda.Rows(e.RowIndex)
         codigofam = drAyuda.Cells(0).Value
         Me.Close()
     End Sub
@@ -71,7 +73,7 @@ Public Class ayuFamilias
 
     Private Sub dgvAyuda_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim dr As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim col As Int32 = dgvAyuda.CurrentCell.ColumnIndex
+        Dim col As Int32 = If(dgvAyuda.CurrentCell Is Nothing, 0, dgvAyuda.CurrentCell.ColumnIndex)
         Select Case e.KeyChar
             ' Any printable ASCII key starts a search; the key becomes the first character of the
             ' search box.
@@ -107,7 +109,7 @@ Public Class ayuFamilias
         End If
 
         Try
-            Dim conn1 As New System.Data.SqlClient.SqlConnection(StrCon)
+            Using conn1 As New System.Data.SqlClient.SqlConnection(StrCon)
             conn1.Open()
             Dim da As New System.Data.SqlClient.SqlDataAdapter(strsql, conn1)
             ' The search text goes in as a parameter, so quotes are matched literally, but a typed
@@ -117,6 +119,7 @@ Public Class ayuFamilias
             da.Fill(dt)
             Me.dgvAyuda.DataSource = dt
             conn1.Close()
+            End Using
             Me.Pn_Buscar.Visible = False
             Me.dgvAyuda.Focus()
 
@@ -133,10 +136,12 @@ Public Class ayuFamilias
     End Sub
 
     Private Sub dgvAyuda_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvAyuda.KeyDown
-        ' Escape also picks the current row; it does not close without a choice.
+        ' Escape also picks the current row; it closes without a choice only when the grid is empty.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim drAyuda As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigofam = drAyuda.Cells(0).Value.ToString.Trim
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim drAyuda As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigofam = drAyuda.Cells(0).Value.ToString.Trim
+            End If
             Me.Close()
 
         End If
