@@ -60,11 +60,12 @@ Public Class ayuImpAdicional
             cx.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            cx.Close()
         End Try
     End Sub
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim row As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim columna As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim columna As Integer = If(dgvAyuda.CurrentCell Is Nothing, 0, dgvAyuda.CurrentCell.ColumnIndex)
         Select Case e.KeyChar
             ' Any printable ASCII key opens the search box seeded with that character, and the
             ' current column becomes the filter field.
@@ -79,6 +80,7 @@ Public Class ayuImpAdicional
         End Select
     End Sub
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim IntRowIndex As Integer = dgvAyuda.CurrentRow.Index
         Dim row As DataGridViewRow = dgvAyuda.Rows(IntRowIndex)
         ' Cells(0) is codigo as long as it stays first in the SELECT; users reordering columns
@@ -107,6 +109,8 @@ Public Class ayuImpAdicional
                     Case 1
                         SQLstring = "SELECT codigo, descripcion,valor FROM VenImpuestos"
                         SQLstring = SQLstring & " WHERE descripcion LIKE '%' + @buscar + '%'"
+                    Case Else
+                        SQLstring = "SELECT codigo, descripcion,valor FROM VenImpuestos"
                 End Select
             End If
 
@@ -127,6 +131,7 @@ Public Class ayuImpAdicional
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            cx.Close()
         End Try
     End Sub
     Private Sub txtBuscar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBuscar.KeyPress
@@ -139,9 +144,11 @@ Public Class ayuImpAdicional
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape also returns the current row's code rather than closing with nothing chosen.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim IntRowIndex As Integer = dgvAyuda.CurrentRow.Index
-            Dim row As DataGridViewRow = dgvAyuda.Rows(IntRowIndex)
-            codigoadi = row.Cells(0).Value
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim IntRowIndex As Integer = dgvAyuda.CurrentRow.Index
+                Dim row As DataGridViewRow = dgvAyuda.Rows(IntRowIndex)
+                codigoadi = row.Cells(0).Value
+            End If
             Me.Close()
         End If
     End Sub
