@@ -80,7 +80,8 @@ Public Class ayuListaPrecio
 
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim rowCliente As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim colCliente As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim colCliente As Integer = CInt(Val(colum))
+        If dgvAyuda.CurrentCell IsNot Nothing Then colCliente = dgvAyuda.CurrentCell.ColumnIndex
         Select Case e.KeyChar
             ' Any printable ASCII key opens the search box, seeded with the typed character.
             Case " "c To "~"c
@@ -111,7 +112,7 @@ Public Class ayuListaPrecio
         Try
             Conect.Open()
             If Me.Tag = 1 Then
-                ConsultaSQL = "SELECT codlis, nomlis, fecini, fecfin FROM Venlistaencabezado"
+                ConsultaSQL = "SELECT codlis, nomlis, fecini, fecfin FROM invlistaencabezado"
             Else
                 ConsultaSQL = "SELECT codlis, nomlis, fecini, fecfin FROM InvListaencabezadoRango"
             End If
@@ -153,8 +154,10 @@ Public Class ayuListaPrecio
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape also returns the current row's code, the same as Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim rowCliente As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigolis = rowCliente.Cells(0).Value
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim rowCliente As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigolis = rowCliente.Cells(0).Value
+            End If
             Me.Close()
         End If
     End Sub
