@@ -43,7 +43,11 @@ Public Class ayuListadoPrecioALL
         Dim xDts As New DataSet
 
 
-        xSqlDat.Fill(xDts)
+        Try
+            xSqlDat.Fill(xDts)
+        Finally
+            xSqlConexion.Dispose()
+        End Try
         Me.Listado.DataSource = xDts.Tables(0)
 
         With Me.Listado
