@@ -64,7 +64,7 @@ Public Class ayuMonedas
 
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim FilaActual As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim ColumnaActual As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim ColumnaActual As Integer = If(dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), dgvAyuda.CurrentCell.ColumnIndex)
         Select Case e.KeyChar
             ' Any printable ASCII key, space through tilde, opens the search box instead of moving
             ' in the grid. The key typed becomes the first character of the search text.
@@ -136,8 +136,10 @@ Public Class ayuMonedas
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape also returns the current row's code, the same as Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigomon = FilaActual.Cells(0).Value
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigomon = FilaActual.Cells(0).Value
+            End If
             Me.Close()
         End If
     End Sub
