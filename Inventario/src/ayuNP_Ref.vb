@@ -151,21 +151,14 @@ Public Class ayuNP_Ref
             cnn.Open()
 
             sql = ""
-            sql += " SELECT     venEncabezado.numinv,"
-            sql += " convert(varchar,conCtacte.rutcte) + '-' + convert(varchar,conCtacte.digcte) as rutcte , "
-            sql += " conCtacte.nomcte,"
-            sql += " venEncabezado.fecdoc,"
-            sql += " venEncabezado.fecmod,"
-            sql += " venEncabezado.total,"
-            sql += " venEncabezado.flgimp"
-            sql += " FROM      conCtacte INNER JOIN"
-            sql += " venEncabezado ON conCtacte.rutcte = venEncabezado.rutcte"
-            sql += " WHERE venEncabezado.grudoc = @grudoc"
-            sql += " AND  venEncabezado.coddoc = @coddoc"
+            sql += " SELECT Num_Np"
+            sql += " FROM cotReferencias "
+            sql += " WHERE     Tip_ref =  @tipref"
+            sql += " AND    Num_Ref =  @numref"
 
             Select Case colum
                 Case 0
-                    sql += " AND VenEncabezado.numinv like @buscar"
+                    sql += " AND Num_Np like @buscar"
                 Case 1
                     sql += " AND VenEncabezado.rutcte like @buscar"
                 Case 2
@@ -173,10 +166,11 @@ Public Class ayuNP_Ref
                 Case Else
                     Exit Sub
             End Select
+            sql += " GROUP BY Num_Np"
 
             Dim da As New SqlDataAdapter(sql, cnn)
-            da.SelectCommand.Parameters.AddWithValue("@grudoc", grupodoc)
-            da.SelectCommand.Parameters.AddWithValue("@coddoc", codigodoc)
+            da.SelectCommand.Parameters.AddWithValue("@tipref", codigodoc)
+            da.SelectCommand.Parameters.AddWithValue("@numref", numerodoc1)
             ' The text is trimmed and already upper case, so typing " ab " searches '%AB%'. An
             ' empty box gives '%%', which matches every non-null value.
             da.SelectCommand.Parameters.AddWithValue("@buscar", "%" & txtBuscar.Text.Trim & "%")
@@ -199,7 +193,7 @@ Public Class ayuNP_Ref
                 Case 0
                     ' Makes the first match current in the searched column, so further typing
                     ' searches the same field.
-                    dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("numinv")
+                    dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("Num_Np")
                 Case 1
                     dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("rutcte")
                 Case 2
