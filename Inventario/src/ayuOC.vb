@@ -99,7 +99,7 @@ Public Class ayuOC
     Private Sub ayuBodegas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
-        If Not validar_coneccion(Me.Text, String.Concat(Me.Name, " ", sender.ToString)) Then Me.Close()
+        If Not validar_coneccion(Me.Text, String.Concat(Me.Name, " ", sender.ToString)) Then Me.Close() : Exit Sub
 
         Dim oconex As New ClsConexion
         oconex.BDD_("Contabilidad")
@@ -141,6 +141,8 @@ Public Class ayuOC
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cnn.Dispose()
         End Try
 
     End Sub
