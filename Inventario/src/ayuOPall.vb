@@ -92,6 +92,7 @@ Public Class ayuOPall
         dgvAyuda.DataSource = Nothing
 
         Dim conG As New SqlConnection(StrCon)
+        Dim dta_Grilla As SqlDataAdapter = Nothing
         Dim sqlStr As String = ""
         Try
             conG.Open()
@@ -101,7 +102,7 @@ Public Class ayuOPall
             sqlStr &= "  FROM         invArticulos INNER JOIN"
             sqlStr &= "  proOP ON invArticulos.codbus = proOP.codbus "
 
-            Dim dta_Grilla As New SqlDataAdapter(sqlStr, conG)
+            dta_Grilla = New SqlDataAdapter(sqlStr, conG)
             Dim dts_Grilla As New DataSet
             dta_Grilla.Fill(dts_Grilla)
             dgvAyuda.DataSource = dts_Grilla.Tables(0)
@@ -133,6 +134,9 @@ Public Class ayuOPall
             End If
         Catch ex As Exception
             Log(dirdellog, String.Format("ERROR – ‘{0}’", "Error al Cargar Datos ", Name), ex.StackTrace, True, MessageBoxIcon.Warning, "Error Conexión ", True)
+        Finally
+            If dta_Grilla IsNot Nothing Then dta_Grilla.Dispose()
+            conG.Dispose()
         End Try
 
     End Sub
@@ -148,7 +152,7 @@ Public Class ayuOPall
 
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim Row As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
+            Dim Row As DataGridViewRow = Me.dgvAyuda.CurrentRow
             If Not IsNothing(Row) Then
                 ' Hands the chosen idOP to the caller through retornoInteger before closing.
                 retornoInteger = Row.Cells(0).Value
