@@ -64,6 +64,7 @@ Public Class ayuPlandeCuentaItem
 
         cn.Open()
         Dim DSplan As New DataSet
+        Try
         myDataAdapter = New SqlClient.SqlDataAdapter("", cn)
         myDataAdapter.SelectCommand.CommandText = consulta
         myDataAdapter.Fill(DSplan, "Naturalezas")
@@ -73,7 +74,10 @@ Public Class ayuPlandeCuentaItem
         myDataAdapter.Fill(DSplan, "Subclases")
         myDataAdapter.SelectCommand.CommandText = consulta_imp
         myDataAdapter.Fill(DSplan, "Imputacion")
-        cn.Close()
+        Finally
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         ' Table indexes follow the order of the Fill calls above.
         Dim DtablePlan As DataTable = DSplan.Tables(0)
@@ -143,7 +147,7 @@ Public Class ayuPlandeCuentaItem
                                                 nodo_cuenta_imp.Cells.Add(New DevComponents.AdvTree.Cell(CType(DrCuentaImp("descripcion").ToString, String)))
                                                 nodo_cuenta_imp.Name = DrCuentaImp("descripcion").ToString
                                                 nodo_cuenta_imp.Text = arma_codigo(CType(DrCuentaImp("Naturaleza"), String), CType(DrCuentaImp("Clase"), String), CType(DrCuentaImp("Subclase"), String), CType(DrCuentaImp("imputacion"), String))
-                                                nodo_cuenta_imp.Tag = DrPlanSubClases("imputacion").ToString.PadLeft(lcue, "0")
+                                                nodo_cuenta_imp.Tag = DrCuentaImp("imputacion").ToString.PadLeft(lcue, "0")
                                                 subclase.Nodes.Add(nodo_cuenta_imp)
                                             End If
                                         Next
