@@ -68,8 +68,11 @@ Public Class ayuProveedores
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         ' While a filter cell is being edited, Enter falls through to the base so the edit is
         ' committed instead of closing the form.
-        If (keyData = Keys.Enter OrElse keyData = Keys.Escape) AndAlso Not dgvConsultas.IsCurrentCellInEditMode Then
+        If keyData = Keys.Enter AndAlso Not dgvConsultas.IsCurrentCellInEditMode Then
             SeleccionarFilaActual()
+            Return True
+        ElseIf keyData = Keys.Escape AndAlso Not dgvConsultas.IsCurrentCellInEditMode Then
+            Me.Close()
             Return True
         ElseIf (keyData = Keys.Down) Then
             If dgvDetalles.Rows.Count > 0 AndAlso dgvConsultas.ContainsFocus Then
