@@ -72,6 +72,7 @@ Public Class ayuSolicitudesOC
     Private Sub ayuBodegas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) Then
             Me.Close()
+            Exit Sub
         End If
 
         Dim ClsConexion As New ClsConexion
@@ -120,6 +121,8 @@ Public Class ayuSolicitudesOC
             sCon.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            sCon.Close()
         End Try
     End Sub
 
