@@ -65,7 +65,7 @@ Public Class ayuSolicitudesSinSaldo
         End With
     End Sub
     Private Sub ayuBodegas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) = False Then Me.Close()
+        If validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) = False Then Me.Close() : Exit Sub
         Dim cn As New ClsConexion
         Dim sql As String
         cn.BDD_("Contabilidad")
@@ -104,6 +104,7 @@ Public Class ayuSolicitudesSinSaldo
             If dgvAyuda.Columns("salcan").HeaderText <> "Saldo" Then FormatGrid()
             miConexion.Close()
         Catch ex As Exception
+            miConexion.Close()
             MsgBox(ex.Message)
         End Try
     End Sub
