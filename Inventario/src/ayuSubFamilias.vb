@@ -49,7 +49,7 @@ Public Class ayuSubFamilias
             If codigofam <> "" Then
                 sql = sql & " WHERE codfam = @codfam"
             End If
-            Dim cn As New SqlClient.SqlConnection(StrCon)
+            Using cn As New SqlClient.SqlConnection(StrCon)
             cn.Open()
             Dim da As New SqlClient.SqlDataAdapter(sql, cn)
             If codigofam <> "" Then
@@ -62,6 +62,7 @@ Public Class ayuSubFamilias
             ' once the table is bound.
             FormatGrid()
             cn.Close()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -69,6 +70,7 @@ Public Class ayuSubFamilias
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
         Dim fila As DataGridViewRow
+        If e.RowIndex < 0 OrElse Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         fila = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
         codigosub = fila.Cells(0).Value
         Me.Close()
@@ -82,7 +84,7 @@ Public Class ayuSubFamilias
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
 
         Dim fila As DataGridViewRow = Me.dgvAyuda.CurrentRow
-        Dim columna As Integer = Me.dgvAyuda.CurrentCell.ColumnIndex
+        Dim columna As Integer = If(Me.dgvAyuda.CurrentCell Is Nothing, 0, Me.dgvAyuda.CurrentCell.ColumnIndex)
 
         ' Only printable ASCII opens the search box. The typed character seeds the text, and the
         ' caret is placed after it so later keys add to it.
@@ -126,7 +128,7 @@ Public Class ayuSubFamilias
                 End Select
             End If
 
-            Dim cn As New SqlClient.SqlConnection(StrCon)
+            Using cn As New SqlClient.SqlConnection(StrCon)
             cn.Open()
             Dim da As New SqlClient.SqlDataAdapter(sql, cn)
             da.SelectCommand.Parameters.AddWithValue("@buscar", txtBuscar.Text.Trim)
@@ -139,6 +141,7 @@ Public Class ayuSubFamilias
             Pn_Buscar.Visible = False
             dgvAyuda.Focus()
             cn.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message)
