@@ -44,6 +44,7 @@ Public Class ayuSucursales
     Private Sub ayuProveedores_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) Then
             Me.Close()
+            Exit Sub
         End If
 
         Dim pcnx As New ClsConexion
@@ -74,12 +75,14 @@ Public Class ayuSucursales
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Dispose()
         End Try
     End Sub
 
     Private Sub dgvAyuda_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim DGVR As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim i As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim i As Integer = If(dgvAyuda.CurrentCell IsNot Nothing, dgvAyuda.CurrentCell.ColumnIndex, CInt(colum))
         Select Case e.KeyChar
             ' Only printable ASCII opens the search box; Enter (13) and Escape (27) never do.
             Case Chr(32) To Chr(126)
@@ -150,6 +153,8 @@ Public Class ayuSucursales
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Dispose()
         End Try
     End Sub
 
@@ -164,8 +169,10 @@ Public Class ayuSucursales
     Private Sub dgvAyuda_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape also hands back the current row's code, exactly like Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim DGVR As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigosuc = CStr(DGVR.Cells(0).Value)
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim DGVR As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigosuc = CStr(DGVR.Cells(0).Value)
+            End If
             Me.Close()
         End If
     End Sub
