@@ -67,6 +67,8 @@ Public Class ayuUnidades
             cnx.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cnx.Close()
         End Try
     End Sub
 
@@ -124,11 +126,14 @@ Public Class ayuUnidades
             Dim ds As New DataSet
             da.Fill(ds)
             dgvAyuda.DataSource = ds.Tables(0)
+            FormatGrid()
             Pn_Buscar.Visible = False
             dgvAyuda.Focus()
             cnx.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            cnx.Close()
         End Try
     End Sub
     Private Sub txtBuscar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBuscar.KeyPress
