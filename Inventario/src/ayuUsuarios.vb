@@ -72,6 +72,8 @@ Public Class ayuUsuarios
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 
