@@ -83,7 +83,9 @@ Public Class ayuitem
         Dim row As DataGridViewRow
         Dim cols As Integer
         row = Me.dgvAyuda.CurrentRow
-        cols = Me.dgvAyuda.CurrentCell.ColumnIndex
+        If Me.dgvAyuda.CurrentCell IsNot Nothing Then
+            cols = Me.dgvAyuda.CurrentCell.ColumnIndex
+        End If
         Select Case e.KeyChar
             Case " "c To "~"c
                 colum = cols
@@ -97,6 +99,7 @@ Public Class ayuitem
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim fila As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
         ' Cells(0) uses the column index, not the display order, so the code is returned even
         ' after the user reorders columns.
@@ -148,6 +151,8 @@ Public Class ayuitem
             xSqlConexion.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            xSqlConexion.Close()
         End Try
     End Sub
 
