@@ -38,11 +38,23 @@ Public Class ClsContactos
                 cmd.Parameters.AddWithValue("@faxcon1", If(_faxcon1, String.Empty))
                 cmd.Parameters.AddWithValue("@coment", If(_coment, String.Empty))
                 cmd.Parameters.AddWithValue("@logmod", login_id & "")
+                cmd.Parameters.AddWithValue("@rutcte", If(_rutcte, String.Empty))
+                cmd.Parameters.AddWithValue("@codcon", If(_codcon, String.Empty))
+                cmd.Parameters.AddWithValue("@codsuc", If(_codsuc, String.Empty))
                 cn.Open()
                 cmd.ExecuteNonQuery()
             End Using
         End Using
     End Sub
+
+    Private Function ObtenerDatosConParametros(strSQL As String) As SqlClient.SqlDataReader
+        Dim cn As New SqlClient.SqlConnection(_strCon)
+        Dim cmd As New SqlClient.SqlCommand(strSQL, cn)
+        cmd.Parameters.AddWithValue("@rutcte", If(_rutcte, String.Empty))
+        cmd.Parameters.AddWithValue("@codcon", If(_codcon, String.Empty))
+        cn.Open()
+        Return cmd.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
+    End Function
 
     Property rutcte As String
         Get
@@ -185,14 +197,14 @@ Public Class ClsContactos
         Dim strSQL As String
 
         strSQL = " SELECT * FROM ConContactos "
-        strSQL = strSQL & "WHERE rutcte = " & _rutcte
-        strSQL = strSQL & " and codcon = 0" & _codcon
+        strSQL = strSQL & "WHERE rutcte = @rutcte"
+        strSQL = strSQL & " and codcon = 0 + @codcon"
         strSQL = strSQL & " and codsuc = 1"
 
         ' Si no esta  el rut
         If _rutcte = "" Then Exit Function
 
-        reader = _bd.obtenerDatos(strSQL)
+        reader = ObtenerDatosConParametros(strSQL)
 
         If reader.Read Then
 
@@ -286,9 +298,9 @@ Public Class ClsContactos
             strSQL = strSQL & "       ,logmod =  @logmod"
             strSQL = strSQL & "       ,fecmod =  '" & Date.Today.ToShortDateString().ToString().Trim() & "'"
 
-            strSQL = strSQL & " WHERE  rutcte = " & _rutcte
-            strSQL = strSQL & " AND codcon = 0" & _codcon
-            strSQL = strSQL & " AND codsuc = 0" & _codsuc
+            strSQL = strSQL & " WHERE  rutcte = @rutcte"
+            strSQL = strSQL & " AND codcon = 0 + @codcon"
+            strSQL = strSQL & " AND codsuc = 0 + @codsuc"
 
         Else ' Es Ingreso
 
@@ -309,9 +321,9 @@ Public Class ClsContactos
             strSQL = strSQL & "                      ,fecmod "
             strSQL = strSQL & ")"
 
-            strSQL = strSQL & " VALUES ( " & _rutcte
-            strSQL = strSQL & "         ,0" & _codsuc
-            strSQL = strSQL & "         ," & _codcon
+            strSQL = strSQL & " VALUES ( @rutcte"
+            strSQL = strSQL & "         ,0 + @codsuc"
+            strSQL = strSQL & "         ,0 + @codcon"
             strSQL = strSQL & "         ,@dircon"
             strSQL = strSQL & "         ,@nomcon"
             strSQL = strSQL & "         ,@carcon"
@@ -356,9 +368,9 @@ Public Class ClsContactos
         strSQL = strSQL & "                      ,fecmod "
         strSQL = strSQL & ")"
 
-        strSQL = strSQL & " VALUES ( " & _rutcte
-        strSQL = strSQL & "         ,0" & _codsuc
-        strSQL = strSQL & "         ," & _codcon
+        strSQL = strSQL & " VALUES ( @rutcte"
+        strSQL = strSQL & "         ,0 + @codsuc"
+        strSQL = strSQL & "         ,0 + @codcon"
         strSQL = strSQL & "         ,@dircon"
         strSQL = strSQL & "         ,@nomcon"
         strSQL = strSQL & "         ,@carcon"
@@ -387,10 +399,10 @@ Public Class ClsContactos
         Dim strSQL As String
 
         strSQL = " DELETE ConContactos "
-        strSQL = strSQL & " WHERE  rutcte = " & _rutcte
+        strSQL = strSQL & " WHERE  rutcte = @rutcte"
         strSQL = strSQL & " AND codsuc = 1"
 
-        _bd.EjecutarSQL(strSQL, False, True)
+        EjecutarConParametros(strSQL)
 
         bOK = True
 
