@@ -75,6 +75,8 @@ Public Class ayuBodegas
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 
@@ -152,6 +154,8 @@ Public Class ayuBodegas
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 

@@ -103,6 +103,8 @@ Public Class ayuCentroCosto
         Dim row As DataGridViewRow
         Dim index As Integer
 
+        If e.RowIndex < 0 Then Exit Sub
+
         index = dgvAyuda.CurrentRow.Index
         row = dgvAyuda.Rows(index)
         codigocen = row.Cells(0).Value
@@ -152,6 +154,8 @@ Public Class ayuCentroCosto
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 

@@ -66,7 +66,7 @@ Public Class ayuClientes
 
     Private Sub ayuClientes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If validar_coneccion(Me.Text, Me.Name & " " & sender.ToString()) = False Then Me.Close()
+        If validar_coneccion(Me.Text, Me.Name & " " & sender.ToString()) = False Then Me.Close() : Exit Sub
 
         If rutProveedorOrden Then
             Me.Text = "Lista Proveedores"

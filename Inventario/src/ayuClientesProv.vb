@@ -64,6 +64,7 @@ Public Class ayuClientesProv
         'Control de Acceso al Modulo
         If Not MDLVARIABLES.validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) Then
             Me.Close()
+            Exit Sub
         End If
 
         Dim auxConexión As New ClsConexion

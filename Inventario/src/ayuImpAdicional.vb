@@ -80,7 +80,7 @@ Public Class ayuImpAdicional
         End Select
     End Sub
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
-        If dgvAyuda.CurrentRow Is Nothing Then Exit Sub
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim IntRowIndex As Integer = dgvAyuda.CurrentRow.Index
         Dim row As DataGridViewRow = dgvAyuda.Rows(IntRowIndex)
         ' Cells(0) is codigo as long as it stays first in the SELECT; users reordering columns

@@ -75,6 +75,8 @@ Public Class ayuListaPrecio
             Conect.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Conect.Close()
         End Try
     End Sub
 
@@ -95,6 +97,7 @@ Public Class ayuListaPrecio
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim rowCliente As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         ' Cells(0) stays codlis even if the user drags columns, because reordering changes only
         ' display order.
@@ -141,6 +144,8 @@ Public Class ayuListaPrecio
             Conect.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Conect.Close()
         End Try
     End Sub
 

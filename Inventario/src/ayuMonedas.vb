@@ -36,7 +36,7 @@ Public Class ayuMonedas
         End With
     End Sub
     Private Sub ayuMonedas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        If Not validar_coneccion(Me.Text, Name & " " & sender.ToString) Then Me.Close()
+        If Not validar_coneccion(Me.Text, Name & " " & sender.ToString) Then Me.Close() : Exit Sub
         Dim cnn As New ClsConexion
         cnn.BDD_("Contabilidad")
         Dim Str As String
@@ -59,6 +59,8 @@ Public Class ayuMonedas
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cnx.Close()
         End Try
     End Sub
 
@@ -81,6 +83,7 @@ Public Class ayuMonedas
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         ' Cells(0) is codmon, the first field in the query.
         codigomon = FilaActual.Cells(0).Value
@@ -123,6 +126,8 @@ Public Class ayuMonedas
             Cnx.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cnx.Close()
         End Try
     End Sub
 

@@ -100,7 +100,7 @@ Public Class ayuNP_Ref
         oRow = dgvAyuda.CurrentRow
 
         Dim intCurrentColumn As Integer
-        intCurrentColumn = dgvAyuda.CurrentCell.ColumnIndex
+        intCurrentColumn = If(dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), dgvAyuda.CurrentCell.ColumnIndex)
         ' Stores the column the user typed in, so FILTRAR knows which field to search and where to
         ' put the cursor afterwards.
         colum = intCurrentColumn
@@ -128,6 +128,7 @@ Public Class ayuNP_Ref
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
 
         Dim nRow As DataGridViewRow
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         nRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         numerodoc = nRow.Cells(0).Value
         numerodoc2 = nRow.Cells(0).Value
@@ -164,6 +165,7 @@ Public Class ayuNP_Ref
                 Case 2
                     sql += " AND conCtacte.nomcte like @buscar"
                 Case Else
+                    cnn.Close()
                     Exit Sub
             End Select
             sql += " GROUP BY Num_Np"

@@ -57,7 +57,7 @@ Public Class ayuOPall
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim Row As DataGridViewRow = Me.dgvAyuda.CurrentRow
         Dim idd As Integer
-        idd = Me.dgvAyuda.CurrentCell.ColumnIndex
+        idd = If(Me.dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), Me.dgvAyuda.CurrentCell.ColumnIndex)
         ' Kept so FILTRAR can put the cursor back in this column after a reload.
         colum = idd
         ' Only the first three columns (0 to 2) open the search box.
@@ -81,6 +81,7 @@ Public Class ayuOPall
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If e.RowIndex < 0 OrElse Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim Row As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
         ' Cells(0) is idOP only while idOP stays first in the SELECT list in FILTRAR.
         retornoInteger = Row.Cells(0).Value

@@ -230,6 +230,8 @@ Public Class ayuOfertaOC
             sCon.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            sCon.Close()
         End Try
     End Sub
 
@@ -237,7 +239,7 @@ Public Class ayuOfertaOC
         If e.KeyChar = Chr(13) Then
             Pn_Buscar.Visible = False
         End If
-        If e.KeyChar = Chr(135) Then
+        If e.KeyChar = Chr(27) Then
             txtBuscar.Text = ""
             Pn_Buscar.Visible = False
         End If

@@ -138,6 +138,7 @@ Public Class ayuSubFamilias
             Dim dt As New DataTable
             da.Fill(dt)
             dgvAyuda.DataSource = dt
+            FormatGrid()
             Pn_Buscar.Visible = False
             dgvAyuda.Focus()
             cn.Close()

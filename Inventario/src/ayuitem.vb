@@ -72,6 +72,8 @@ Public Class ayuitem
             xSqlConexion.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            xSqlConexion.Close()
         End Try
     End Sub
 
@@ -99,7 +101,7 @@ Public Class ayuitem
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
-        If Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
+        If e.RowIndex < 0 OrElse Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim fila As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
         ' Cells(0) uses the column index, not the display order, so the code is returned even
         ' after the user reorders columns.
