@@ -347,6 +347,9 @@ Partial Public Class FrmClientes
             Dim Ans As String
             Ans = MessageBoxEx.Show("¿Desea Grabar antes de Limpiar ?", "Confirmación", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If Ans = vbYes Then
+                If Not Validaciones() Then Exit Sub
+                TxtMaxcred.Text = IIf(IsNumeric(TxtMaxcred.Text), TxtMaxcred.Text, 0)
+                TxtUticred.Text = IIf(IsNumeric(TxtUticred.Text), TxtUticred.Text, 0)
                 Grabar()
 
             End If

@@ -130,6 +130,7 @@ Partial Public Class FrmClientes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            dgvdetalle.DataSource = Nothing
         Finally
             conn.Close()
         End Try
@@ -174,6 +175,7 @@ Partial Public Class FrmClientes
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            dgvdetalle.DataSource = Nothing
         Finally
             conn.Close()
         End Try

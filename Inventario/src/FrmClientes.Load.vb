@@ -104,6 +104,7 @@ Partial Public Class FrmClientes
 
         unCliente.rutcte = Me.txtRutcte.Text
         If unCliente.Leer Then
+            tipo = unCliente.tipo
             ' The ID and check digit are locked while a record is loaded. Limpiar unlocks them
             ' again.
             Me.txtRutcte.Enabled = False

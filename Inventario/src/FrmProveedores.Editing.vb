@@ -72,7 +72,7 @@ Partial Public Class FrmProveedores
                 If unproveedor.tipo <> 2 And unproveedor.tipo <> 9 Then
                     Dim salida As String
                     salida = MsgBox("      Rut NO es del tipo Proveedor" & Chr(13) & _
-                                    "¿ Desea cambiarlo a RUT UNIVERSAL ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "Información")
+                                    "¿ Desea cambiarlo a RUT UNIVERSAL ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Información")
                     If salida = vbYes Then
                         ' Grabar only applies the form-level tipo when the RUT already exists,
                         ' which it does here, so this is what stores type 9.
@@ -350,6 +350,11 @@ Partial Public Class FrmProveedores
     Private Function Validaciones() As Boolean
         Validaciones = True
         Dim camposRequeridos As String = ""
+        If txtRutcte.Text.Trim = "" Then
+            camposRequeridos &= "Rut" & vbCrLf
+            Validaciones = False
+        End If
+
         If txtNomcte.Text = "" Then
             camposRequeridos &= LabelX4.Text & vbCrLf
             Validaciones = False

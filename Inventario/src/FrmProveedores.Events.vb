@@ -335,6 +335,7 @@ Partial Public Class FrmProveedores
             Next
             cn.Close()
         Catch ex As Exception
+            dgvdetalle.DataSource = Nothing
             MsgBox(ex.Message)
         Finally
             cn.Close()
@@ -384,6 +385,7 @@ Partial Public Class FrmProveedores
             Next
             cn.Close()
         Catch ex As Exception
+            dgvdetalle.DataSource = Nothing
             MsgBox(ex.Message)
         Finally
             cn.Close()
