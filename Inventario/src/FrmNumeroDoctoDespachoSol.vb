@@ -79,6 +79,7 @@ Public Class FrmNumeroDoctoDespachoSol
         ' Reset first so that an empty box closes the dialog returning 0.
         retornoInteger = 0
         abrirdoc = CheckBoxX1.Checked
+        If TxtNumDocto.Text <> "" AndAlso Not IsNumeric(TxtNumDocto.Text) Then TxtNumDocto.Focus() : Exit Sub
         If tipo = 1 Then
             If TxtNumDocto.Text <> "" Then
 
@@ -98,7 +99,6 @@ Public Class FrmNumeroDoctoDespachoSol
 
                 Else
 
-                    ' CLng throws on non-numeric text.
                     retornoInteger = CLng(TxtNumDocto.Text)
                     Me.Close()
                 End If
