@@ -79,7 +79,7 @@ Public Class FrmAdicional_LineaDetalle
             ' The amount is rounded first, and the percentage is then recomputed from it. With
             ' pretot 3751, 10% gives 375.1, which becomes 375 and then about 9.997%.
             TxtMont_desc.Text = Math.Round(pretot * Decimal.Divide(uValor, 100))
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
 
         Catch ex As Exception
 
@@ -93,7 +93,7 @@ Public Class FrmAdicional_LineaDetalle
             ' The percentage follows the amount as typed. With 375 of 3751 it is about 9.997%.
             If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
         Catch ex As Exception
-
+            TxtMont_desc.Text = TxtMont_desc.Tag
         End Try
     End Sub
 
@@ -217,7 +217,7 @@ Public Class FrmAdicional_LineaDetalle
         ' An amount that never reached Validated is saved on close, with its percentage recomputed
         ' from pretot.
         If TxtMont_desc.Tag <> TxtMont_desc.Text = True And TxtMont_desc.Tag <> TxtMont_desc.Text = True Then
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
             adicional_detalle.Item("porcdescuento") = Convert.ToDecimal(TxtPorc_desc.Text)
             adicional_detalle.Item("descuento") = Convert.ToDecimal(TxtMont_desc.Text)
             TxtPorc_desc.Tag = TxtPorc_desc.Text

@@ -147,7 +147,7 @@ Public Class FrmAdicional_LineaDetalleOC
             ' fields agree. For example, 10% of 3751 gives 375.1, shown as 375, and the percent
             ' becomes 375 / 3751 * 100, about 9.9973.
             TxtMont_desc.Text = Math.Round(CDbl(pretot) * Convert.ToDouble(prcdes / 100))
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
 
         Catch ex As Exception
             Exit Sub
@@ -161,7 +161,7 @@ Public Class FrmAdicional_LineaDetalleOC
             monto_desc = Math.Round(monto_desc)
             TxtMont_desc.Text = monto_desc
 
-            TxtPorc_desc.Text = (monto_desc / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (monto_desc / pretot) * 100
 
         Catch ex As Exception
             TxtMont_desc.Text = TxtMont_desc.Tag
@@ -262,7 +262,7 @@ Public Class FrmAdicional_LineaDetalleOC
     End Sub
 
     Private Sub CargaComboItem()
-        Dim con As New SqlClient.SqlConnection(StrCon)
+        Using con As New SqlClient.SqlConnection(StrCon)
         con.Open()
 
         Dim consulta As String
@@ -295,6 +295,7 @@ Public Class FrmAdicional_LineaDetalleOC
             MessageBox.Show(ex.Message)
             Exit Sub
         End Try
+        End Using
     End Sub
 
     Private Sub CargaAnalisis()
@@ -333,7 +334,7 @@ Public Class FrmAdicional_LineaDetalleOC
         ' percent here before being stored.
         If TxtMont_desc.Tag <> TxtMont_desc.Text And TxtMont_desc.Tag <> TxtMont_desc.Text Then
             'Calculando porcentaje del nuevo monto
-            TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
+            If pretot <> 0 Then TxtPorc_desc.Text = (TxtMont_desc.Text / pretot) * 100
             adicional_detalle("porcdescuento") = Convert.ToDecimal(TxtPorc_desc.Text)
             adicional_detalle("descuento") = Convert.ToDecimal(TxtMont_desc.Text)
 
