@@ -487,9 +487,11 @@ Public Class FormImagenesArticulo
         Dim infoReader As System.IO.FileInfo
         infoReader = New System.IO.FileInfo(sPath)
         Dim numBytes As Long = infoReader.Length
-        Dim fStream As New System.IO.FileStream(sPath, IO.FileMode.Open, IO.FileAccess.Read)
-        Dim br As New System.IO.BinaryReader(fStream)
+        Using fStream As New System.IO.FileStream(sPath, IO.FileMode.Open, IO.FileAccess.Read)
+        Using br As New System.IO.BinaryReader(fStream)
         data = br.ReadBytes(CType(numBytes, Integer))
+        End Using
+        End Using
         Return data
     End Function
     Private Sub FormImagenesArticulo_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
