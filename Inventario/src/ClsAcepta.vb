@@ -31,8 +31,8 @@ Public Class ClsAcepta
        (ByVal lpPath As String) As Long
 
     ''' <summary>
-    ''' Creates every missing folder in sDirPath. It returns False when the folder already existed;
-    ''' otherwise it returns the result of the Dir$ check made after the creation attempt.
+    ''' Creates every missing folder in sDirPath. It returns True when the folder exists after the
+    ''' creation attempt (or already existed), and False otherwise.
     ''' </summary>
     Private Function Create_Directory(ByVal sDirPath As String) As Boolean
         ' MakeSureDirectoryPathExists treats the last path segment as a file name unless the path
@@ -46,9 +46,9 @@ Public Class ClsAcepta
             ' The API's own return value is discarded, and the folder is checked again through
             ' Dir$.
             Call MakeSureDirectoryPathExists(sDirPath)
-            'have we added it now?
-            Return Len(Dir$(sDirPath, vbDirectory)) = 0
         End If
+        'have we added it now?
+        Return Len(Dir$(sDirPath, vbDirectory)) <> 0
     End Function
 
     ''' <summary>

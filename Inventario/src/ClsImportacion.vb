@@ -551,7 +551,7 @@ Public Class ClsImportacion
             strSql = strSql & "       ,valorUniPesos  = " & _valorunipesos.F2_FormattedValue()
             strSql = strSql & "       ,TotalLinea  = " & _totallinea.F2_FormattedValue()
             strSql = strSql & "       ,totalLineaPesos  = " & _totallineapesos.F2_FormattedValue()
-            strSql = strSql & "       ,logmod  = '" & Replace(_loging, "'", "''") & "'"
+            strSql = strSql & "       ,logmod  = '" & Replace(_logmod, "'", "''") & "'"
             strSql = strSql & "       ,fecmod  = GETDATE() "
             strSql = strSql & "       ,valoruniimp = " & _valoruniimp.F2_FormattedValue()
             strSql = strSql & "       ,totallineaimp = " & _totallineaimp.F2_FormattedValue()
@@ -604,10 +604,9 @@ Public Class ClsImportacion
             strSql = strSql & "        ," & _porcimp.F2_FormattedValue()
             strSql = strSql & ")"
         End If
-        ' Returns True whatever EjecutarSQL reports. After the call _insertEncabezado is set, and
-        ' _insertDetalle is left as it was.
+        ' Returns True whatever EjecutarSQL reports. _insertEncabezado and _insertDetalle are
+        ' left as they were.
         _bd.EjecutarSQL(strSql, False, True)
-        Me._insertEncabezado = True
 
         Return True
     End Function

@@ -170,7 +170,7 @@ Public Class ClsListaPrecio
         sql &= ",0"
         sql &= ",0"
         sql &= ",'" & login_id & "'"
-        _bd.EjecutarSQL(sql, False, True)
+        If Not _bd.EjecutarSQL(sql, False, True) Then Return False
         _isondatabase = True
         Return True
     End Function
@@ -199,7 +199,7 @@ Public Class ClsListaPrecio
         sql &= ", " & _valor6.ToString.Replace(",", ".")
         sql &= ", " & _rf7
         sql &= ", " & _valor7.ToString.Replace(",", ".")
-        _bd.EjecutarSQL(sql, False, True)
+        If Not _bd.EjecutarSQL(sql, False, True) Then Return False
         _isondatabase = True
         Return True
     End Function

@@ -246,6 +246,7 @@ Public Class ClsLocales
                 sql = "sp_Local_Del '" & Comillas(Trim(_codloc)) & "'"
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                Borrar = True
             End If
             _isondatabase = False
         End If
@@ -262,6 +263,7 @@ Public Class ClsLocales
                 sql = "sp_Vendedores_Del '" & Comillas(Trim(_codven)) & "'"
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                BorrarVen = True
             End If
             _isondatabase = False
         End If

@@ -353,6 +353,7 @@ Public Class ClsMonedasVentas
             .ValueMember = "codmon"
 
         End With
+        cargamonedas = True
     End Function
     Function LeerParidades() As Boolean
         Dim dr As SqlDataReader

@@ -242,7 +242,7 @@ Public Class ClsOfertas
         dtOfertas.Rows.Clear()
         dtOfertas.Columns.Clear()
         Dim ds As DataSet
-        Dim cn As New SqlClient.SqlConnection(StrCon)
+        Using cn As New SqlClient.SqlConnection(StrCon)
         dtOfertas.Columns.Add("descripcion")
         dtOfertas.Columns.Add("preuni")
         If oferta = 1 Then
@@ -294,6 +294,7 @@ Public Class ClsOfertas
             cn.Close()
             dtOfertas.Rows.Add(ds.Tables(0).Rows(0).ItemArray(0), ds.Tables(0).Rows(0).ItemArray(1))
         End If
+        End Using
 
         Return dtOfertas
 

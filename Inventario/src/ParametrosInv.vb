@@ -854,17 +854,16 @@ Public Class ParametrosInv
             sql = sql & ",          '" & SqlTexto(login_id) & "'"
             ' fecing and fecmod get the same client date on insert, and loging and logmod get the
             ' same user.
-            sql = sql & ",          '" & Now.ToShortDateString & "'"
+            sql = sql & ",          '" & Now.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) & "'"
             sql = sql & ",          '" & SqlTexto(login_id) & "'"
-            sql = sql & ",          '" & Now.ToShortDateString & "'"
+            sql = sql & ",          '" & Now.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) & "'"
             sql = sql & " )"
         End If
 
-        _bd.EjecutarSQL(sql, False, True)
+        Grabar_Periodo = _bd.EjecutarSQL(sql, False, True)
         ' Set after an insert so a second Grabar_Periodo for the same year updates the row instead
         ' of inserting it again.
-        _isondatabase = True
-        Return True
+        If Grabar_Periodo Then _isondatabase = True
     End Function
 
 End Class

@@ -711,10 +711,10 @@ Public Class ParametrosVen
     End Function
 
     Public Function Fecha_Server() As Boolean
+        Dim datos As SqlClient.SqlDataReader = Nothing
         Try
             Dim sql As String
             sql = "SELECT     CONVERT(varchar, GETDATE(), 105) AS fecha_servidor"
-            Dim datos As SqlClient.SqlDataReader
             datos = _bd.obtenerDatos(sql)
             If datos.Read Then
                 If Not IsDBNull(datos("fecha_servidor")) Then FechaSrv = datos("fecha_servidor")
@@ -727,6 +727,8 @@ Public Class ParametrosVen
         Catch ex As Exception
             mensaje_ex = ex.Message
             Fecha_Server = False
+            If datos IsNot Nothing Then datos.Close()
+            _bd.CerrarBD()
         End Try
     End Function
 

@@ -234,5 +234,6 @@ Public Class UniNeg
             .DisplayMember = "descripcion"
             .ValueMember = "idunineg"
         End With
+        Carga_Combo = True
     End Function
 End Class

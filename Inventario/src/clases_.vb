@@ -484,7 +484,7 @@ Public Class Proveedores
             _bd.EjecutarSQL(sql, False, True)
             resultado = True
         End If
-        _isondatabase = True
+        _isondatabase = False
         Return resultado
     End Function
     ''' <summary>

@@ -242,13 +242,13 @@ Public Class ClsContactos
         Dim strSQL As String
 
         strSQL = " SELECT * FROM CONContactos "
-        strSQL = strSQL & "WHERE rutcte = " & _rutcte
-        strSQL = strSQL & "AND  codsuc = 1"
+        strSQL = strSQL & "WHERE rutcte = @rutcte"
+        strSQL = strSQL & " AND  codsuc = 1"
 
         ' Si no esta  el rut
         If _rutcte = "" Then Exit Function
 
-        reader = _bd.obtenerDatos(strSQL)
+        reader = ObtenerDatosConParametros(strSQL)
 
         If reader.Read Then
 
