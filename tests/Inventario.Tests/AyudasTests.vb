@@ -81,6 +81,15 @@ Public Class AyudasTests
         Next
     End Sub
 
+    ''' <summary>Runs a step on a lookup, whose own timer is busy in it, while another closes the boxes.</summary>
+    Private Sub CerrandoAvisos(paso As Action)
+        Using reloj As New Timer With {.Interval = 100}
+            AddHandler reloj.Tick, Sub() CerrarAvisos()
+            reloj.Start()
+            paso()
+        End Using
+    End Sub
+
     ''' <summary>Types texto over column columna of the lookup's grid, Enter, then double-clicks row fila.</summary>
     Private Shared Sub Elegir(ayu As Form, columna As Integer, texto As String, fila As Integer)
         Dim g = CType(ayu.Controls.Find("dgvAyuda", True)(0), DataGridView)
@@ -151,6 +160,9 @@ Public Class AyudasTests
             f.Show()
             Con(Of ayuImpAdicional)(Sub() Tecla(f.txtImpAdi, Keys.F2), Sub(a) Elegir(a, 1, "AYUDA", 0))
             Assert.Equal("91", f.txtImpAdi.Text)
+            ' Typing over the rate lists them all again.
+            Con(Of ayuImpAdicional)(Sub() Tecla(f.txtImpAdi, Keys.F2), Sub(a) CerrandoAvisos(Sub() Elegir(a, 2, "10", 0)))
+            Assert.NotEqual("", f.txtImpAdi.Text)
         End Using
         Ejecutar("UPDATE InvArticulos SET imp_adi = 91 WHERE codbus = 'AYU-001'")
         Using f As New FrmDocumentos
@@ -219,8 +231,9 @@ Public Class AyudasTests
     End Sub
 
     ''' <summary>
-    ''' Escape in the customer lookup after a search that found nothing fails in its handler; as
-    ''' Sub Main has it, the error is logged and shown and the document being typed stays open.
+    ''' Escape in the customer lookup after a search that found nothing closes it with nothing
+    ''' chosen. An error that escapes one of its handlers is, as Sub Main has it, logged and shown,
+    ''' and the document being typed stays open.
     ''' </summary>
     <Fact>
     Public Sub Error_de_un_manejador_se_informa_y_el_documento_sigue_abierto()
@@ -234,12 +247,14 @@ Public Class AyudasTests
                         Evento(a.dgvAyuda, "OnKeyPress", New KeyPressEventArgs("Z"c))
                         a.txtBuscar.Text = "ZZZ NADA"
                         Evento(a.txtBuscar, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-                        ' The lookup's own timer is busy in this step; another closes the error box.
-                        Using reloj As New Timer With {.Interval = 100}
-                            AddHandler reloj.Tick, Sub() CerrarAvisos()
-                            reloj.Start()
-                            Pulsar(a.dgvAyuda, Keys.Escape)
-                        End Using
+                        CerrandoAvisos(Sub() Pulsar(a.dgvAyuda, Keys.Escape))
+                    End Sub)
+                Assert.Equal(0, Avisos)
+                Assert.Equal("", f.txtRutcte.Text)
+                Con(Of ayuClientes)(Sub() Tecla(f.txtRutcte, Keys.F2),
+                    Sub(a)
+                        AddHandler a.dgvAyuda.KeyDown, Sub() Throw New InvalidOperationException("prueba")
+                        CerrandoAvisos(Sub() Pulsar(a.dgvAyuda, Keys.Escape))
                     End Sub)
                 Assert.Equal(1, Avisos)
                 Assert.Contains("ERROR – ", IO.File.ReadAllText(logfile))
@@ -252,9 +267,10 @@ Public Class AyudasTests
     End Sub
 
     ''' <summary>
-    ''' On a line priced 0, Tab out of the line-extras amount fails in its Validated while the key is
-    ''' pre-processed; Sub Main's key filter shows the error, drops the one an "i" typed into that box
-    ''' raises in Mono, and the dialog and then the document with its line go on.
+    ''' On a line priced 0, 10% and then an amount typed in the line extras keep the 10%. An
+    ''' error in the amount's Validated while Tab is pre-processed is shown by Sub Main's key filter,
+    ''' which drops the one an "i" typed into that box raises in Mono, and the dialog and then the
+    ''' document with its line go on.
     ''' </summary>
     <Fact>
     Public Sub Error_de_una_tecla_en_un_dialogo_se_informa_y_el_documento_sigue()
@@ -271,7 +287,14 @@ Public Class AyudasTests
                                   t.Focus() : t.Text = texto
                                   Pulsar(t, Keys.Tab, "PostMessage")
                               End Sub
-                Dim pasos As New Queue(Of Action(Of FrmAdicional_LineaDetalle))({Sub(d) teclear(d.TxtPorc_desc, "10"), Sub(d) teclear(d.TxtMont_desc, "300"), Sub(d) d.Close()})
+                Dim falla As Boolean = False
+                Dim porcentaje As String = Nothing
+                Dim pasos As New Queue(Of Action(Of FrmAdicional_LineaDetalle))({Sub(d) teclear(d.TxtPorc_desc, "10"), Sub(d) teclear(d.TxtMont_desc, "300"),
+                    Sub(d)
+                        porcentaje = d.TxtPorc_desc.Text
+                        AddHandler d.TxtMont_desc.Validated, Sub() If falla Then falla = False : Throw New InvalidOperationException("prueba")
+                        falla = True : teclear(d.TxtMont_desc, "400")
+                    End Sub, Sub(d) d.Close()})
                 Using reloj As New Timer With {.Interval = 100}
                     AddHandler reloj.Tick, Sub()
                                                Dim avisos As Integer = Me.Avisos
@@ -287,6 +310,7 @@ Public Class AyudasTests
                     reloj.Start()
                     Evento(f.dgvDetalle, "OnCellDoubleClick", New DataGridViewCellEventArgs(f.dgvDetalle.Columns("nomart").Index, 0))
                 End Using
+                Assert.Equal("10", porcentaje)
                 Assert.Equal(1, Avisos)
                 Assert.Contains("ERROR – ", IO.File.ReadAllText(logfile))
                 Assert.True(f.Visible)

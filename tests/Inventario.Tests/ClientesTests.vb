@@ -423,7 +423,7 @@ Public Class FormulariosClientesTests
         BorrarRut(Rut)
         Dim c As New Clientes(StrCon) With {.rutcte = CStr(Rut)}
         c.Leer()
-        c.nomcte = "RAPIDA" : c.digcte = "1" : c.tipo = 1 : c.gircte = "GIRO" : c.ciudad = "SANTIAGO"
+        c.nomcte = "RAPIDA" : c.digcte = "1" : c.tipo = 9 : c.gircte = "GIRO" : c.ciudad = "SANTIAGO"
         Assert.True(c.Grabar())
         edicion_rapida = True
         codigocte = CStr(Rut)
@@ -440,6 +440,19 @@ Public Class FormulariosClientesTests
         Assert.Equal("RAPIDA 2", l.nomcte)
         Assert.False(edicion_rapida)
         f.Dispose()
+        ' A customer that is also a supplier (type 9) stays so, saved from either screen.
+        Assert.Equal(9, CInt(l.tipo))
+        Dim menu As FrmMenuPrincipal = Global.Inventario.My.MyProject.Forms.FrmMenuPrincipal
+        menu.unRegistro = New Registro(StrCon)
+        menu.unRegistro.Leer()
+        edicion_rapida = True
+        Using p As New FrmProveedores
+            p.Show()
+            Application.DoEvents()
+            p.Close()
+        End Using
+        Assert.True(l.Leer())
+        Assert.Equal(9, CInt(l.tipo))
 
         txtrutCliente_G = CStr(Rut)
         l.dirdes = "CALLE UNO 1"

@@ -125,8 +125,13 @@ Public Class DocumentosTests
         ' As the request screen keeps them: a ClsOfertas in column "oferta" of the line, stored
         ' after the request.
         FrmDocumentoInventario.LeerOfertas("880004", t)
+        t.Rows(1)("nomart") = "CODO 1/2'"
         t.Rows(1)("oferta") = New ClsOfertas(StrCon) With {.RutProveedor1 = "76555444", .Preuni1 = "120,5", .RutProveedor2 = "77111222", .Preuni2 = "99"}
-        FrmDocumentoInventario.GrabarOfertas("880004", t)
+        Using reloj As New Windows.Forms.Timer With {.Interval = 100} ' an error box is closed
+            AddHandler reloj.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(m) m.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(m) m.Close())
+            reloj.Start()
+            FrmDocumentoInventario.GrabarOfertas("880004", t)
+        End Using
 
         Dim d As DataTable = sol.LeerDetalle()
         FrmDocumentoInventario.LeerOfertas("880004", d)
@@ -138,6 +143,7 @@ Public Class DocumentosTests
         Dim precio As DataTable = New ClsOfertas(StrCon) With {.Numinv = "880004", .Numlin = "2"}.ObtenerOfertas(2)
         Assert.Equal(99D, CDec(precio.Rows(0)("preuni")))
         Assert.Equal(396D, CDec(Ejecutar("SELECT pretot2 FROM InvOfertas WHERE coddoc = 8 AND numinv = 880004 AND numlin = 2")))
+        Assert.Equal("CODO 1/2'", Ejecutar("SELECT nomart FROM InvOfertas WHERE coddoc = 8 AND numinv = 880004 AND numlin = 2"))
 
         ' Storing again replaces them: a line whose offer was taken away keeps none.
         d.Rows(1)("oferta") = DBNull.Value

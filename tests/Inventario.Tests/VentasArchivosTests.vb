@@ -183,13 +183,18 @@ Public Class VentasArchivosTests
     Public Sub Parametros_de_ventas_grabados_se_leen_de_nuevo()
         Dim antes As New ParametrosVen(StrCon)
         antes.Leer()
+        Ejecutar("UPDATE VenParametros SET periodo = NULL") ' a column left empty is saved empty
         Using f As New FrmParametrosVen
             f.Show()
             f.Controls.Find("directorio1", True)(0).Text = "/tmp/dte-prueba"
             CType(f.Controls.Find("doctoelectronico", True)(0), ComboBox).SelectedIndex = 2
             f.Controls.Find("Max_desc_lineal", True)(0).Text = "12,5"
             f.chkMeses(11).Checked = False
-            Assert.True(f.Guardar())
+            Using reloj As New Timer With {.Interval = 100} ' an error box is closed
+                AddHandler reloj.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(m) m.Close())
+                reloj.Start()
+                Assert.True(f.Guardar())
+            End Using
         End Using
         Dim par As New ParametrosVen(StrCon)
         Assert.True(par.Leer())
@@ -199,7 +204,7 @@ Public Class VentasArchivosTests
         par.año = Today.Year.ToString
         Assert.True(par.Leer_Periodo())
         Assert.False(par.mes12)
-        Ejecutar("UPDATE VenParametros SET directorio1 = @d, doctoelectronico = 0, max_desc_lineal = 0", "@d", If(antes.directorio1, ""))
+        Ejecutar("UPDATE VenParametros SET directorio1 = @d, doctoelectronico = 0, max_desc_lineal = 0, periodo = YEAR(GETDATE())", "@d", If(antes.directorio1, ""))
         Ejecutar("UPDATE VenPeriodos SET mes12 = 1")
     End Sub
 
