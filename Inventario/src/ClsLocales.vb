@@ -186,7 +186,7 @@ Public Class ClsLocales
             _isondatabase = False
             LeerVen = False
         End If
-        linea.Close()
+        If Not IsNothing(linea) Then linea.Close()
     End Function
 
     Public Function Grabar() As Boolean
@@ -246,8 +246,9 @@ Public Class ClsLocales
                 sql = "sp_Local_Del '" & Comillas(Trim(_codloc)) & "'"
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                Borrar = True
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
     Public Function BorrarVen() As Boolean
@@ -262,8 +263,9 @@ Public Class ClsLocales
                 sql = "sp_Vendedores_Del '" & Comillas(Trim(_codven)) & "'"
                 _bd.EjecutarSQL(sql, False, True)
                 MsgBox("Datos Eliminados Correctamente...", MsgBoxStyle.Information)
+                BorrarVen = True
             End If
-            _isondatabase = True
+            _isondatabase = False
         End If
     End Function
     ''' <summary>

@@ -104,6 +104,7 @@ Partial Public Class FrmClientes
 
         unCliente.rutcte = Me.txtRutcte.Text
         If unCliente.Leer Then
+            tipo = unCliente.tipo
             ' The ID and check digit are locked while a record is loaded. Limpiar unlocks them
             ' again.
             Me.txtRutcte.Enabled = False
@@ -159,7 +160,7 @@ Partial Public Class FrmClientes
             ' party's data stays on screen.
             If unCliente.tipo <> 1 And unCliente.tipo <> 9 Then
                 Dim res As String
-                res = MsgBox("      Rut No es del tipo CLIENTE " & Chr(13) & "¿ Desea cambiarlo a RUT UNIVERSAL ?", vbYesNo + vbCritical + vbQuestion, "Información")
+                res = MsgBox("      Rut No es del tipo CLIENTE " & Chr(13) & "¿ Desea cambiarlo a RUT UNIVERSAL ?", vbYesNo + vbQuestion, "Información")
                 If res = MsgBoxResult.Yes Then
                     tipo = 9
                     Grabar(False)

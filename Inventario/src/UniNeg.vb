@@ -182,7 +182,7 @@ Public Class UniNeg
             Me._bd.EjecutarSQL(sql, , True)
             Borrar = True
         End If
-        _isondatabase = True
+        _isondatabase = False
     End Function
 
     Public Function Uso() As String
@@ -234,5 +234,6 @@ Public Class UniNeg
             .DisplayMember = "descripcion"
             .ValueMember = "idunineg"
         End With
+        Carga_Combo = True
     End Function
 End Class

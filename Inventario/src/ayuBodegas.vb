@@ -75,6 +75,8 @@ Public Class ayuBodegas
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 
@@ -106,6 +108,8 @@ Public Class ayuBodegas
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
         Dim row As DataGridViewRow
         Dim index As Integer
+
+        If e.RowIndex < 0 Then Exit Sub
 
         index = dgvAyuda.CurrentRow.Index
         row = dgvAyuda.Rows(index)
@@ -150,6 +154,8 @@ Public Class ayuBodegas
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 

@@ -51,6 +51,7 @@ Public Class ayuCentroCosto
 
     Private Sub ayuCentroCosto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim objConn As New ClsConexion
+        objConn.BDD_("Contabilidad")
 
         Dim sql As String
         Dim con As New SqlClient.SqlConnection(StrCon)
@@ -72,6 +73,8 @@ Public Class ayuCentroCosto
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 
@@ -99,6 +102,8 @@ Public Class ayuCentroCosto
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
         Dim row As DataGridViewRow
         Dim index As Integer
+
+        If e.RowIndex < 0 Then Exit Sub
 
         index = dgvAyuda.CurrentRow.Index
         row = dgvAyuda.Rows(index)
@@ -149,6 +154,8 @@ Public Class ayuCentroCosto
             con.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 

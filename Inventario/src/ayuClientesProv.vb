@@ -64,6 +64,7 @@ Public Class ayuClientesProv
         'Control de Acceso al Modulo
         If Not MDLVARIABLES.validar_coneccion(Me.Text, Me.Name & " " & sender.ToString) Then
             Me.Close()
+            Exit Sub
         End If
 
         Dim auxConexión As New ClsConexion
@@ -89,6 +90,8 @@ Public Class ayuClientesProv
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
 
 
@@ -174,6 +177,8 @@ Public Class ayuClientesProv
             Cn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cn.Close()
         End Try
 
     End Sub

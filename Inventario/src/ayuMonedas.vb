@@ -36,7 +36,7 @@ Public Class ayuMonedas
         End With
     End Sub
     Private Sub ayuMonedas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        If Not validar_coneccion(Me.Text, Name & " " & sender.ToString) Then Me.Close()
+        If Not validar_coneccion(Me.Text, Name & " " & sender.ToString) Then Me.Close() : Exit Sub
         Dim cnn As New ClsConexion
         cnn.BDD_("Contabilidad")
         Dim Str As String
@@ -59,12 +59,14 @@ Public Class ayuMonedas
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cnx.Close()
         End Try
     End Sub
 
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim FilaActual As DataGridViewRow = dgvAyuda.CurrentRow
-        Dim ColumnaActual As Integer = dgvAyuda.CurrentCell.ColumnIndex
+        Dim ColumnaActual As Integer = If(dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), dgvAyuda.CurrentCell.ColumnIndex)
         Select Case e.KeyChar
             ' Any printable ASCII key, space through tilde, opens the search box instead of moving
             ' in the grid. The key typed becomes the first character of the search text.
@@ -81,6 +83,7 @@ Public Class ayuMonedas
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         ' Cells(0) is codmon, the first field in the query.
         codigomon = FilaActual.Cells(0).Value
@@ -123,6 +126,8 @@ Public Class ayuMonedas
             Cnx.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            Cnx.Close()
         End Try
     End Sub
 
@@ -136,8 +141,10 @@ Public Class ayuMonedas
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         ' Escape also returns the current row's code, the same as Enter.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
-            Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
-            codigomon = FilaActual.Cells(0).Value
+            If dgvAyuda.CurrentRow IsNot Nothing Then
+                Dim FilaActual As DataGridViewRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
+                codigomon = FilaActual.Cells(0).Value
+            End If
             Me.Close()
         End If
     End Sub

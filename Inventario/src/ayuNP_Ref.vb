@@ -100,7 +100,7 @@ Public Class ayuNP_Ref
         oRow = dgvAyuda.CurrentRow
 
         Dim intCurrentColumn As Integer
-        intCurrentColumn = dgvAyuda.CurrentCell.ColumnIndex
+        intCurrentColumn = If(dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), dgvAyuda.CurrentCell.ColumnIndex)
         ' Stores the column the user typed in, so FILTRAR knows which field to search and where to
         ' put the cursor afterwards.
         colum = intCurrentColumn
@@ -128,6 +128,7 @@ Public Class ayuNP_Ref
     Private Sub dgvAyuda_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
 
         Dim nRow As DataGridViewRow
+        If e.RowIndex < 0 OrElse dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         nRow = dgvAyuda.Rows(dgvAyuda.CurrentRow.Index)
         numerodoc = nRow.Cells(0).Value
         numerodoc2 = nRow.Cells(0).Value
@@ -151,32 +152,27 @@ Public Class ayuNP_Ref
             cnn.Open()
 
             sql = ""
-            sql += " SELECT     venEncabezado.numinv,"
-            sql += " convert(varchar,conCtacte.rutcte) + '-' + convert(varchar,conCtacte.digcte) as rutcte , "
-            sql += " conCtacte.nomcte,"
-            sql += " venEncabezado.fecdoc,"
-            sql += " venEncabezado.fecmod,"
-            sql += " venEncabezado.total,"
-            sql += " venEncabezado.flgimp"
-            sql += " FROM      conCtacte INNER JOIN"
-            sql += " venEncabezado ON conCtacte.rutcte = venEncabezado.rutcte"
-            sql += " WHERE venEncabezado.grudoc = @grudoc"
-            sql += " AND  venEncabezado.coddoc = @coddoc"
+            sql += " SELECT Num_Np"
+            sql += " FROM cotReferencias "
+            sql += " WHERE     Tip_ref =  @tipref"
+            sql += " AND    Num_Ref =  @numref"
 
             Select Case colum
                 Case 0
-                    sql += " AND VenEncabezado.numinv like @buscar"
+                    sql += " AND Num_Np like @buscar"
                 Case 1
                     sql += " AND VenEncabezado.rutcte like @buscar"
                 Case 2
                     sql += " AND conCtacte.nomcte like @buscar"
                 Case Else
+                    cnn.Close()
                     Exit Sub
             End Select
+            sql += " GROUP BY Num_Np"
 
             Dim da As New SqlDataAdapter(sql, cnn)
-            da.SelectCommand.Parameters.AddWithValue("@grudoc", grupodoc)
-            da.SelectCommand.Parameters.AddWithValue("@coddoc", codigodoc)
+            da.SelectCommand.Parameters.AddWithValue("@tipref", codigodoc)
+            da.SelectCommand.Parameters.AddWithValue("@numref", numerodoc1)
             ' The text is trimmed and already upper case, so typing " ab " searches '%AB%'. An
             ' empty box gives '%%', which matches every non-null value.
             da.SelectCommand.Parameters.AddWithValue("@buscar", "%" & txtBuscar.Text.Trim & "%")
@@ -199,7 +195,7 @@ Public Class ayuNP_Ref
                 Case 0
                     ' Makes the first match current in the searched column, so further typing
                     ' searches the same field.
-                    dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("numinv")
+                    dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("Num_Np")
                 Case 1
                     dgvAyuda.CurrentCell = dgvAyuda.Rows(0).Cells("rutcte")
                 Case 2

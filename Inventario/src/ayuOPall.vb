@@ -57,7 +57,7 @@ Public Class ayuOPall
     Private Sub dgvAyuda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvAyuda.KeyPress
         Dim Row As DataGridViewRow = Me.dgvAyuda.CurrentRow
         Dim idd As Integer
-        idd = Me.dgvAyuda.CurrentCell.ColumnIndex
+        idd = If(Me.dgvAyuda.CurrentCell Is Nothing, CInt(Val(colum)), Me.dgvAyuda.CurrentCell.ColumnIndex)
         ' Kept so FILTRAR can put the cursor back in this column after a reload.
         colum = idd
         ' Only the first three columns (0 to 2) open the search box.
@@ -81,6 +81,7 @@ Public Class ayuOPall
     End Sub
 
     Private Sub dgvAyuda_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAyuda.CellDoubleClick
+        If e.RowIndex < 0 OrElse Me.dgvAyuda.CurrentRow Is Nothing Then Exit Sub
         Dim Row As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
         ' Cells(0) is idOP only while idOP stays first in the SELECT list in FILTRAR.
         retornoInteger = Row.Cells(0).Value
@@ -92,6 +93,7 @@ Public Class ayuOPall
         dgvAyuda.DataSource = Nothing
 
         Dim conG As New SqlConnection(StrCon)
+        Dim dta_Grilla As SqlDataAdapter = Nothing
         Dim sqlStr As String = ""
         Try
             conG.Open()
@@ -101,7 +103,7 @@ Public Class ayuOPall
             sqlStr &= "  FROM         invArticulos INNER JOIN"
             sqlStr &= "  proOP ON invArticulos.codbus = proOP.codbus "
 
-            Dim dta_Grilla As New SqlDataAdapter(sqlStr, conG)
+            dta_Grilla = New SqlDataAdapter(sqlStr, conG)
             Dim dts_Grilla As New DataSet
             dta_Grilla.Fill(dts_Grilla)
             dgvAyuda.DataSource = dts_Grilla.Tables(0)
@@ -133,6 +135,9 @@ Public Class ayuOPall
             End If
         Catch ex As Exception
             Log(dirdellog, String.Format("ERROR – ‘{0}’", "Error al Cargar Datos ", Name), ex.StackTrace, True, MessageBoxIcon.Warning, "Error Conexión ", True)
+        Finally
+            If dta_Grilla IsNot Nothing Then dta_Grilla.Dispose()
+            conG.Dispose()
         End Try
 
     End Sub
@@ -148,7 +153,7 @@ Public Class ayuOPall
 
     Private Sub dgvAyuda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAyuda.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim Row As DataGridViewRow = Me.dgvAyuda.Rows(Me.dgvAyuda.CurrentRow.Index)
+            Dim Row As DataGridViewRow = Me.dgvAyuda.CurrentRow
             If Not IsNothing(Row) Then
                 ' Hands the chosen idOP to the caller through retornoInteger before closing.
                 retornoInteger = Row.Cells(0).Value
