@@ -25,4 +25,13 @@ Public Module BaseDeDatos
         abrirdoc = False ' as at the start: no screen is waiting to open a document
     End Sub
 
+    ''' <summary>Runs paso while a timer closes any message box it shows, so a failure cannot wait for a click.</summary>
+    Public Sub CerrandoCajas(paso As Action)
+        Using reloj As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler reloj.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(m) m.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(m) m.Close())
+            reloj.Start()
+            paso()
+        End Using
+    End Sub
+
 End Module

@@ -127,11 +127,7 @@ Public Class DocumentosTests
         FrmDocumentoInventario.LeerOfertas("880004", t)
         t.Rows(1)("nomart") = "CODO 1/2'"
         t.Rows(1)("oferta") = New ClsOfertas(StrCon) With {.RutProveedor1 = "76555444", .Preuni1 = "120,5", .RutProveedor2 = "77111222", .Preuni2 = "99"}
-        Using reloj As New Windows.Forms.Timer With {.Interval = 100} ' an error box is closed
-            AddHandler reloj.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(m) m.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(m) m.Close())
-            reloj.Start()
-            FrmDocumentoInventario.GrabarOfertas("880004", t)
-        End Using
+        CerrandoCajas(Sub() FrmDocumentoInventario.GrabarOfertas("880004", t))
 
         Dim d As DataTable = sol.LeerDetalle()
         FrmDocumentoInventario.LeerOfertas("880004", d)

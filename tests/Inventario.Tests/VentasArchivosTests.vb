@@ -190,11 +190,9 @@ Public Class VentasArchivosTests
             CType(f.Controls.Find("doctoelectronico", True)(0), ComboBox).SelectedIndex = 2
             f.Controls.Find("Max_desc_lineal", True)(0).Text = "12,5"
             f.chkMeses(11).Checked = False
-            Using reloj As New Timer With {.Interval = 100} ' an error box is closed
-                AddHandler reloj.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(m) m.Close())
-                reloj.Start()
-                Assert.True(f.Guardar())
-            End Using
+            Dim grabado As Boolean
+            CerrandoCajas(Sub() grabado = f.Guardar())
+            Assert.True(grabado)
         End Using
         Dim par As New ParametrosVen(StrCon)
         Assert.True(par.Leer())
