@@ -699,7 +699,9 @@ Public Class ClsAcepta
 
         unaForma.codpag = dic_documento.Item("CodPag")
         unaForma.Leer()
-        ' The collector is read using the cobrador value held by unCliente.
+        ' The collector is the one of the document's customer, read here as in Archivo.
+        unCliente.rutcte = dic_documento.Item("Rutcte")
+        unCliente.Leer()
         unCobrador.codcob = unCliente.cobrador
         unCobrador.Leer(-1)
 

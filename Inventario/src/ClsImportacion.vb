@@ -536,7 +536,7 @@ Public Class ClsImportacion
     End Function
     Public Function GrabarDetalle() As Boolean
         Dim strSql As String
-        ' The flag chooses UPDATE or INSERT, and only LeerDetalle or validaexistedetalle set it.
+        ' The flag chooses UPDATE or INSERT; LeerDetalle, validaexistedetalle and a save set it.
         ' It reflects whether the import has any detail row at all, not whether the line in
         ' numerolinea exists.
         If _insertDetalle Then
@@ -604,9 +604,11 @@ Public Class ClsImportacion
             strSql = strSql & "        ," & _porcimp.F2_FormattedValue()
             strSql = strSql & ")"
         End If
-        ' Returns True whatever EjecutarSQL reports. _insertEncabezado and _insertDetalle are
-        ' left as they were.
+        ' Returns True whatever EjecutarSQL reports. Setting the detail flag afterwards makes a
+        ' repeated call on this instance run UPDATE instead of INSERT, as GrabarEncabezado does.
         _bd.EjecutarSQL(strSql, False, True)
+
+        Me._insertDetalle = True
 
         Return True
     End Function

@@ -134,6 +134,7 @@ Public Class FormImagenesArticulo
                 sAdapterimg.SelectCommand.Parameters.AddWithValue("@codbus", codigoarticulo)
                 Dim dtfiles As New DataTable
                 sAdapterimg.Fill(dtfiles)
+                sConexionimg.Close()
 
                 For Each row As DataRow In dtfiles.Rows
                     ' idorden picks the slot. Values outside 11..19 match no Case and are ignored,
@@ -204,6 +205,7 @@ Public Class FormImagenesArticulo
                 sAdapter.SelectCommand.Parameters.AddWithValue("@codbus", codigoarticulo)
                 dtfiles = New DataTable
                 sAdapter.Fill(dtfiles)
+                sConexion.Close()
 
                 Dim memoryStream As MemoryStream = New MemoryStream()
 

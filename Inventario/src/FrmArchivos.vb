@@ -69,7 +69,7 @@ Public Class FrmArchivos
             fstran.Commit()
         Catch ex As Exception
             'realizar rollback  
-            fstran.Rollback()
+            fstran?.Rollback()
         End Try
     End Sub
     ''' <summary>
@@ -110,7 +110,7 @@ Public Class FrmArchivos
             'obtener el filestream  
             Dim file As SqlTypes.SqlFileStream = New SqlTypes.SqlFileStream(sPath, token, IO.FileAccess.ReadWrite,
             IO.FileOptions.None, 0)
-            Dim b() As Byte = New Byte(file.Length) {}
+            Dim b() As Byte = New Byte(file.Length - 1) {}
 
             'leer el archivo  
             file.Read(b, 0, b.Length)
@@ -122,7 +122,7 @@ Public Class FrmArchivos
             Return b
         Catch ex As Exception
             'roolback.  
-            fstran.Rollback()
+            fstran?.Rollback()
             Return Nothing
         End Try
     End Function

@@ -171,9 +171,9 @@ Public Class FrmDiseñadorDocumentos
         ' YA TENGO UNA CLASE DE UN REPORTE 
         unreporte = Obtener_Reporte()
 
-        ' Nothing means the row is missing or could not be read. A blank template is saved first
-        ' so that the repeated load finds a row.
-        If IsNothing(unreporte) = True Then
+        ' Nothing means the row is missing. A blank template is saved first so that the repeated
+        ' load finds a row. A template that could not be read has closed the form instead.
+        If IsNothing(unreporte) = True And Not cerrar Then
             Dim Obj_O_Val As Object = PreguntaSimple_Msgbox("Archivo No Existe ¿Desea Crear Uno en Blanco?", "Confirmación")
             If (Obj_O_Val = MsgBoxResult.Yes) Then
 
@@ -219,8 +219,9 @@ Public Class FrmDiseñadorDocumentos
             da.SelectCommand.Parameters.Add(New SqlParameter("@nombre_archivo", nombrearchivo))
             da.Fill(ds, "Archivo")
 
-            ' Rows(0) throws when no row matches. The catch turns that, and any connection or load
-            ' error, into Nothing.
+            ' Nothing only when no row matches; a connection or load error is shown and closes the
+            ' form, so the stored template is never replaced by a blank one.
+            If ds.Tables(0).Rows.Count = 0 Then Return Nothing
             Dim fileData As Byte() = CType(ds.Tables(0).Rows(0)("archivo"), Byte())
 
             unreporte.Load(fileData)
@@ -228,7 +229,9 @@ Public Class FrmDiseñadorDocumentos
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            cerrar = True
+            Me.Close()
             Return Nothing
         End Try
 

@@ -102,8 +102,20 @@ Public Class ayuOPall
             sqlStr &= "  SELECT     proOP.idOP, proOP.fecha_ingreso, invArticulos.codbus, invArticulos.nomart"
             sqlStr &= "  FROM         invArticulos INNER JOIN"
             sqlStr &= "  proOP ON invArticulos.codbus = proOP.codbus "
+            ' The typed text filters the column it was typed in, as a contains match.
+            If Trim(txtBuscar.Text) <> "" Then
+                Select Case colum
+                    Case 0
+                        sqlStr &= "  WHERE proOP.idOP LIKE @buscar"
+                    Case 1
+                        sqlStr &= "  WHERE CONVERT(VARCHAR(10), proOP.fecha_ingreso, 105) LIKE @buscar"
+                    Case 2
+                        sqlStr &= "  WHERE invArticulos.codbus LIKE @buscar"
+                End Select
+            End If
 
             dta_Grilla = New SqlDataAdapter(sqlStr, conG)
+            dta_Grilla.SelectCommand.Parameters.AddWithValue("@buscar", "%" & Trim(txtBuscar.Text) & "%")
             Dim dts_Grilla As New DataSet
             dta_Grilla.Fill(dts_Grilla)
             dgvAyuda.DataSource = dts_Grilla.Tables(0)

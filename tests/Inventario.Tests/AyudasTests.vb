@@ -104,6 +104,18 @@ Public Class AyudasTests
 #End Region
 
     <Fact>
+    Public Sub Orden_de_produccion_se_busca_por_el_numero_escrito()
+        Ejecutar("DELETE FROM proOP WHERE idOP IN (9101, 9102)")
+        Ejecutar("INSERT INTO proOP (idOP, fecha_ingreso, codbus) VALUES (9101, GETDATE(), 'AYU-001'), (9102, GETDATE(), 'AYU-001')")
+        retornoInteger = 0
+        Using a As New ayuOPall
+            a.Show()
+            Elegir(a, 0, "9102", 0)
+        End Using
+        Assert.Equal(9102, retornoInteger)
+    End Sub
+
+    <Fact>
     Public Sub Cliente_del_documento_de_venta_se_elige_entre_los_clientes()
         Using f As New FrmDocumentos
             f.Show()

@@ -168,6 +168,19 @@ Public Class LotesImportacionesTests
         End Using
     End Sub
 
+    ''' <summary>An import line saved again on the same object is updated, not inserted a second time.</summary>
+    <Fact>
+    Public Sub Linea_de_importacion_grabada_de_nuevo_se_actualiza()
+        SqlEjecutar(StrCon, "DELETE FROM invImpDetalle WHERE nimport = 9310")
+        Dim imp As New ClsImportacion(StrCon) With {.nimport = 9310, .numerolinea = 1, .codbus = "LIT-01", .cantidad = 2}
+        CerrandoCajas(Sub()
+                          imp.GrabarDetalle()
+                          imp.cantidad = 5
+                          imp.GrabarDetalle()
+                      End Sub)
+        Assert.Equal(5D, CDec(SqlValor(StrCon, "SELECT cantidad FROM invImpDetalle WHERE nimport = 9310")))
+    End Sub
+
     ''' <summary>No to a blank template from the menu leaves no designer open, no error and no template.</summary>
     <Fact>
     Public Sub Disenador_sin_plantilla_no_se_abre_si_no_se_quiere_una_en_blanco()
@@ -226,6 +239,15 @@ Public Class LotesImportacionesTests
             Assert.Equal(3, CType(SqlValor(StrCon, "SELECT archivo FROM VenFormatos WHERE nombre_archivo = 'plantillaPE'"), Byte()).Length)
             segundo.Close()
         End Using
+        ' A stored template that cannot be read is reported, closes the designer and is kept, even when a blank one would be accepted.
+        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
+            AddHandler reloj.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal).ToList.ForEach(Sub(m) m.DialogResult = DialogResult.Yes)
+            reloj.Start()
+            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
+            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Recepción de Compra").PerformClick()
+        End Using
+        Assert.Empty(Application.OpenForms.OfType(Of FrmDiseñadorDocumentos))
+        Assert.Equal(3, CType(SqlValor(StrCon, "SELECT archivo FROM VenFormatos WHERE nombre_archivo = 'plantillaPE'"), Byte()).Length)
     End Sub
 
 End Class

@@ -115,6 +115,22 @@ Public Class VentasArchivosTests
         End Try
     End Sub
 
+    ''' <summary>A reference set to the collector (1) carries the customer's collector in the DLL file.</summary>
+    <Fact>
+    Public Sub Referencia_del_cobrador_lleva_el_del_cliente()
+        Dim d() As String = Preparar(1)
+        Try
+            Ejecutar("DELETE FROM CobCobradores WHERE codcob = 97")
+            Ejecutar("INSERT INTO CobCobradores (codcob, nomcob) VALUES (97, 'COBRADOR T97')")
+            Ejecutar("UPDATE conCtacte SET codcob = 97 WHERE rutcte = @r", "@r", Rut)
+            Ejecutar("UPDATE VenParametros SET referencia1 = '1', etiq_ref1 = 'COB'")
+            Grabar(10, 33, 997)
+            Assert.Contains("|COB,COBRADOR T97|", Leer(d(0), "33_997.txt"))
+        Finally
+            Ejecutar("UPDATE VenParametros SET doctoelectronico = 0, referencia1 = '0'")
+        End Try
+    End Sub
+
     ''' <summary>
     ''' An invoice made from guide 201 with no customer takes the guide's customer and refers to it
     ''' (52, 201, its date) in its file, and its lines keep their article's unit; the guide is then
