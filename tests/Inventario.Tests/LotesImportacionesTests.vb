@@ -181,21 +181,26 @@ Public Class LotesImportacionesTests
         Assert.Equal(5D, CDec(SqlValor(StrCon, "SELECT cantidad FROM invImpDetalle WHERE nimport = 9310")))
     End Sub
 
+    ''' <summary>Opens the designer of documento from Utilidades, answering respuesta to each box it shows; returns the last box's title.</summary>
+    Private Shared Function Disenar(documento As String, respuesta As DialogResult) As String
+        Dim titulo As String = Nothing
+        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
+            AddHandler reloj.Tick, Sub()
+                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If caja IsNot Nothing Then titulo = caja.Text : caja.DialogResult = respuesta
+                                   End Sub
+            reloj.Start()
+            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
+            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = documento).PerformClick()
+        End Using
+        Return titulo
+    End Function
+
     ''' <summary>No to a blank template from the menu leaves no designer open, no error and no template.</summary>
     <Fact>
     Public Sub Disenador_sin_plantilla_no_se_abre_si_no_se_quiere_una_en_blanco()
         SqlEjecutar(StrCon, "DELETE FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")
-        Dim pregunta As String = Nothing
-        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
-            AddHandler reloj.Tick, Sub()
-                                       Dim caja = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                                       If caja IsNot Nothing Then pregunta = caja.Text : caja.DialogResult = DialogResult.No
-                                   End Sub
-            reloj.Start()
-            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
-            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Traspaso").PerformClick()
-        End Using
-        Assert.Equal("Confirmación", pregunta)
+        Assert.Equal("Confirmación", Disenar("Traspaso", DialogResult.No))
         Assert.Empty(Application.OpenForms.OfType(Of FrmDiseñadorDocumentos))
         Assert.Equal(0, CInt(SqlValor(StrCon, "SELECT COUNT(*) FROM VenFormatos WHERE nombre_archivo = 'plantillaTRA'")))
     End Sub
@@ -240,12 +245,7 @@ Public Class LotesImportacionesTests
             segundo.Close()
         End Using
         ' A stored template that cannot be read is reported, closes the designer and is kept, even when a blank one would be accepted.
-        Using reloj As New Timer With {.Interval = 100}, menu As New FrmMenuPrincipal
-            AddHandler reloj.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal).ToList.ForEach(Sub(m) m.DialogResult = DialogResult.Yes)
-            reloj.Start()
-            Dim diseno = menu.MenuPrincipal.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Utilidades").DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Diseño de Documentos")
-            diseno.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Recepción de Compra").PerformClick()
-        End Using
+        Disenar("Recepción de Compra", DialogResult.Yes)
         Assert.Empty(Application.OpenForms.OfType(Of FrmDiseñadorDocumentos))
         Assert.Equal(3, CType(SqlValor(StrCon, "SELECT archivo FROM VenFormatos WHERE nombre_archivo = 'plantillaPE'"), Byte()).Length)
     End Sub
