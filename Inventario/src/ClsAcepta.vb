@@ -338,7 +338,7 @@ Public Class ClsAcepta
             '========================== DETALLE ==========================================================================
             For Each Valores_Det As DataGridViewRow In dgvdetalle_g.Rows
                 PrecioUnitario = 0
-                If Not IsDBNull(Valores_Det.Cells("nomart").Value) And Valores_Det.Cells("nomart").Value <> Nothing Then
+                If Not IsDBNull(Valores_Det.Cells("nomart").Value) AndAlso Valores_Det.Cells("nomart").Value <> Nothing Then
                     PrecioUnitario = Convert.ToDouble(Valores_Det.Cells("pretot").Value)
                     unArticulo.codbar = ""
                     ' Also sets the shared codigobus as a side effect of reading the row.
@@ -437,7 +437,7 @@ Public Class ClsAcepta
                     TpoDocRef = "33"
                     IndGlobal = "0"
                     FolioRef = dic_documento.Item("Docref1").ToString
-                    FchRef = mFechahora.Year.ToString + "-" + mFechahora.Month.ToString.PadLeft(2).Replace(" ", "0") + "-" + mFechahora.Day.ToString.PadLeft(2).Replace(" ", "0")
+                    FchRef = Convert.ToDateTime(dic_documento.Item("dtpFecref1").ToString).ToString("yyyy-MM-dd")
                     ' The stored reason index is shifted by one, so CodMotivo 0 is sent as 1. A
                     ' non-numeric CodMotivo makes CInt throw, which ends in the Catch with flag
                     ' False.
@@ -510,13 +510,14 @@ Public Class ClsAcepta
             flag = False
         Finally
             ' Runs whenever the writer was opened, also after an exception in the Try block. Close
-            ' comes before the copy so the copy sees the complete file. File.Copy overwrites akk
-            ' without asking, because the overwrite prompt only checked akk2. If Close or Copy
-            ' fails, flag becomes False and mensaje is replaced by that exception's message.
+            ' comes before the copy so the copy sees the complete file. Only a complete file is
+            ' copied: File.Copy overwrites akk without asking, because the overwrite prompt only
+            ' checked akk2. If Close or Copy fails, flag becomes False and mensaje is replaced by
+            ' that exception's message.
             If Not objWriter Is Nothing Then
                 Try
                     objWriter.Close()
-                    System.IO.File.Copy(akk2, akk, True)
+                    If flag Then System.IO.File.Copy(akk2, akk, True)
                 Catch ex As Exception
                     mensaje = ex.Message
                     flag = False
@@ -950,7 +951,7 @@ Public Class ClsAcepta
                 CodImpAdiDTE = ""                                                      '15
                 MontoItemDTE = ""                                                      '16
 
-                If Not IsDBNull(Valores_Det.Cells("nomart").Value) And Valores_Det.Cells("nomart").Value <> Nothing Then
+                If Not IsDBNull(Valores_Det.Cells("nomart").Value) AndAlso Valores_Det.Cells("nomart").Value <> Nothing Then
                     ' A DBNull codbus converts to an empty string and skips the article lookup,
                     ' leaving fields 01 and 02 empty and taking the name straight from the grid.
                     If Valores_Det.Cells("codbus").Value.ToString.Trim <> "" Then
@@ -1557,7 +1558,7 @@ Public Class ClsAcepta
                 MontoItemDTE = ""                                                      '09
 
                 ' Same rule as the invoice layout: only rows with a name produce a line.
-                If Not IsDBNull(Valores_Det.Cells("nomart").Value) And Valores_Det.Cells("nomart").Value <> Nothing Then
+                If Not IsDBNull(Valores_Det.Cells("nomart").Value) AndAlso Valores_Det.Cells("nomart").Value <> Nothing Then
                     If Valores_Det.Cells("codbus").Value.ToString.Trim <> "" Then
                         codigobus = Valores_Det.Cells("codbus").Value.ToString
 

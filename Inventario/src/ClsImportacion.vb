@@ -526,9 +526,9 @@ Public Class ClsImportacion
             strSql = strSql & "        ,0"
             strSql = strSql & ")"
         End If
-        ' Returns True whatever EjecutarSQL reports. Setting the flag afterwards makes a repeated
-        ' call on this instance run UPDATE instead of INSERT.
-        _bd.EjecutarSQL(strSql, False, True)
+        ' Returns what EjecutarSQL reports. Setting the flag after a save makes a repeated call on
+        ' this instance run UPDATE instead of INSERT.
+        If Not _bd.EjecutarSQL(strSql, False, True) Then Return False
 
         Me._insertEncabezado = True
 
@@ -604,9 +604,9 @@ Public Class ClsImportacion
             strSql = strSql & "        ," & _porcimp.F2_FormattedValue()
             strSql = strSql & ")"
         End If
-        ' Returns True whatever EjecutarSQL reports. Setting the detail flag afterwards makes a
-        ' repeated call on this instance run UPDATE instead of INSERT, as GrabarEncabezado does.
-        _bd.EjecutarSQL(strSql, False, True)
+        ' Returns what EjecutarSQL reports. Setting the detail flag after a save makes a repeated
+        ' call on this instance run UPDATE instead of INSERT, as GrabarEncabezado does.
+        If Not _bd.EjecutarSQL(strSql, False, True) Then Return False
 
         Me._insertDetalle = True
 
@@ -618,12 +618,10 @@ Public Class ClsImportacion
         Dim strSql As String
 
         ' Removes every detail line of the import and leaves the header row in place. It returns
-        ' True whatever EjecutarSQL reports.
+        ' what EjecutarSQL reports.
         strSql = "DELETE FROM invImpDetalle WHERE nimport= " & _nimport
 
-        _bd.EjecutarSQL(strSql, False, True)
-
-        bolResult = True
+        bolResult = _bd.EjecutarSQL(strSql, False, True)
 
         Return bolResult
     End Function

@@ -675,6 +675,7 @@ Public Class FormImagenesArticulo
                         sql = sql & " WHERE ID=" & idarchivo
                         sAdapterdelete.SelectCommand.CommandText = sql
                         sAdapterdelete.SelectCommand.ExecuteNonQuery()
+                        sConexiondelete.Close()
                         CargaDocumentacion(False, False, True)
                     End If
 
@@ -689,6 +690,7 @@ Public Class FormImagenesArticulo
                     sql = sql & " WHERE ID=" & idarchivo
                     sAdapter.SelectCommand.CommandText = sql
                     sAdapter.SelectCommand.ExecuteNonQuery()
+                    sConexion.Close()
                     CargaDocumentacion(False, False)
                     CType(Owner, FrmMaestroArticulos).CArgaImagen()
                 End If
@@ -724,6 +726,7 @@ Public Class FormImagenesArticulo
             sAdapter.SelectCommand.CommandText = sql
             sAdapter.SelectCommand.Parameters.AddWithValue("@codbus", codigoarticulo)
             sAdapter.SelectCommand.ExecuteNonQuery()
+            sConexion.Close()
             CType(Owner, FrmMaestroArticulos).CArgaImagen()
         Catch ex As Exception
             Log(dirdellog, String.Format("ERROR – {0}", "AL ELIMINAR DOCUMENTO" & ex.Message), ex.StackTrace, True, MessageBoxIcon.Information, "Cuadro de Mensaje", True)

@@ -14,17 +14,19 @@ Public Class FrmArchivos
     End Sub
 
     ''' <summary>
-    ''' Stores SourceBytes as a FILESTREAM row through FSInsert. On any error the transaction is
-    ''' rolled back and the caller is not told.
+    ''' Stores SourceBytes as a FILESTREAM row through FSInsert. On any error the stream is closed,
+    ''' the transaction is rolled back and the caller is not told. The connection is closed in any
+    ''' case.
     ''' </summary>
     Public Sub WriteFileStream(ByVal Description As String, ByVal SourceBytes() As Byte)
         'Comentar las siguientes lineas si se usa el procedimietno almacenado. 
         Dim sPath As String
         Dim bytes() As Byte
         'Abrir conexción transaccional con la base de datos.  
-        Dim fsCon As SqlConnection
+        Dim fsCon As SqlConnection = Nothing
         'iniciar transaccion .  
         Dim fstran As SqlTransaction = Nothing
+        Dim fs As SqlTypes.SqlFileStream = Nothing
         Try
             'abrir conexion .   
             oConexion.BDD_("Alremex")
@@ -61,7 +63,7 @@ Public Class FrmArchivos
             objT = cmdContext.ExecuteScalar()
             bytes = objT
             'crear filestream con el path del archivo almacenado  
-            Dim fs As SqlTypes.SqlFileStream = New SqlTypes.SqlFileStream(sPath, bytes, IO.FileAccess.Write)
+            fs = New SqlTypes.SqlFileStream(sPath, bytes, IO.FileAccess.Write)
             'escribir el archivo  
             fs.Write(SourceBytes, 0, SourceBytes.Length)
             ' The stream is closed before Commit, since its token belongs to this transaction.
@@ -69,7 +71,10 @@ Public Class FrmArchivos
             fstran.Commit()
         Catch ex As Exception
             'realizar rollback  
+            fs?.Close()
             fstran?.Rollback()
+        Finally
+            fsCon?.Close()
         End Try
     End Sub
     ''' <summary>
@@ -79,9 +84,10 @@ Public Class FrmArchivos
         'comentar si se usa el procedimiento almacenado .  
         Dim sPath As String
         'abrir conexion  
-        Dim fsCon As SqlConnection
+        Dim fsCon As SqlConnection = Nothing
         'iniciar transaccion  
         Dim fstran As SqlTransaction = Nothing
+        Dim file As SqlTypes.SqlFileStream = Nothing
         Try
             oConexion.BDD_("Alremex")
 
@@ -108,7 +114,7 @@ Public Class FrmArchivos
             token = reader(1)
             reader.Close()
             'obtener el filestream  
-            Dim file As SqlTypes.SqlFileStream = New SqlTypes.SqlFileStream(sPath, token, IO.FileAccess.ReadWrite,
+            file = New SqlTypes.SqlFileStream(sPath, token, IO.FileAccess.ReadWrite,
             IO.FileOptions.None, 0)
             Dim b() As Byte = New Byte(file.Length - 1) {}
 
@@ -122,8 +128,11 @@ Public Class FrmArchivos
             Return b
         Catch ex As Exception
             'roolback.  
+            file?.Close()
             fstran?.Rollback()
             Return Nothing
+        Finally
+            fsCon?.Close()
         End Try
     End Function
     ''' <summary>

@@ -689,9 +689,11 @@ Public Class FrmDocumentos
             dic_documento("MonImpAdi" & i) = If(imp Is Nothing, "", imp(2).ToString("0"))
         Next
         dic_documento("Docref1") = txtDocref.Text.Trim : dic_documento("Docref2") = txtDocref2.Text.Trim
-        ' A typed reference is taken as an invoice (33) of the document's date; a guide's carries its own type and date.
+        ' A typed reference is taken as an invoice (33), of that invoice's date when it is on file, else of the
+        ' document's date; a guide's carries its own type and date.
         dic_documento("cmbTipref1") = If(txtDocref.Text.Trim = "", "0", If(tipref > 0, CStr(tipref), "33"))
-        dic_documento("dtpFecref1") = If(fecref, dtpFecDoc.Value).ToShortDateString
+        Dim fechaFactura As Object = If(fecref.HasValue, Nothing, SqlValor(StrCon, "SELECT MAX(fecdoc) FROM venEncabezado WHERE codsii = 33 AND numinv = @n", "@n", CLng(Num(txtDocref.Text))))
+        dic_documento("dtpFecref1") = If(fecref, If(IsDate(fechaFactura), CDate(fechaFactura), dtpFecDoc.Value)).ToShortDateString
         dic_documento("CodMotivo") = CStr(CInt(Num(txtCodmot.Text))) : dic_documento("Motivo") = txtMotivo.Text.Trim
         dic_documento("Coment1") = txtComent.Text.Trim
         For i As Integer = 2 To 10

@@ -168,15 +168,23 @@ Public Class LotesImportacionesTests
         End Using
     End Sub
 
-    ''' <summary>An import line saved again on the same object is updated, not inserted a second time.</summary>
+    ''' <summary>
+    ''' An import line saved again on the same object is updated, not inserted a second time; a
+    ''' header or line that another object inserts again is reported as not saved.
+    ''' </summary>
     <Fact>
     Public Sub Linea_de_importacion_grabada_de_nuevo_se_actualiza()
         SqlEjecutar(StrCon, "DELETE FROM invImpDetalle WHERE nimport = 9310")
-        Dim imp As New ClsImportacion(StrCon) With {.nimport = 9310, .numerolinea = 1, .codbus = "LIT-01", .cantidad = 2}
+        SqlEjecutar(StrCon, "DELETE FROM invImpEncabezado WHERE nimport = 9310")
+        Dim imp As New ClsImportacion(StrCon) With {.nimport = 9310, .numerolinea = 1, .codbus = "LIT-01", .cantidad = 2, .fechaemision = Today}
+        Dim otra As New ClsImportacion(StrCon) With {.nimport = 9310, .numerolinea = 1, .codbus = "LIT-01", .cantidad = 7, .fechaemision = Today}
         CerrandoCajas(Sub()
-                          imp.GrabarDetalle()
+                          Assert.True(imp.GrabarEncabezado())
+                          Assert.True(imp.GrabarDetalle())
                           imp.cantidad = 5
-                          imp.GrabarDetalle()
+                          Assert.True(imp.GrabarDetalle())
+                          Assert.False(otra.GrabarEncabezado())
+                          Assert.False(otra.GrabarDetalle())
                       End Sub)
         Assert.Equal(5D, CDec(SqlValor(StrCon, "SELECT cantidad FROM invImpDetalle WHERE nimport = 9310")))
     End Sub

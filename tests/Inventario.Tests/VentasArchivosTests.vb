@@ -132,6 +132,24 @@ Public Class VentasArchivosTests
     End Sub
 
     ''' <summary>
+    ''' A credit note typed against invoice 981 refers to that invoice's date, and its line with a
+    ''' null description (as a stored line without one loads) still leaves a complete file.
+    ''' </summary>
+    <Fact>
+    Public Sub Nota_de_credito_refiere_la_fecha_de_su_factura()
+        Dim d() As String = Preparar(0)
+        Grabar(10, 33, 981, Sub(f) f.dtpFecDoc.Value = New Date(2024, 3, 1))
+        CerrandoCajas(Sub() Grabar(10, 61, 982, Sub(f)
+                                                    f.txtDocref.Text = "981"
+                                                    f.Detalle.Rows(0)("nomart") = DBNull.Value
+                                                End Sub))
+        Assert.True(impresion_ok)
+        Dim texto As String = Leer(d(0), "61_982.txt")
+        Assert.Contains(vbLf & "33|0|981|2024-03-01|", texto)
+        Assert.EndsWith("\", texto.TrimEnd())
+    End Sub
+
+    ''' <summary>
     ''' An invoice made from guide 201 with no customer takes the guide's customer and refers to it
     ''' (52, 201, its date) in its file, and its lines keep their article's unit; the guide is then
     ''' no longer offered.
